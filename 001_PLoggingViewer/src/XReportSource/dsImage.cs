@@ -1,0 +1,10 @@
+namespace PLoggingViewer.XReportSource
+{
+    public class dsImage
+    {
+        public dsImage()
+        {
+
+        }
+    }
+}

@@ -1,0 +1,9 @@
+namespace PLoggingViewer.XReportSource
+{
+    public class dsResult
+    {
+        public dsResult()
+        {
+        }
+    }
+}

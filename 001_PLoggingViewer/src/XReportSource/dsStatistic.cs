@@ -1,0 +1,9 @@
+namespace PLoggingViewer.XReportSource
+{
+    public class dsStatistic
+    {
+        public dsStatistic()
+        {
+        }
+    }
+}

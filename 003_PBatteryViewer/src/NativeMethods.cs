@@ -1,0 +1,15 @@
+using System;
+using System.Runtime.InteropServices;
+
+namespace PBatteryViewer
+{
+    internal static class NativeMethods
+    {
+        [DllImport("User32.dll", EntryPoint = "SendMessage")]
+        internal static extern IntPtr SendMessage(
+        IntPtr hWnd,
+        int msg,
+        int wParam,
+        int[] lParam);
+    }
+}

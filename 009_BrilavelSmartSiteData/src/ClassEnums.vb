@@ -1,0 +1,51 @@
+Imports Brilavel.SmartSite.Lib
+Public Enum CursorKind
+    CursorA
+    CursorB
+End Enum
+
+''' <summary>
+''' Supplies members and readings for one recording. ClassRecMember calls a ReadData overload before
+''' every lookup in its MeasData, and reports ReadFileFullName as its source file.
+''' </summary>
+Public Interface IDataReader
+    ''' <summary>
+    ''' Progress is given as a count out of TotalReadCount, the same pair FormDoing.DispProgressBar
+    ''' takes.
+    ''' </summary>
+    Event EventReading(ByVal sender As Object, ByVal NowReadCount As Integer, ByVal TotalReadCount As Integer)
+    Enum idrReadMode
+        The0HourIsPrevDay
+        The0HourIsToday
+    End Enum
+    Function CreateMember() As Integer
+    Function GetAllMember() As List(Of ClassRecMember)
+    Sub ReadMemberInfo(ByVal MemberList As List(Of ClassRecMember), Optional ByVal Dummy As Boolean = True)
+    Sub ReadData(ByVal Member As ClassRecMember, ByVal ReadDate As Date)
+    Sub ReadData(ByVal Member As ClassRecMember, ByVal StartDate As Date, ByVal StopDate As Date)
+    Sub ReadData(ByVal MemberList As List(Of ClassRecMember), ByVal StartDate As Date, ByVal StopDate As Date)
+    Sub ClearData()
+    ReadOnly Property ReadFileFullName() As String
+    Sub RefreshDateInfo()
+    Function GetLastReadError() As Boolean
+    Property MaxReadCount() As Integer
+    ReadOnly Property OldestDate() As Date
+    ReadOnly Property NewestDate() As Date
+    ''' <summary>
+    ''' These take lists, so a single member has to be wrapped, as GetNewestDate does.
+    ''' </summary>
+    Function GetSmallestNewDate(ByVal MemberList As List(Of ClassRecMember)) As Date
+    Function GetBiggestNewDate(ByVal MemberList As List(Of ClassRecMember)) As Date
+    Function GetSmallestOldDate(ByVal MemberList As List(Of ClassRecMember)) As Date
+    Property ReadMode() As idrReadMode
+    Function GetAlarmList(ByVal MemberList As List(Of ClassRecMember)) As List(Of ClassAlarmData)
+
+    Sub GetModuleProperty(ByVal ID_Upper As Integer, ByVal ID_Middle As Integer, ByRef Count As Integer)
+    Sub CheckAndCorrectDuplicateID(ByVal ReaderList As List(Of IDataReader))
+End Interface
+
+Public Interface IMovingAverage
+    Function CreateMovingAverageMember(ByVal Source As ClassRecMember, _
+                       ByVal AveMinute As Integer, _
+                       ByVal DateList As List(Of Date)) As ClassRecMember
+End Interface

@@ -1,0 +1,122 @@
+Option Strict On
+Option Explicit On
+
+Namespace My.Resources
+    
+    '''<summary>
+    '''  A strongly-typed resource class, for looking up localized strings, etc.
+    '''</summary>
+    <Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Resources.Tools.StronglyTypedResourceBuilder", "16.0.0.0"),  _
+     Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+    Public Class FormMonitorList_Res
+        
+        Private Shared resourceMan As Global.System.Resources.ResourceManager
+        
+        Private Shared resourceCulture As Global.System.Globalization.CultureInfo
+        
+        <Global.System.Diagnostics.CodeAnalysis.SuppressMessageAttribute("Microsoft.Performance", "CA1811:AvoidUncalledPrivateCode")>  _
+        Friend Sub New()
+            MyBase.New
+        End Sub
+        
+        '''<summary>
+        '''  Returns the cached ResourceManager instance used by this class.
+        '''</summary>
+        <Global.System.ComponentModel.EditorBrowsableAttribute(Global.System.ComponentModel.EditorBrowsableState.Advanced)>  _
+        Public Shared ReadOnly Property ResourceManager() As Global.System.Resources.ResourceManager
+            Get
+                If Object.ReferenceEquals(resourceMan, Nothing) Then
+                    Dim temp As Global.System.Resources.ResourceManager = New Global.System.Resources.ResourceManager("SmartSiteUtility.FormMonitorList_Res", GetType(FormMonitorList_Res).Assembly)
+                    resourceMan = temp
+                End If
+                Return resourceMan
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Overrides the current thread's CurrentUICulture property for all
+        '''  resource lookups using this strongly typed resource class.
+        '''</summary>
+        <Global.System.ComponentModel.EditorBrowsableAttribute(Global.System.ComponentModel.EditorBrowsableState.Advanced)>  _
+        Public Shared Property Culture() As Global.System.Globalization.CultureInfo
+            Get
+                Return resourceCulture
+            End Get
+            Set
+                resourceCulture = value
+            End Set
+        End Property
+        
+        Public Shared ReadOnly Property Res_AllAlarm() As String
+            Get
+                Return ResourceManager.GetString("Res_AllAlarm", resourceCulture)
+            End Get
+        End Property
+        
+        Public Shared ReadOnly Property Res_AllModule() As String
+            Get
+                Return ResourceManager.GetString("Res_AllModule", resourceCulture)
+            End Get
+        End Property
+        
+        Public Shared ReadOnly Property Res_AllMonitor() As String
+            Get
+                Return ResourceManager.GetString("Res_AllMonitor", resourceCulture)
+            End Get
+        End Property
+        
+        Public Shared ReadOnly Property Res_Copy() As String
+            Get
+                Return ResourceManager.GetString("Res_Copy", resourceCulture)
+            End Get
+        End Property
+        
+        Public Shared ReadOnly Property Res_FontSize() As String
+            Get
+                Return ResourceManager.GetString("Res_FontSize", resourceCulture)
+            End Get
+        End Property
+        
+        Public Shared ReadOnly Property Res_List() As String
+            Get
+                Return ResourceManager.GetString("Res_List", resourceCulture)
+            End Get
+        End Property
+        
+        Public Shared ReadOnly Property Res_MaxValue() As String
+            Get
+                Return ResourceManager.GetString("Res_MaxValue", resourceCulture)
+            End Get
+        End Property
+        
+        Public Shared ReadOnly Property Res_MinValue() As String
+            Get
+                Return ResourceManager.GetString("Res_MinValue", resourceCulture)
+            End Get
+        End Property
+        
+        Public Shared ReadOnly Property Res_ModuleComment() As String
+            Get
+                Return ResourceManager.GetString("Res_ModuleComment", resourceCulture)
+            End Get
+        End Property
+        
+        Public Shared ReadOnly Property Res_ModuleSetting() As String
+            Get
+                Return ResourceManager.GetString("Res_ModuleSetting", resourceCulture)
+            End Get
+        End Property
+        
+        Public Shared ReadOnly Property Res_Monitor() As String
+            Get
+                Return ResourceManager.GetString("Res_Monitor", resourceCulture)
+            End Get
+        End Property
+        
+        Public Shared ReadOnly Property Res_Title() As String
+            Get
+                Return ResourceManager.GetString("Res_Title", resourceCulture)
+            End Get
+        End Property
+    End Class
+End Namespace

@@ -1,0 +1,13 @@
+namespace Brilavel.SmartSite.Data
+{
+    public enum EnumPlotType
+    {
+        Occur,
+        Recovery,
+        Trigger,
+        PowerDown,
+        Events,
+        NotPlot
+    }
+
+}

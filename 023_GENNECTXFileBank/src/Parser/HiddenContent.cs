@@ -1,0 +1,23 @@
+using System.IO;
+using BRILAVEL.GENNECT.One.Common;
+using BRILAVEL.GENNECT.One.Common.Model;
+
+namespace GENNECTXFileBank.Parser
+{
+    public class HiddenContent : Parser
+    {
+        public HiddenContent(string file, string serial, string model) : base(file, serial, model) { }
+
+        public override CommonHeader Parse()
+        {
+            CommonHeader commonHeader = base.Parse();
+
+            if (!File.Exists(filePath)) {
+                return commonHeader;
+            }
+            commonHeader.Title = "hidden_content";
+            
+            return commonHeader;
+        }
+    }
+}

@@ -1,0 +1,25 @@
+using System.IO;
+using BRILAVEL.GENNECT.One.Common;
+using BRILAVEL.GENNECT.One.Common.Model;
+
+namespace GENNECTXFileBank.Parser
+{
+    public class ImageFile : Parser
+    {
+        public ImageFile(string file, string serial, string model) : base(file, serial, model) { }
+
+        public override CommonHeader Parse()
+        {
+            CommonHeader commonHeader = base.Parse();
+
+            if (!File.Exists(filePath))
+            {
+                return commonHeader;
+            }
+
+            commonHeader.Title = Properties.Resources.Txt_Title_image;
+
+            return commonHeader;
+        }
+    }
+}

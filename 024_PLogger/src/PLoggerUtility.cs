@@ -1,0 +1,5 @@
+namespace PLogger {
+    internal class PLoggerUtility {
+        public PLoggerUtility() {}
+    }
+}
