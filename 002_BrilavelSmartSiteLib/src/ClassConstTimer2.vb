@@ -15,6 +15,8 @@ Public Class ClassConstTimer2
         Off
         Interval
         ConstTime
+        MODE_STOP = Off
+        MODE_CYCLIC = Interval
     End Enum
     Private ConstMode As EnumMode
     Private ConstInterval As Integer

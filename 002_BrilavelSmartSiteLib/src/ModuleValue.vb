@@ -24,7 +24,7 @@ Public Module ModuleValue
 
         ' Integer division truncates to midnight. The result is built from ticks, so its Kind is
         ' Unspecified.
-        Return New Date(d.Ticks \ DAY * DAY)  '日
+        Return New Date((d.Ticks \ DAY) * DAY)  '日
 
     End Function
 

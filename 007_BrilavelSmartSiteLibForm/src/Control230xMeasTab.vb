@@ -64,7 +64,7 @@ Friend Class Control230xMeasTab
         ' with the loaded value and raises UsedChanged once.
         Use_CheckedChanged(Nothing, Nothing)
         ' CHIndex is zero-based, so index 0 is shown as channel 1.
-        GroupBox1.Text = My.Resources.Res_Common.Res_CH & (CHIndex + 1).ToString()
+        GroupBox1.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_CH & (CHIndex + 1).ToString()
         SelectModule(LowPower)
         ' Handlers are attached only after the loaded values are in place, so setting Used and
         ' filling Combo1 raise no change events.
@@ -131,14 +131,14 @@ Friend Class Control230xMeasTab
     End Sub
 
     Private Sub Module2302(ByVal LowPower As ClassLowPower)
-        Label1.Text = My.Resources.Res_Common.Res_MEAS_PT
+        Label1.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_MEAS_PT
         FormTool.ComItemSet(Item2302, Combo1, LowPower.pt_type(CHIndex))
         Label2.Visible = False
         Combo2.Visible = False
     End Sub
 
     Private Sub Module2303(ByVal LowPower As ClassLowPower)
-        Label1.Text = My.Resources.Res_Common.Res_MEAS_TC
+        Label1.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_MEAS_TC
         FormTool.ComItemSet(Item2303, Combo1, LowPower.tc_type(CHIndex))
         Label2.Visible = False
         Combo2.Visible = False
@@ -157,22 +157,22 @@ Friend Class Control230xMeasTab
     Private Shared Item2304_2 As String() = New String() {My.Resources.Control230xMeasTab_Res.Res_Lo, My.Resources.Control230xMeasTab_Res.Res_Hi}
 
     Private Sub Module2305(ByVal LowPower As ClassLowPower)
-        Label1.Text = My.Resources.Res_Common.Res_Range
+        Label1.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_Range
         FormTool.ComItemSet(Item2305, Combo1, LowPower.m_range(CHIndex))
         Label2.Visible = False
         Combo2.Visible = False
     End Sub
 
     Private Function Item2302() As String()
-        Return New String() {My.Resources.Res_Common.Res_RANGE_Pt100, My.Resources.Res_Common.Res_RANGE_JPt100}
+        Return New String() {Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_RANGE_Pt100, Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_RANGE_JPt100}
     End Function
 
     Private Function Item2303() As String()
-        Return New String() {My.Resources.Res_Common.Res_RANGE_K, _
-                             My.Resources.Res_Common.Res_RANGE_E, _
-                             My.Resources.Res_Common.Res_RANGE_J, _
-                             My.Resources.Res_Common.Res_RANGE_T, _
-                             My.Resources.Res_Common.Res_RANGE_R}
+        Return New String() {Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_RANGE_K, _
+                             Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_RANGE_E, _
+                             Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_RANGE_J, _
+                             Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_RANGE_T, _
+                             Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_RANGE_R}
 
     End Function
 
@@ -191,7 +191,7 @@ Friend Class Control230xMeasTab
     ' 項目名称を設定する
     '*****************************************************************
     Private Sub InitResources()
-        CheckUse.Text = My.Resources.Res_Common.Res_Use
+        CheckUse.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_Use
     End Sub
 
 End Class

@@ -330,7 +330,7 @@ Friend Class Control2321MeasCH
     End Sub
 
     Private Sub InitResources()
-        Me.CheckUse.Text = My.Resources.Res_Common.Res_Use
+        Me.CheckUse.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_Use
         Me.GroupMode.Text = My.Resources.Control2321MeasCH_Res.Res_Mode
         Me.RadioNormal.Text = My.Resources.Control2321MeasCH_Res.Res_Normal
         Me.RadioComp.Text = My.Resources.Control2321MeasCH_Res.Res_Comp

@@ -174,7 +174,7 @@ Friend Class Control2321TriggerTab
             ComboStopExt.SelectedIndex = .StopExt
 
             UcFilterAnalog.LoadSetting(My.Resources.Control2321TriggerTab_Res.Res_Analog, .FilterAnalog, Sampling, 0, 255)
-            UcFilterLogic.LoadSetting(My.Resources.Res_Common.Res_Logic, .FilterLogic, Sampling, 0, 255)
+            UcFilterLogic.LoadSetting(Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_Logic, .FilterLogic, Sampling, 0, 255)
 
             ComboTriggerOut.SelectedIndex = .TriggerOut
 
@@ -549,12 +549,12 @@ Friend Class Control2321TriggerTab
         CheckStartSync.Text = My.Resources.Control2321TriggerTab_Res.Res_Sync
         CheckStartTimer.Text = My.Resources.Control2321TriggerTab_Res.Res_Timer
         CheckStartExt.Text = My.Resources.Control2321TriggerTab_Res.Res_Ext
-        CheckStartLogic.Text = My.Resources.Res_Common.Res_Logic
+        CheckStartLogic.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_Logic
         CheckStartCalc.Text = My.Resources.Control2321TriggerTab_Res.Res_Calc
         CheckStartAnalog.Text = My.Resources.Control2321TriggerTab_Res.Res_Analog
         GroupStop.Text = My.Resources.Control2321TriggerTab_Res.Res_GroupStop
         CheckStopExt.Text = My.Resources.Control2321TriggerTab_Res.Res_Ext
-        CheckStopLogic.Text = My.Resources.Res_Common.Res_Logic
+        CheckStopLogic.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_Logic
         CheckStopAnalog.Text = My.Resources.Control2321TriggerTab_Res.Res_Analog
         GroupOther.Text = My.Resources.Control2321TriggerTab_Res.Res_GroupOther
         Label8.Text = My.Resources.Control2321TriggerTab_Res.Res_Trigger

@@ -95,13 +95,13 @@ Public Class Control2332Record
     Private Sub InitResources()
         GroupMode.Text = My.Resources.Control2332Record_Res.Res_Mode
         GroupMember.Text = My.Resources.Control2332Record_Res.Res_Member
-        CheckWh.Text = My.Resources.Res_Common.Res_Wh
-        CheckFreq.Text = My.Resources.Res_Common.Res_FREQ
-        CheckPF.Text = My.Resources.Res_Common.Res_PF
-        CheckQ.Text = My.Resources.Res_Common.Res_Q
-        CheckP.Text = My.Resources.Res_Common.Res_P
-        CheckI.Text = My.Resources.Res_Common.Res_I
-        CheckU.Text = My.Resources.Res_Common.Res_U
+        CheckWh.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_Wh
+        CheckFreq.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_FREQ
+        CheckPF.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_PF
+        CheckQ.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_Q
+        CheckP.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_P
+        CheckI.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_I
+        CheckU.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_U
         CheckMin.Text = My.Resources.Control2332Record_Res.Res_MinValue
         CheckMax.Text = My.Resources.Control2332Record_Res.Res_MaxValue
         CheckAve.Text = My.Resources.Control2332Record_Res.Res_Ave

@@ -38,7 +38,7 @@ Partial Friend Class Control2343MelsecMeasTab
                     My.Resources.Control2343MelsecMeasTab_Res.Res_DeviceCode, _
                     My.Resources.Control2343MelsecMeasTab_Res.Res_DataType, _
                     My.Resources.Control2343MelsecMeasTab_Res.Res_Comment, _
-                    My.Resources.Res_Common.Res_Unit}
+                    Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_Unit}
     Private ReadOnly ColumnWidth_R() As Integer _
     = New Integer() {55, 70, 100, 77, 120, 60}
 

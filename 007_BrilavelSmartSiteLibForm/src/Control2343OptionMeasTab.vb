@@ -26,7 +26,7 @@ Public Class Control2343OptionMeasTab
          My.Resources.Control2343OptionMeasTab_Res.Res_DataType, _
          My.Resources.Control2343OptionMeasTab_Res.Res_BitPosition, _
          My.Resources.Control2343OptionMeasTab_Res.Res_Comment, _
-         My.Resources.Res_Common.Res_Unit}
+         Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_Unit}
 
     Private ColumnWidth() As Integer = {72, 89, 70, 53, 133, 70}
 

@@ -1,6 +1,7 @@
 Imports Brilavel.SmartSite.MainObject
 Imports Brilavel.SmartSite.Lib
 Imports Brilavel.SmartSite.LibForm.My.Resources
+Imports Res_Common = Brilavel.SmartSite.MainObject.My.Resources.Res_Common
 
 Class ControlVirtualCalcModule
     Inherits System.Windows.Forms.UserControl

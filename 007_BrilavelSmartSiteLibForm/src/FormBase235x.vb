@@ -224,9 +224,9 @@ Public Class FormBase235x
     Private Sub InitResources()
         ' Res_MComment -- 機種コメント
         Me.Text = My.Resources.Form235x_Res.Res_FormTitle
-        GroupComment.Text = My.Resources.Res_Common.Res_MComment
-        Label2353ID0.Text = My.Resources.Res_Common.Res_Module2353
-        ButtonCancel.Text = My.Resources.Res_Common.Res_Cancel
+        GroupComment.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_MComment
+        Label2353ID0.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_Module2353
+        ButtonCancel.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_Cancel
         LabelVersion.Text = My.Resources.Form235x_Res.Res_Version
     End Sub
 

@@ -47,8 +47,8 @@ Class ClassExport
 
     Private Function OutputModuleInfo(ByVal FileNo As Integer, ByVal RecordMode As Integer) As Boolean
 
-        Dim ComIDStr As String = My.Resources.Res_Common.ResCommon_ComID + ","
-        Dim ModuleIDStr As String = My.Resources.Res_Common.ResCommon_ModuleID + ","
+        Dim ComIDStr As String = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.ResCommon_ComID + ","
+        Dim ModuleIDStr As String = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.ResCommon_ModuleID + ","
         Dim ModuleCommentStr As String = My.Resources.Res_ClassExport.Res_ModuleComment
         Dim PrintStr As String
 

@@ -213,10 +213,10 @@ Public Class ControlSetTime
     End Sub
     Private Sub InitResources()
         '初期設定追加
-        AddButton.Text = My.Resources.Res_Common.Res_add
+        AddButton.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_add
         Label1.Text = My.Resources.ControlSetTime_Res.Res_Hour
         Label2.Text = My.Resources.ControlSetTime_Res.Res_Minute
-        Remove.Text = My.Resources.Res_Common.Res_delete
+        Remove.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_delete
         Label3.Text = My.Resources.ControlSetTime_Res.Res_AppointTime
         HourTimes.Text = My.Resources.ControlSetTime_Res.Res_HourTimes
         AllRemove.Text = My.Resources.ControlSetTime_Res.ResAllRemove

@@ -126,7 +126,7 @@ Friend Class DialogAlarmSetting
 
     Private Sub InitResources()
 
-        ButtonCancel.Text = My.Resources.Res_Common.Res_Cancel
+        ButtonCancel.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_Cancel
 
         TabPage1.Text = My.Resources.DialogALSound_Res.Res_MeasData
         Label2.Text = My.Resources.DialogALSound_Res.Res_Minute

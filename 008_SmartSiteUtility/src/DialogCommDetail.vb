@@ -98,7 +98,7 @@ Friend Class DialogCommDetail
     ''' <remarks></remarks>
     Private Sub InitResources()
         ' フォームのコントロールに対して初期化をしてください
-        Cancel_Button.Text = My.Resources.Res_Common.Res_Cancel
+        Cancel_Button.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_Cancel
         CheckLanWan.Text = My.Resources.DialogCommDetail_Res.Res_LanWan ' ネットワーク運用（LANのみ or WANを使用）
         CheckDetail.Text = My.Resources.DialogCommDetail_Res.Res_DetailNote ' "通信に関する高度な設定可否"
         Label1.Text = My.Resources.DialogCommDetail_Res.Res_LanWanChange ' ラベル

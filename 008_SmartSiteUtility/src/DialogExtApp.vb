@@ -107,7 +107,7 @@ Public Class DialogExtApp
 #Region "リソースファイル文字列反映"
 
     Private Sub InitResources()
-        Cancel_Button.Text = My.Resources.Res_Common.Res_Cancel
+        Cancel_Button.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_Cancel
         Button1.Text = My.Resources.DialogExtApp_Res.Res_Ref
         Label1.Text = My.Resources.DialogExtApp_Res.Res_ExecPrg
         Label2.Text = My.Resources.DialogExtApp_Res.Res_Parameter

@@ -68,7 +68,7 @@ Public Class DialogInputpassword
         End If
     End Sub
     Private Sub InitResources()
-        Me.Cancel_Button.Text = My.Resources.Res_Common.Res_Cancel
+        Me.Cancel_Button.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_Cancel
         Me.lblPass.Text = My.Resources.DialogInputpassword_Res.Res_Pass
         Me.Lbl_Prompt.Text = My.Resources.DialogInputpassword_Res.Res_Prompt
         Me.Text = My.Resources.DialogInputpassword_Res.Res_Title

@@ -1,4 +1,5 @@
 Imports SmartSiteUtility.My.Resources
+Imports Res_Common = Brilavel.SmartSite.MainObject.My.Resources.Res_Common
 
 Imports Brilavel.SmartSite.MainObject
 Imports Brilavel.SmartSite.Lib.ModuleSystem

@@ -174,7 +174,7 @@ Partial Friend Class DialogManageMode
         RadioUse.Text = My.Resources.DialogManageMode_Res.Res_UseNote
         RadioLogin.Text = My.Resources.DialogManageMode_Res.Res_LoginMode
         Label1.Text = My.Resources.DialogManageMode_Res.Res_ChangeSetting
-        Cancel_Button.Text = My.Resources.Res_Common.Res_Cancel
+        Cancel_Button.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_Cancel
 
         Me.Text = My.Resources.DialogManageMode_Res.Res_Title
 

@@ -83,7 +83,7 @@ Friend Class DialogMonitorSetting
 
 #Region "リソース管理"
     Private Sub InitResources()
-        Cancel_Button.Text = My.Resources.Res_Common.Res_Cancel
+        Cancel_Button.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_Cancel
 
         CheckAutoStart.Text = My.Resources.DialogMonitorSetting_Res.Res_AutoStart
         Label1.Text = My.Resources.DialogMonitorSetting_Res.Res_ComCycle

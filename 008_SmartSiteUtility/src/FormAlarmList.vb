@@ -14,9 +14,9 @@ Partial Friend Class FormAlarmList
     Private ColumnName() As String = { _
         My.Resources.FormAlarmList_Res.Res_AlarmDate, _
         My.Resources.FormAlarmList_Res.Res_RecoveryDate, _
-        My.Resources.Res_Common.Res_ID, _
-        My.Resources.Res_Common.Res_MComment, _
-        My.Resources.Res_Common.Res_MeasItem, _
+        Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_ID, _
+        Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_MComment, _
+        Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_MeasItem, _
         My.Resources.FormAlarmList_Res.Res_Information, _
         My.Resources.FormAlarmList_Res.Res_Division, _
         My.Resources.FormAlarmList_Res.Res_Cord, _

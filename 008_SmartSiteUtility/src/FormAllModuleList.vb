@@ -10,7 +10,7 @@ Partial Class FormAllModuleList
     ''' the same order.
     ''' </summary>
     Private mColumnPropertyName As String() = {"ModelSerial", "ModuleType", "Comment"}
-    Private mColumnName As String() = {My.Resources.FormAllModuleList_Res.Res_ModuleID, My.Resources.FormAllModuleList_Res.Res_ModuleType, My.Resources.Res_Common.Res_MComment}
+    Private mColumnName As String() = {My.Resources.FormAllModuleList_Res.Res_ModuleID, My.Resources.FormAllModuleList_Res.Res_ModuleType, Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_MComment}
     Private mColumnWidth As Integer() = {150, 65, 240}
 
     '測定器情報リスト

@@ -14,7 +14,7 @@ Friend Class FormCheckMsg
     Dim fUseDetail As Boolean
 
     Dim CancelCallBack As DelegateCancel
-    Dim Title As String = My.Resources.FormCheckMsg_Res.Res_Title
+    Dim Title As String = Global.Brilavel.SmartSite.MainObject.My.Resources.FormCheckMsg_Res.Res_Title
     ''' <summary>
     ''' Set when the form is constructed, so the title clock counts from then.
     ''' </summary>
@@ -91,7 +91,7 @@ Friend Class FormCheckMsg
                 Me.ControlBox = False
                 ' This shows only at the next Timer1 tick, the only place that writes Title to
                 ' Text.
-                Title &= My.Resources.FormCheckMsg_Res.Res_Cancel1
+                Title &= Global.Brilavel.SmartSite.MainObject.My.Resources.FormCheckMsg_Res.Res_Cancel1
                 ListView1.Enabled = False
                 ComboBox1.Enabled = False
             End If
@@ -162,7 +162,7 @@ Friend Class FormCheckMsg
     ''' <summary>
     ''' Read once and shared by all instances.
     ''' </summary>
-    Shared STR_WAITING As String = My.Resources.FormCheckMsg_Res.Res_Wait
+    Shared STR_WAITING As String = Global.Brilavel.SmartSite.MainObject.My.Resources.FormCheckMsg_Res.Res_Wait
     ''' <summary>
     ''' Returns True when the cancel request is accepted.
     ''' </summary>
@@ -175,10 +175,10 @@ Friend Class FormCheckMsg
     End Sub
 
     Private Sub InitResources()
-        Me.TabPage1.Text = My.Resources.FormCheckMsg_Res.Res_List  ' "一覧"
-        Me.ColumnHeader1.Text = My.Resources.FormCheckMsg_Res.Res_Com  ' "通信モジュール"
-        Me.ColumnHeader2.Text = My.Resources.FormCheckMsg_Res.Res_Status  ' "ステータス"
-        Me.TabPage2.Text = My.Resources.Res_Common.Res_Detail  ' "詳細"
-        Me.Text = My.Resources.FormCheckMsg_Res.Res_Log  ' "通信ログ"
+        Me.TabPage1.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.FormCheckMsg_Res.Res_List  ' "一覧"
+        Me.ColumnHeader1.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.FormCheckMsg_Res.Res_Com  ' "通信モジュール"
+        Me.ColumnHeader2.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.FormCheckMsg_Res.Res_Status  ' "ステータス"
+        Me.TabPage2.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_Detail  ' "詳細"
+        Me.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.FormCheckMsg_Res.Res_Log  ' "通信ログ"
     End Sub
 End Class

@@ -231,7 +231,7 @@ Friend Class FormCollect
         L_minute.Text = My.Resources.FormCollect_Res.Res_minute
         L_second.Text = My.Resources.FormCollect_Res.Res_second
         Save.Text = My.Resources.FormCollect_Res.Res_Save
-        Cancel.Text = My.Resources.Res_Common.Res_Cancel
+        Cancel.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_Cancel
         GroupBox1.Text = My.Resources.FormCollect_Res.Res_DataCollect
         CheckModuleCheck.Text = My.Resources.FormCollect_Res.Res_ModuleCheck
         R_CollectBlock.Text = My.Resources.FormCollect_Res.Res_CollectBlock

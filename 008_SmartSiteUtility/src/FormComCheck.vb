@@ -274,7 +274,7 @@ Friend Class FormComCheck
 		Me.ButtonCheck.Text = My.Resources.FormComCheck_Res.Res_AllCheck
 		Me.ButtonClear.Text = My.Resources.FormComCheck_Res.Res_AllClear
 		Me.ButtonDetail.Text = My.Resources.FormComCheck_Res.Res_DispDetail
-		Me.Cmd_End.Text = My.Resources.Res_Common.Res_End
+		Me.Cmd_End.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_End
 
 	End Sub
 

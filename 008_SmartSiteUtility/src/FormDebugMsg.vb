@@ -138,7 +138,7 @@ Friend Class FormDebugMsg
         ColumnHeader1.Text = My.Resources.FormDebugMsg_Res.Res_ComModule
         ColumnHeader2.Text = My.Resources.FormDebugMsg_Res.Res_Log
 
-        TabPage2.Text = My.Resources.Res_Common.Res_Detail
+        TabPage2.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_Detail
 
         MenuEnabled.Text = My.Resources.FormDebugMsg_Res.Res_AutoUpdate
 

@@ -532,7 +532,7 @@ CloseOut:
 					End If
 
 					Me.lblProgress.Text = My.Resources.FormFileSave_Res.Res_Progress
-					Me.ButtonCancel3.Text = My.Resources.Res_Common.Res_Cancel
+					Me.ButtonCancel3.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_Cancel
 
 				Case LOCAL_STATUS.CANCEL
 					Me.Label5.Text = My.Resources.FormFileSave_Res.Res_CANCELMsg
@@ -545,19 +545,19 @@ CloseOut:
 					Me.Label5.Text = ""
 					Me.Label6.Text = ""
 					Me.lblProgress.Text = My.Resources.FormFileSave_Res.Res_END_CANCELMsg
-					Me.ButtonCancel3.Text = My.Resources.Res_Common.Res_End
+					Me.ButtonCancel3.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_End
 
 				Case LOCAL_STATUS.END_ERROR
 					Me.Label5.Text = ""
 					Me.Label6.Text = ""
 					Me.lblProgress.Text = My.Resources.FormFileSave_Res.Res_END_ERRORMsg
-					Me.ButtonCancel3.Text = My.Resources.Res_Common.Res_End
+					Me.ButtonCancel3.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_End
 
 				Case LOCAL_STATUS.END_SUCESS
 					Me.Label5.Text = ""
 					Me.Label6.Text = ""
 					Me.lblProgress.Text = My.Resources.FormFileSave_Res.Res_END_SUCESSMsg
-					Me.ButtonCancel3.Text = My.Resources.Res_Common.Res_End
+					Me.ButtonCancel3.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_End
 
 				Case Else
 					Me.Panel3.Visible = False
@@ -683,7 +683,7 @@ CloseOut:
 		End Class
 	Private Sub InitResources()
 		'ボタン
-		Me.ButtonCancel.Text = My.Resources.Res_Common.Res_Cancel
+		Me.ButtonCancel.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_Cancel
 		Me.ButtonStart.Text = My.Resources.FormFileSave_Res.Res_Start
 
 		'ファイル指定
@@ -704,11 +704,11 @@ CloseOut:
 
 		'ボタン
 		Me.ButtonStart2.Text = My.Resources.FormFileSave_Res.Res_Start
-		Me.ButtonCancel2.Text = My.Resources.Res_Common.Res_Cancel
+		Me.ButtonCancel2.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_Cancel
 
 		Me.Label6.Text = My.Resources.FormFileSave_Res.Res_DispModule
 		Me.lblProgress.Text = My.Resources.FormFileSave_Res.Res_Progress
-		Me.ButtonCancel3.Text = My.Resources.Res_Common.Res_Cancel
+		Me.ButtonCancel3.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_Cancel
 		Me.Label5.Text = My.Resources.FormFileSave_Res.Res_Corresponding
 
 		'フォーム名

@@ -686,15 +686,15 @@ searchComID:
 		Return SystemManager.InMapEditor
 	End Function
 
-	Public Function GetLayoutForm() As FormModuleList Implements IView.GetLayoutForm
+	Public Function GetLayoutForm() As FormModuleList
 		Return FormMainView
 	End Function
 
-	Public Function GetLayoutOwnerControl() As ScrollableControl Implements IView.GetLayoutOwnerControl
+	Public Function GetLayoutOwnerControl() As ScrollableControl
 		Return FormMainView.GetLayoutOwnerControl
 	End Function
 
-	Public Function GetLayoutPictureBox() As PictureBox Implements IView.GetLayoutPictureBox
+	Public Function GetLayoutPictureBox() As PictureBox
 		Return FormMainView.GetLayoutPictureBox
 	End Function
 
@@ -702,7 +702,7 @@ searchComID:
 	''' ウィンドウのタイトル表示を更新するメソッド
 	''' </summary>
 	''' <remarks></remarks>
-	Public Sub RefreshDisplay() Implements IView.RefreshDisplay
+	Public Sub RefreshDisplay()
 		SetAllControlProperty()
 	End Sub
 

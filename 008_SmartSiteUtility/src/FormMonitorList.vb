@@ -449,9 +449,9 @@ Friend Class FormMonitorList
         AllMonitor.Text = My.Resources.FormMonitorList_Res.Res_AllMonitor
         AllAlarm.Text = My.Resources.FormMonitorList_Res.Res_AllAlarm
         ModuleComment.HeaderText = My.Resources.FormMonitorList_Res.Res_ModuleComment
-        CHComment.HeaderText = My.Resources.Res_Common.Res_MeasItem
+        CHComment.HeaderText = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_MeasItem
         Monitor.HeaderText = My.Resources.FormMonitorList_Res.Res_Monitor
-        Unit.HeaderText = My.Resources.Res_Common.Res_Unit
+        Unit.HeaderText = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_Unit
 
         Min.HeaderText = My.Resources.FormMonitorList_Res.Res_MinValue
         Max.HeaderText = My.Resources.FormMonitorList_Res.Res_MaxValue

@@ -231,7 +231,7 @@ Partial Friend Class FormOut2342Setting
         Button3.Text = My.Resources.FormOut2342Setting_Res.Res_SelectRowDelete
         Label2.Text = My.Resources.FormOut2342Setting_Res.Res_Comment
 
-        ButCancel.Text = My.Resources.Res_Common.Res_Cancel
+        ButCancel.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_Cancel
         Me.Text = My.Resources.FormOut2342Setting_Res.Res_Title
     End Sub
 

@@ -186,10 +186,10 @@ Friend Class FormSendSetting
 
     Private Sub InitResources()
         FraComPort.Text = My.Resources.FormSendSetting_Res.Res_ComPort
-        FraOption.Text = My.Resources.Res_Common.Res_Option
+        FraOption.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_Option
         Check1.Text = My.Resources.FormSendSetting_Res.Res_Check
-        CmdSend.Text = My.Resources.Res_Common.Res_Send
-        cmdEnd.Text = My.Resources.Res_Common.Res_End
+        CmdSend.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_Send
+        cmdEnd.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_End
         Lbl_To.Text = My.Resources.FormSendSetting_Res.Res_To
         Label3.Text = My.Resources.FormSendSetting_Res.Res_SendSettingMsg1
         Label2.Text = My.Resources.FormSendSetting_Res.Res_SendSettingMsg2

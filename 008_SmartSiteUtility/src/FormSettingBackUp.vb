@@ -95,18 +95,18 @@ Public Class FormSettingBackUp
 
         ' Nothing in the first slot means there is no current configuration name.
         If ModList.Length = 0 OrElse ModList(0) Is Nothing Then
-            MsgBox(My.Resources.Res_Common.Res_BackUpNotFound)
+            MsgBox(Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_BackUpNotFound)
             ' Leaving without a Return gives False, so the dialog stays open.
             Exit Function
         End If
 
         If SystemManager.BackUpList(ModList, TextRef.Text, SelectedFunc, True) Then
             'バックアップ開始
-            MsgBox(My.Resources.Res_Common.Res_BackUpComplete)
+            MsgBox(Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_BackUpComplete)
             Return True
         Else
             'バックアップコピー失敗
-            MsgBox(My.Resources.Res_Common.Res_BackUpIncomplete)
+            MsgBox(Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_BackUpIncomplete)
         End If
 
     End Function
@@ -123,7 +123,7 @@ Public Class FormSettingBackUp
 
         ' With the single-list option and nothing selected, SelectedItem is Nothing.
         If ModList.Length = 0 OrElse ModList(0) Is Nothing Then
-            MsgBox(My.Resources.Res_Common.Res_BackUpNotFound)
+            MsgBox(Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_BackUpNotFound)
             Exit Function
         End If
 
@@ -131,12 +131,12 @@ Public Class FormSettingBackUp
         If fActive Then
             If fActive = 1 Then
                 'バックアップ開始
-                MsgBox(My.Resources.Res_Common.Res_RestoreComplete)
+                MsgBox(Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_RestoreComplete)
             End If
             Return True
         Else
             'バックアップコピー失敗
-            MsgBox(My.Resources.Res_Common.Res_RestoreIncomplete)
+            MsgBox(Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_RestoreIncomplete)
             Return False
         End If
 
@@ -145,7 +145,7 @@ Public Class FormSettingBackUp
         Dim fDlg As New FolderBrowserDialog
         Dim FolderName As String = ""
 
-        fDlg.Description = My.Resources.Res_Common.Res_RestoreSelectFolder
+        fDlg.Description = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_RestoreSelectFolder
         fDlg.SelectedPath = Root
 
         If fDlg.ShowDialog = DialogResult.OK Then
@@ -252,11 +252,11 @@ Public Class FormSettingBackUp
 
 #Region "Resources"
     Private Sub InitResourcesRestore()
-        Me.Text = My.Resources.Res_Common.Res_RestoreFunc
-        LabelRestor.Text = My.Resources.Res_Common.Res_RestoreDestination
-        MethodBox.Text = My.Resources.Res_Common.Res_RestoreMethod
-        RadioBackUpOne.Text = My.Resources.Res_Common.Res_RestoreOne
-        RadioBackUpAll.Text = My.Resources.Res_Common.Res_RestoreAll
+        Me.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_RestoreFunc
+        LabelRestor.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_RestoreDestination
+        MethodBox.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_RestoreMethod
+        RadioBackUpOne.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_RestoreOne
+        RadioBackUpAll.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_RestoreAll
 
         Label2.Text = "Unknown"
         BackUPInfo.Visible = False
@@ -265,12 +265,12 @@ Public Class FormSettingBackUp
     End Sub
 
     Private Sub InitResourcesBackUp()
-        Me.Text = My.Resources.Res_Common.Res_BackUpFunc
-        LabelRestor.Text = My.Resources.Res_Common.Res_BackUpDestination
-        MethodBox.Text = My.Resources.Res_Common.Res_BackUpMethod
-        RadioBackUpOne.Text = My.Resources.Res_Common.Res_BackUpOne
-        RadioBackUpAll.Text = My.Resources.Res_Common.Res_BackUpAll
-        BackUPInfo.Text = My.Resources.Res_Common.Res_BackUpLabel
+        Me.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_BackUpFunc
+        LabelRestor.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_BackUpDestination
+        MethodBox.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_BackUpMethod
+        RadioBackUpOne.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_BackUpOne
+        RadioBackUpAll.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_BackUpAll
+        BackUPInfo.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_BackUpLabel
 
         ' Backup mode hides the combo, so the group box, buttons and form are made smaller to
         ' close the gap.
@@ -286,9 +286,9 @@ Public Class FormSettingBackUp
         InitResource()
     End Sub
     Private Sub InitResource()
-        ButOK.Text = My.Resources.Res_Common.Res_ButOK
-        ButCancel.Text = My.Resources.Res_Common.Res_ButCancel
-        ButRef.Text = My.Resources.Res_Common.Res_ButRef
+        ButOK.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_ButOK
+        ButCancel.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_ButCancel
+        ButRef.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_ButRef
     End Sub
 
 #End Region

@@ -165,9 +165,9 @@ Friend Class FormTimeAdjust
         Me.C_Time.Text = My.Resources.FormTimeAdjust_Res.Res_Time
         Me.Label1.Text = My.Resources.FormTimeAdjust_Res.Res_ModuleTimeAjust
         Me.Label2.Text = My.Resources.FormTimeAdjust_Res.Res_TimeAjustNow
-        Me.Timeajust.Text = My.Resources.Res_Common.Res_Timeajust
-        Me.Cancel.Text = My.Resources.Res_Common.Res_Cancel
+        Me.Timeajust.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_Timeajust
+        Me.Cancel.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_Cancel
         Me.Save.Text = My.Resources.FormTimeAdjust_Res.Res_Save
-        Me.Text = My.Resources.Res_Common.Res_Timeajust
+        Me.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_Timeajust
     End Sub
 End Class

@@ -3,6 +3,7 @@ Imports Brilavel.SmartSite.Lib.ModuleFormTool
 Imports Brilavel.SmartSite.MainObject
 Imports Brilavel.SmartSite.MainObject.SysDefine
 Imports SmartSiteUtility.My.Resources
+Imports Res_Common = Brilavel.SmartSite.MainObject.My.Resources.Res_Common
 
 Public Class FormTreeView
 

@@ -36,7 +36,7 @@ Friend Class FormWaveList
     ''' AlarmDataToTableData. Index 8 is the comment column, which matches CommentStringIndex.
     ''' </summary>
     Private ColumnPropertyName() As String = {"pnAlarmDate", "pnRecoveryDate", "pnID", "pnMComment", "pnMeasComment", "pnInformationNoHeader", "pnAlarmType", "pnRecognizedDate", "pnComment"}
-    Private ColumnName() As String = {My.Resources.FormWaveList_Res.Res_AlarmDate, My.Resources.FormWaveList_Res.Res_RecoveryDate, My.Resources.Res_Common.Res_ID, My.Resources.Res_Common.Res_MComment, My.Resources.Res_Common.Res_MeasItem, My.Resources.FormWaveList_Res.Res_InformationNoHeader, My.Resources.FormWaveList_Res.Res_AlarmType, My.Resources.FormWaveList_Res.Res_RecognizedDate, My.Resources.FormWaveList_Res.Res_Comment}
+    Private ColumnName() As String = {My.Resources.FormWaveList_Res.Res_AlarmDate, My.Resources.FormWaveList_Res.Res_RecoveryDate, Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_ID, Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_MComment, Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_MeasItem, My.Resources.FormWaveList_Res.Res_InformationNoHeader, My.Resources.FormWaveList_Res.Res_AlarmType, My.Resources.FormWaveList_Res.Res_RecognizedDate, My.Resources.FormWaveList_Res.Res_Comment}
     Private ColumnWidth() As Integer = {80, 80, 52, 208, 208, 100, 80, 80, 100}
     Private InitColumnVisible() As Integer = {1, 2, 2, 1, 1, 1, 2, 2, 1}
 

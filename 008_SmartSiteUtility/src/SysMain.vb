@@ -30,7 +30,7 @@ Module SysMain
 
 		'2重起動のチェック
 		If PrevInstance() Then
-			MsgBox(String.Format(My.Resources.Res_SysMain.Res_PrevInstanceExist1,My.Application.Info.AssemblyName ) & vbCrLf & My.Resources.Res_SysMain.Res_PrevInstanceExist2, CType(MsgBoxStyle.Exclamation, MsgBoxStyle))
+			MsgBox(String.Format(Global.Brilavel.SmartSite.MainObject.My.Resources.Res_SysMain.Res_PrevInstanceExist1,My.Application.Info.AssemblyName ) & vbCrLf & Global.Brilavel.SmartSite.MainObject.My.Resources.Res_SysMain.Res_PrevInstanceExist2, CType(MsgBoxStyle.Exclamation, MsgBoxStyle))
 			End
 		End If
 

@@ -103,7 +103,7 @@ Public MustInherit Class ClassDataReader
 
     Private _ReadForDisplay As Boolean
 
-    Protected Overridable Property ReadForDisplay() As Boolean
+    Protected Overridable Property ReadForDisplay() As Boolean Implements IDataReader.ReadForDisplay
         Get
             Return _ReadForDisplay
         End Get

@@ -23,11 +23,28 @@ Public Class ClassDataReader2300
     ''' ReadArraySize. StartIndex lets a second call write after the samples of the first, and
     ''' the count read comes back in pReadCount.
     ''' </summary>
-    Public Declare Ansi Function DLLCsvRead Lib "HiViewer.dll" Alias "CsvRead" (ByRef pReadCount As Integer, ByVal FileName As String, _
+    ''' <remarks>
+    ''' Dates cross as OLE dates (Double), which is how a Date is marshaled to the DLL; Mono
+    ''' cannot marshal Date itself, so DLLCsvRead converts around CsvReadOA.
+    ''' </remarks>
+    Private Declare Ansi Function CsvReadOA Lib "HiViewer.dll" Alias "CsvRead" (ByRef pReadCount As Integer, ByVal FileName As String, _
+                ByVal MemberCount As Integer, ByVal HeaderLineCount As Integer, _
+                ByVal FileDate As Double, ByVal StartIndex As Integer, ByVal ArraySize As Integer, _
+                ByVal DataDate() As Double, ByVal DataX() As Integer, ByVal DataY(,) As Single, _
+                ByVal OptSkip0Hour As Integer, ByVal OptOnly0Hour As Integer) As Integer
+
+    Public Shared Function DLLCsvRead(ByRef pReadCount As Integer, ByVal FileName As String, _
                 ByVal MemberCount As Integer, ByVal HeaderLineCount As Integer, _
                 ByVal FileDate As Date, ByVal StartIndex As Integer, ByVal ArraySize As Integer, _
                 ByVal DataDate() As Date, ByVal DataX() As Integer, ByVal DataY(,) As Single, _
                 ByVal OptSkip0Hour As Integer, ByVal OptOnly0Hour As Integer) As Integer
+        Dim OADates(DataDate.Length - 1) As Double
+        Dim Ret As Integer = CsvReadOA(pReadCount, FileName, MemberCount, HeaderLineCount, FileDate.ToOADate, StartIndex, ArraySize, OADates, DataX, DataY, OptSkip0Hour, OptOnly0Hour)
+        For i As Integer = StartIndex To Math.Min(StartIndex + pReadCount, DataDate.Length) - 1
+            DataDate(i) = Date.FromOADate(OADates(i))
+        Next
+        Return Ret
+    End Function
 
     Public Sub New(ByVal aFileName As String)
         If (aFileName IsNot Nothing) AndAlso (aFileName <> String.Empty) Then

@@ -209,7 +209,7 @@ Public Class ClassDataReader2354Bin
 
         Dim MasterIniFile As String = IO.Path.Combine(RecFolder, "SET\master.ini")
         If Not IO.File.Exists(MasterIniFile) Then
-            Errmsg = My.Resources.Res_ClassDataReader2300.Res_Message1
+            Errmsg = CommonResource.My.Resources.Res_ClassDataReader2300.Res_Message1
             Return ModuleLst
         End If
 
@@ -241,7 +241,7 @@ Public Class ClassDataReader2354Bin
                 End If
             End While
         Catch ex As Exception
-            Errmsg = My.Resources.Res_ClassDataReader2300.Res_Message2 _
+            Errmsg = CommonResource.My.Resources.Res_ClassDataReader2300.Res_Message2 _
                 & vbCrLf & ex.Message
         Finally
             sr.Close() : sr.Dispose()

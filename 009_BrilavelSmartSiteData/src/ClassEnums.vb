@@ -17,6 +17,12 @@ Public Interface IDataReader
     Enum idrReadMode
         The0HourIsPrevDay
         The0HourIsToday
+        ''' <summary>実時刻どおり（0時のデータはその日に属す）</summary>
+        mode_Real = The0HourIsToday
+    End Enum
+    ''' <summary>CreateMember はメンバー数を返し、0 は開けなかったことを表す</summary>
+    Enum idrOpenResult
+        OpenResult_Failed = 0
     End Enum
     Function CreateMember() As Integer
     Function GetAllMember() As List(Of ClassRecMember)
@@ -38,6 +44,8 @@ Public Interface IDataReader
     Function GetBiggestNewDate(ByVal MemberList As List(Of ClassRecMember)) As Date
     Function GetSmallestOldDate(ByVal MemberList As List(Of ClassRecMember)) As Date
     Property ReadMode() As idrReadMode
+    ''' <summary>表示用に読む（表示桁を設定ファイルから取る）か否か</summary>
+    Property ReadForDisplay() As Boolean
     Function GetAlarmList(ByVal MemberList As List(Of ClassRecMember)) As List(Of ClassAlarmData)
 
     Sub GetModuleProperty(ByVal ID_Upper As Integer, ByVal ID_Middle As Integer, ByRef Count As Integer)

@@ -659,7 +659,7 @@ namespace PBattery
             {
                 string strMemory = "";
                 bool useComment = false;
-                BRILAVEL.GENNECT.One.Common.Model.EBRangeV kRangeV = BRILAVEL.GENNECT.One.Common.Model.EBRangeV.V_6;
+                EBRangeV kRangeV = EBRangeV.V_6;
                 int number = 0;
 
                 Dictionary<CsvHeader_3554, string> csvHeaderDictionary_3554 = new Dictionary<CsvHeader_3554, string>();
@@ -757,7 +757,7 @@ namespace PBattery
                                             }
                                             if (key == CsvHeader_BT3554.Comment)
                                             {
-                                                kRangeV = BRILAVEL.GENNECT.One.Common.Model.EBRangeV.V_6;
+                                                kRangeV = EBRangeV.V_6;
                                                 number = 0;
                                                 mState = CsvState.Unit;
                                             }
@@ -913,7 +913,7 @@ namespace PBattery
 
                                                 if (BatteryConst.GetUnitKeySys(strUnitMemory,out EMemUnit memory))
                                                 {
-                                                    kRangeV = BRILAVEL.GENNECT.One.Common.Model.EBRangeV.V_6;
+                                                    kRangeV = EBRangeV.V_6;
                                                     number = 0;
 
 
@@ -1077,7 +1077,7 @@ namespace PBattery
 
                                         if (csvColumnHeaderDictionary_BT3554.Count > 0)
                                         {
-                                            kRangeV = BRILAVEL.GENNECT.One.Common.Model.EBRangeV.V_6;
+                                            kRangeV = EBRangeV.V_6;
                                             number = 0;
 
                                             var lastHeader = mCommonHeaderDictionary.Last();
@@ -1285,7 +1285,7 @@ namespace PBattery
 
                                                     if (csvColumnHeaderDictionary_BT3554[i] == CsvColumnHeader_BT3554.Range_R)
                                                     {
-                                                        if (BatteryConst.GetRangeR(strArray[i], out BRILAVEL.GENNECT.One.Common.Model.EBRangeR eRangeR))
+                                                        if (BatteryConst.GetRangeR(strArray[i], out EBRangeR eRangeR))
                                                         {
                                                             range_r = BatteryConst.GetRangeR(eRangeR);
                                                             unit_r = BatteryConst.GetUnitR(eRangeR);
@@ -1296,7 +1296,7 @@ namespace PBattery
                                                     {
                                                         if (!string.IsNullOrEmpty(range_r))
                                                         {
-                                                            if (BatteryConst.GetRangeR(range_r, out BRILAVEL.GENNECT.One.Common.Model.EBRangeR eRangeR))
+                                                            if (BatteryConst.GetRangeR(range_r, out EBRangeR eRangeR))
                                                             {
                                                                 if (BatteryConst.TryParseDoubleInvariant(strArray[i], out double value))
                                                                 {
@@ -1304,7 +1304,7 @@ namespace PBattery
                                                                 }
                                                                 else
                                                                 {
-                                                                    foreach (BRILAVEL.GENNECT.One.Common.Model.EErrorR eErrorR in typeof(BRILAVEL.GENNECT.One.Common.Model.EErrorR).GetEnumValues())
+                                                                    foreach (EErrorR eErrorR in typeof(EErrorR).GetEnumValues())
                                                                     {
                                                                         string str = BatteryConst.GetErrStringR(eErrorR, eRangeR);
                                                                         if (strArray[i].Contains(str))
@@ -1321,7 +1321,7 @@ namespace PBattery
                                                     {
                                                         if (!string.IsNullOrEmpty(range_r))
                                                         {
-                                                            if (BatteryConst.GetRangeR(range_r, out BRILAVEL.GENNECT.One.Common.Model.EBRangeR eRangeR))
+                                                            if (BatteryConst.GetRangeR(range_r, out EBRangeR eRangeR))
                                                             {
                                                                 if (BatteryConst.TryParseDoubleInvariant(strArray[i], out double value))
                                                                 {
@@ -1335,7 +1335,7 @@ namespace PBattery
                                                     {
                                                         if (!string.IsNullOrEmpty(range_r))
                                                         {
-                                                            if (BatteryConst.GetRangeR(range_r, out BRILAVEL.GENNECT.One.Common.Model.EBRangeR eRangeR))
+                                                            if (BatteryConst.GetRangeR(range_r, out EBRangeR eRangeR))
                                                             {
                                                                 if (BatteryConst.TryParseDoubleInvariant(strArray[i], out double value))
                                                                 {
@@ -1347,7 +1347,7 @@ namespace PBattery
 
                                                     if (csvColumnHeaderDictionary_BT3554[i] == CsvColumnHeader_BT3554.Range_V)
                                                     {
-                                                        if (BatteryConst.GetRangeV(strArray[i], out BRILAVEL.GENNECT.One.Common.Model.EBRangeV eRanveV))
+                                                        if (BatteryConst.GetRangeV(strArray[i], out EBRangeV eRanveV))
                                                         {
                                                             range_v = BatteryConst.GetRangeV(eRanveV);
                                                             unit_v = BatteryConst.GetUnitV(eRanveV);
@@ -1363,7 +1363,7 @@ namespace PBattery
                                                             {
                                                                 if (BatteryConst.TryParseDoubleInvariant(strArray[i], out double value))
                                                                 {
-                                                                    BRILAVEL.GENNECT.One.Common.Model.EBRangeV ev = EBRangeV.V_6;
+                                                                    EBRangeV ev = EBRangeV.V_6;
                                                                     if (Regex.IsMatch(strArray[i],@"^[+-]?[0-9]*[.,]*[0-9]{3}$"))
                                                                     {
                                                                         ev = EBRangeV.V_6;
@@ -1387,9 +1387,9 @@ namespace PBattery
                                                                 else
                                                                 {
                                                                     //range未決定時は先に探す
-                                                                    foreach (BRILAVEL.GENNECT.One.Common.Model.EErrorV eErrorV in typeof(BRILAVEL.GENNECT.One.Common.Model.EErrorV).GetEnumValues())
+                                                                    foreach (EErrorV eErrorV in typeof(EErrorV).GetEnumValues())
                                                                     {
-                                                                        string err = BatteryConst.GetErrStringV(eErrorV, BRILAVEL.GENNECT.One.Common.Model.EBRangeV.V_6);
+                                                                        string err = BatteryConst.GetErrStringV(eErrorV, EBRangeV.V_6);
                                                                         if (strArray[i].Contains(err))
                                                                         {
                                                                             v = err;
@@ -1402,7 +1402,7 @@ namespace PBattery
                                                             {
                                                                 if (BatteryConst.TryParseDoubleInvariant(strArray[i], out double value))
                                                                 {
-                                                                    if (BatteryConst.GetRangeV(range_v, out BRILAVEL.GENNECT.One.Common.Model.EBRangeV eRangeV))
+                                                                    if (BatteryConst.GetRangeV(range_v, out EBRangeV eRangeV))
                                                                     {
                                                                         v = BatteryConst.GetFormatValueV(value, eRangeV);
                                                                     }
@@ -1410,9 +1410,9 @@ namespace PBattery
                                                                 else
                                                                 {
                                                                     //range決定時のerr
-                                                                    foreach (BRILAVEL.GENNECT.One.Common.Model.EErrorV eErrorV in typeof(BRILAVEL.GENNECT.One.Common.Model.EErrorV).GetEnumValues())
+                                                                    foreach (EErrorV eErrorV in typeof(EErrorV).GetEnumValues())
                                                                     {
-                                                                        if (BatteryConst.GetRangeV(range_v, out BRILAVEL.GENNECT.One.Common.Model.EBRangeV eRangeV))
+                                                                        if (BatteryConst.GetRangeV(range_v, out EBRangeV eRangeV))
                                                                         {
                                                                             string str = BatteryConst.GetErrStringV(eErrorV, eRangeV);
                                                                             if (strArray[i].Contains(str))
@@ -1435,7 +1435,7 @@ namespace PBattery
                                                             {
                                                                 if (BatteryConst.TryParseDoubleInvariant(strArray[i], out double value))
                                                                 {
-                                                                    BRILAVEL.GENNECT.One.Common.Model.EBRangeV ev = EBRangeV.V_6;
+                                                                    EBRangeV ev = EBRangeV.V_6;
                                                                     if (Regex.IsMatch(strArray[i], @"^[+-]?[0-9]*[.,]*[0-9]{3}$"))
                                                                     {
                                                                         ev = EBRangeV.V_6;
@@ -1459,9 +1459,9 @@ namespace PBattery
                                                                 else
                                                                 {
                                                                     //range未決定時は先に探す
-                                                                    foreach (BRILAVEL.GENNECT.One.Common.Model.EErrorV eErrorV in typeof(BRILAVEL.GENNECT.One.Common.Model.EErrorV).GetEnumValues())
+                                                                    foreach (EErrorV eErrorV in typeof(EErrorV).GetEnumValues())
                                                                     {
-                                                                        string err = BatteryConst.GetErrStringV(eErrorV, BRILAVEL.GENNECT.One.Common.Model.EBRangeV.V_6);
+                                                                        string err = BatteryConst.GetErrStringV(eErrorV, EBRangeV.V_6);
                                                                         if (strArray[i].Contains(err))
                                                                         {
                                                                             warn_v = err;
@@ -1474,7 +1474,7 @@ namespace PBattery
                                                             {
                                                                 if (BatteryConst.TryParseDoubleInvariant(strArray[i], out double value))
                                                                 {
-                                                                    if (BatteryConst.GetRangeV(range_v, out BRILAVEL.GENNECT.One.Common.Model.EBRangeV eRangeV))
+                                                                    if (BatteryConst.GetRangeV(range_v, out EBRangeV eRangeV))
                                                                     {
                                                                         warn_v = BatteryConst.GetFormatValueV(value, eRangeV);
                                                                     }
@@ -1482,9 +1482,9 @@ namespace PBattery
                                                                 else
                                                                 {
                                                                     //range決定時のerr
-                                                                    foreach (BRILAVEL.GENNECT.One.Common.Model.EErrorV eErrorV in typeof(BRILAVEL.GENNECT.One.Common.Model.EErrorV).GetEnumValues())
+                                                                    foreach (EErrorV eErrorV in typeof(EErrorV).GetEnumValues())
                                                                     {
-                                                                        if (BatteryConst.GetRangeV(range_v, out BRILAVEL.GENNECT.One.Common.Model.EBRangeV eRangeV))
+                                                                        if (BatteryConst.GetRangeV(range_v, out EBRangeV eRangeV))
                                                                         {
                                                                             string str = BatteryConst.GetErrStringV(eErrorV, eRangeV);
                                                                             if (strArray[i].Contains(str))
@@ -1507,7 +1507,7 @@ namespace PBattery
                                                         }
                                                         else
                                                         {
-                                                            foreach (BRILAVEL.GENNECT.One.Common.Model.EErrorT eErrorT in typeof(BRILAVEL.GENNECT.One.Common.Model.EErrorT).GetEnumValues())
+                                                            foreach (EErrorT eErrorT in typeof(EErrorT).GetEnumValues())
                                                             {
                                                                 string str = BatteryConst.GetErrStringT(eErrorT);
                                                                 if (strArray[i].Contains(str))
@@ -1532,7 +1532,7 @@ namespace PBattery
 
                                                     if (csvColumnHeaderDictionary_BT3554[i] == CsvColumnHeader_BT3554.Result)
                                                     {
-                                                        BatteryConst.GetJudge(strArray[i], out BRILAVEL.GENNECT.One.Common.Model.EBJudge eJudge);
+                                                        BatteryConst.GetJudge(strArray[i], out EBJudge eJudge);
                                                         strResult = BatteryConst.GetJudgeString(eJudge);
                                                     }
 
@@ -1735,7 +1735,7 @@ namespace PBattery
                                                     }
                                                     if (csvColumnHeaderDictionary_3554[i] == CsvColumnHeader_3554.Range_R)
                                                     {
-                                                        if (BatteryConst.GetRangeR_3554(strArray[i], out BRILAVEL.GENNECT.One.Common.Model.EBRangeR_3554 eRangeR))
+                                                        if (BatteryConst.GetRangeR_3554(strArray[i], out EBRangeR_3554 eRangeR))
                                                         {
                                                             range_r = BatteryConst.GetRangeR((EBRangeR)eRangeR);
                                                             unit_r = BatteryConst.GetUnitR((EBRangeR)eRangeR);
@@ -1745,7 +1745,7 @@ namespace PBattery
                                                     {
                                                         if (!string.IsNullOrEmpty(range_r))
                                                         {
-                                                            if (BatteryConst.GetRangeR(range_r, out BRILAVEL.GENNECT.One.Common.Model.EBRangeR eRangeR))
+                                                            if (BatteryConst.GetRangeR(range_r, out EBRangeR eRangeR))
                                                             {
                                                                 if (BatteryConst.TryParseDoubleInvariant(strArray[i], out double value))
                                                                 {
@@ -1764,7 +1764,7 @@ namespace PBattery
                                                                 }
                                                                 else
                                                                 {
-                                                                    foreach (BRILAVEL.GENNECT.One.Common.Model.EErrorR_3554 eErrorR in typeof(BRILAVEL.GENNECT.One.Common.Model.EErrorR_3554).GetEnumValues())
+                                                                    foreach (EErrorR_3554 eErrorR in typeof(EErrorR_3554).GetEnumValues())
                                                                     {
                                                                         string str = BatteryConst.GetErrStringR_3554(eErrorR, (EBRangeR_3554)eRangeR);
                                                                         if (strArray[i].Contains(str))
@@ -1782,7 +1782,7 @@ namespace PBattery
                                                     {
                                                         if (!string.IsNullOrEmpty(range_r))
                                                         {
-                                                            if (BatteryConst.GetRangeR(range_r, out BRILAVEL.GENNECT.One.Common.Model.EBRangeR eRangeR))
+                                                            if (BatteryConst.GetRangeR(range_r, out EBRangeR eRangeR))
                                                             {
                                                                 if (BatteryConst.TryParseDoubleInvariant(strArray[i], out double value))
                                                                 {
@@ -1799,7 +1799,7 @@ namespace PBattery
                                                     {
                                                         if (!string.IsNullOrEmpty(range_r))
                                                         {
-                                                            if (BatteryConst.GetRangeR(range_r, out BRILAVEL.GENNECT.One.Common.Model.EBRangeR eRangeR))
+                                                            if (BatteryConst.GetRangeR(range_r, out EBRangeR eRangeR))
                                                             {
                                                                 if (BatteryConst.TryParseDoubleInvariant(strArray[i], out double value))
                                                                 {
@@ -1814,7 +1814,7 @@ namespace PBattery
                                                     }
                                                     if (csvColumnHeaderDictionary_3554[i] == CsvColumnHeader_3554.Range_V)
                                                     {
-                                                        if (BatteryConst.GetRangeV_3554(strArray[i], out BRILAVEL.GENNECT.One.Common.Model.EBRangeV_3554 eRanveV))
+                                                        if (BatteryConst.GetRangeV_3554(strArray[i], out EBRangeV_3554 eRanveV))
                                                         {
                                                             range_v = BatteryConst.GetRangeV((EBRangeV)eRanveV);
                                                             unit_v = BatteryConst.GetUnitV((EBRangeV)eRanveV);
@@ -1824,7 +1824,7 @@ namespace PBattery
                                                     {
                                                         if (!string.IsNullOrEmpty(strArray[i]))
                                                         {
-                                                            if (BatteryConst.GetRangeV(range_v, out BRILAVEL.GENNECT.One.Common.Model.EBRangeV eRangeV))
+                                                            if (BatteryConst.GetRangeV(range_v, out EBRangeV eRangeV))
                                                             {
                                                                 if (BatteryConst.TryParseDoubleInvariant(strArray[i], out double value))
                                                                 {
@@ -1839,7 +1839,7 @@ namespace PBattery
                                                                 }
                                                                 else
                                                                 {
-                                                                    foreach (BRILAVEL.GENNECT.One.Common.Model.EErrorV_3554 eErrorV in typeof(BRILAVEL.GENNECT.One.Common.Model.EErrorV_3554).GetEnumValues())
+                                                                    foreach (EErrorV_3554 eErrorV in typeof(EErrorV_3554).GetEnumValues())
                                                                     {
                                                                         string str = BatteryConst.GetErrStringV_3554(eErrorV, (EBRangeV_3554)eRangeV);
                                                                         if (strArray[i].Contains(str))
@@ -1857,7 +1857,7 @@ namespace PBattery
                                                     {
                                                         if (!string.IsNullOrEmpty(strArray[i]))
                                                         {
-                                                            if (BatteryConst.GetRangeV(range_v, out BRILAVEL.GENNECT.One.Common.Model.EBRangeV eRangeV))
+                                                            if (BatteryConst.GetRangeV(range_v, out EBRangeV eRangeV))
                                                             {
                                                                 if (BatteryConst.TryParseDoubleInvariant(strArray[i], out double value))
                                                                 {
@@ -1874,7 +1874,7 @@ namespace PBattery
                                                         }
                                                         else
                                                         {
-                                                            foreach (BRILAVEL.GENNECT.One.Common.Model.EErrorT_3554 eErrorT in typeof(BRILAVEL.GENNECT.One.Common.Model.EErrorT_3554).GetEnumValues())
+                                                            foreach (EErrorT_3554 eErrorT in typeof(EErrorT_3554).GetEnumValues())
                                                             {
                                                                 string str = BatteryConst.GetErrStringT_3554(eErrorT);
                                                                 if (strArray[i].Contains(str))
@@ -1888,7 +1888,7 @@ namespace PBattery
 
                                                     if (csvColumnHeaderDictionary_3554[i] == CsvColumnHeader_3554.Result)
                                                     {
-                                                        BatteryConst.GetJudge(strArray[i], out BRILAVEL.GENNECT.One.Common.Model.EBJudge eJudge);
+                                                        BatteryConst.GetJudge(strArray[i], out EBJudge eJudge);
                                                         strResult = BatteryConst.GetJudgeString(eJudge);
                                                     }
                                                 }

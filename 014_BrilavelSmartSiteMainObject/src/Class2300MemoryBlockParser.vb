@@ -103,7 +103,7 @@ Public Class Class2300MemoryBlockParser
                 Me.ReadOneBlock(BlockList(i), FileNo, AlarmFileNo)
             Next
         Catch ex As Exception
-            MsgBox(Brilavel.SmartSiteUtility.My.Resources.Res_H2300.Res_OutCSVError & vbCrLf & vbCrLf & ex.Message, MsgBoxStyle.Exclamation)
+            MsgBox(My.Resources.Res_H2300.Res_OutCSVError & vbCrLf & vbCrLf & ex.Message, MsgBoxStyle.Exclamation)
         Finally
             FileClose(FileNo)
             FileClose(AlarmFileNo)
@@ -162,7 +162,7 @@ Public Class Class2300MemoryBlockParser
     ''' The order must match the codes: index = tmp1 - 20, and indices 3..6 are used by threshold
     ''' alarms.
     ''' </summary>
-    Private Shared StrAlarmType As String() = {Brilavel.SmartSiteUtility.My.Resources.Res_H2300.Res_Blackout, Brilavel.SmartSiteUtility.My.Resources.Res_H2300.Res_Trigger, Brilavel.SmartSiteUtility.My.Resources.Res_H2300.Res_RecStart, Brilavel.SmartSiteUtility.My.Resources.Res_H2300.Res_OccurLo, Brilavel.SmartSiteUtility.My.Resources.Res_H2300.Res_RecoveryLo, Brilavel.SmartSiteUtility.My.Resources.Res_H2300.Res_OccurHi, Brilavel.SmartSiteUtility.My.Resources.Res_H2300.Res_RecoveryHi}
+    Private Shared StrAlarmType As String() = {My.Resources.Res_H2300.Res_Blackout, My.Resources.Res_H2300.Res_Trigger, My.Resources.Res_H2300.Res_RecStart, My.Resources.Res_H2300.Res_OccurLo, My.Resources.Res_H2300.Res_RecoveryLo, My.Resources.Res_H2300.Res_OccurHi, My.Resources.Res_H2300.Res_RecoveryHi}
 
     Private Sub ReadOneBlockAlarm(ByVal Count As Integer, ByVal br As BinaryReaderBE, ByVal AlarmFileNo As Integer)
         Dim Time As Integer
@@ -228,12 +228,12 @@ Public Class Class2300MemoryBlockParser
                     v = br.ReadInt32()
                     If tmp And &H20 Then
                         If tmp1 = 1 Then
-                            Msg &= Brilavel.SmartSiteUtility.My.Resources.Res_H2300.Res_Blackout2 & Brilavel.SmartSite.Lib.ModuleString.getCEDateString(H2300.ToDate(v), True, True, True, True, "-") & " " & H2300.ToDate(v).ToString("HH:mm:ss")
+                            Msg &= My.Resources.Res_H2300.Res_Blackout2 & Brilavel.SmartSite.Lib.ModuleString.getCEDateString(H2300.ToDate(v), True, True, True, True, "-") & " " & H2300.ToDate(v).ToString("HH:mm:ss")
                         Else
-                            Msg &= Brilavel.SmartSiteUtility.My.Resources.Res_H2300.Res_Error
+                            Msg &= My.Resources.Res_H2300.Res_Error
                         End If
                     ElseIf tmp And &H10 Then
-                        Msg &= Brilavel.SmartSiteUtility.My.Resources.Res_H2300.Res_ChangeIO
+                        Msg &= My.Resources.Res_H2300.Res_ChangeIO
                         Dim IOBit As Integer = 2
                         ' Each of the eight inputs takes one 4-bit group, lowest group first. The
                         ' input is reported as 1 when bit 1 of its group is set.

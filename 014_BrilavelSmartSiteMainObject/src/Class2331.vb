@@ -907,7 +907,7 @@ Error_Exit:
     ''' SaveFile writes these four fields and LoadFile reads them back as this same type.
     ''' </summary>
     Public Structure StructSave2331
-        Dim Identity As ClassModuleManager.StructPublicModuleIdentity
+        Dim Identity As H2300.ClassModuleIdentity
         Dim Power As Module2331.ClassPower
         Dim Record As H2300.ClassRecord
         Dim MemberSetting() As ModuleMeasMember.ClassMeasMemberSetting

@@ -105,7 +105,7 @@ Partial Public Class Class235x
     ''' ID at 64 and Nothing is returned. A non-zero ID is used as given, with no check against
     ''' existing modules.
     ''' </summary>
-    Private Function AddMeasModule(ByVal ModuleType As Integer, ByVal ID As Integer, ByVal fNewCreate As Boolean) As ClassMeasModule
+    Private Overloads Function AddMeasModule(ByVal ModuleType As Integer, ByVal ID As Integer, ByVal fNewCreate As Boolean) As ClassMeasModule
 
         If ID = 0 Then
             SyncLock MeasModuleList.SyncRoot

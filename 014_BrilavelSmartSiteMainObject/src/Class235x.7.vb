@@ -11,6 +11,8 @@ Partial Public Class Class235x
 #Region " Streaming Modules' Structures "
 
     Private Class ClassBlockRecData
+        Public RecDataList As List(Of H2300.ClassMeasAssmbly)
+        Public SectNo As Integer
         Public Sub New()
         End Sub
     End Class
@@ -131,7 +133,7 @@ Partial Public Class Class235x
         Next
 
         Dim retver As Integer = RecvFrom2300_ModuleIdentity(CommRes, True)
-        If retver <> H2300.I2300ClassData.SUCCESS Then
+        If retver <> ICOM.SUCCESS Then
             Return retver
         End If
 
@@ -141,7 +143,7 @@ Partial Public Class Class235x
         If Me.Version < AttrVersion OrElse Me.Version >= 900 Then
             'バージョンアップして下さい。
             fNeedVerup = True
-            Return H2300.I2300ClassData.SUCCESS
+            Return ICOM.SUCCESS
         End If
 
         '2353-05 SMTP認証を使う場合にのみSMTP認証処理
@@ -163,39 +165,39 @@ Partial Public Class Class235x
             If Me.IsEnabledVersionSmtpAuthAndSendDataMail = False Then
                 'バージョンアップして下さい。
                 fNeedVerup = True
-                Return H2300.I2300ClassData.SUCCESS
+                Return ICOM.SUCCESS
             End If
         End If
         '宛先を振り分けます。
         Dim SendAdrList As Generic.List(Of String) = Me.MakeAdrListForSend(Me.MailSetting, Me.MailMemberList)
         Dim ret As Integer
         ret = SendTo2300_ComParameter(CommRes)
-        If ret <> H2300.I2300ClassData.SUCCESS Then
+        If ret <> ICOM.SUCCESS Then
             Return ret
         End If
         ret = SendTo2300_LanParameter(CommRes)
-        If ret <> H2300.I2300ClassData.SUCCESS Then
+        If ret <> ICOM.SUCCESS Then
             Return ret
         End If
         'Mail1
         Dim MailAdr2300 As H2300.I2300ClassData
         MailAdr2300 = To2300MailAddress(SendAdrList, MailSetting)
         ret = SetAttributeAll(CommRes, MailAdr2300, 0, 1)
-        If ret <> H2300.I2300ClassData.SUCCESS Then
+        If ret <> ICOM.SUCCESS Then
             Return ret
         End If
         'Mail2
         Dim Connect2300 As H2300.I2300ClassData
         Connect2300 = To2300ConnectionMail(SendAdrList, MailSetting)
         ret = SetAttributeAll(CommRes, Connect2300, 0, 1)
-        If ret <> H2300.I2300ClassData.SUCCESS Then
+        If ret <> ICOM.SUCCESS Then
             Return ret
         End If
 
         '1:2300標準プロパティ
         '2-81
         ret = Me.SendMailDetailSetting(CommRes, SendAdrList)
-        If ret <> H2300.I2300ClassData.SUCCESS Then
+        If ret <> ICOM.SUCCESS Then
             Return ret
         End If
 
@@ -211,13 +213,13 @@ Partial Public Class Class235x
         ' The previous timeout is restored before the result is checked, so a failed mode
         ' switch does not leave the longer timeout in place.
         Me.SetTimeoutMs(OldTimeoutMs)
-        If ret <> H2300.I2300ClassData.SUCCESS Then
+        If ret <> ICOM.SUCCESS Then
             Return ret
         End If
 
         '終了ビット送信
         ret = SendService(CommRes, 0, 102, 1, 6)
-        If ret <> H2300.I2300ClassData.SUCCESS Then
+        If ret <> ICOM.SUCCESS Then
             Return ret
         End If
 
@@ -239,7 +241,7 @@ Partial Public Class Class235x
             If obj IsNot Nothing Then
                 Dim info As H2300.I2300ClassData = To2300MailInfo(SendAdrList, Me.MailSetting, Me.MailMemberList(i), obj)
                 r = SetAttributeAll(CommRes, info, 0, MemberCount)
-                If r <> H2300.I2300ClassData.SUCCESS Then
+                If r <> ICOM.SUCCESS Then
                     Return r
                 End If
                 MemberCount += 1
@@ -250,7 +252,7 @@ Partial Public Class Class235x
         For i As Integer = MemberCount To 80
             Dim info As H2300.I2300ClassData = New Module235x.Class2300MailInfo
             r = SetAttributeAll(CommRes, info, 0, i)
-            If r <> H2300.I2300ClassData.SUCCESS Then
+            If r <> ICOM.SUCCESS Then
                 Return r
             End If
         Next
@@ -260,11 +262,11 @@ Partial Public Class Class235x
             If Me.GetMailMember(Me.MailMemberList(i)) IsNot Nothing Then
                 Dim info As H2300.I2300ClassData = To2300LanAlarm(Me.MailMemberList(i))
                 r = SetAttributeAll(CommRes, info, 0, MemberCount)
-                If r = H2300.I2300ClassData.SUCCESS Then
+                If r = ICOM.SUCCESS Then
                     MemberCount += 1
                 ElseIf r = 0 Then
-                    AppMsgBox(My.Resources.FormMail_Res.Res_COMM_ERROR, MsgBoxStyle.OkOnly)
-                    Return H2300.I2300ClassData.SUCCESS
+                    AppMsgBox(Global.SmartSiteUtility.My.Resources.FormMail_Res.Res_COMM_ERROR, MsgBoxStyle.OkOnly)
+                    Return ICOM.SUCCESS
                 Else
                     Return r
                 End If
@@ -273,12 +275,12 @@ Partial Public Class Class235x
         For i As Integer = MemberCount To 80
             Dim info As H2300.I2300ClassData = New Module235x.Class2300LanAlarm
             r = SetAttributeAll(CommRes, info, 0, i)
-            If r <> H2300.I2300ClassData.SUCCESS Then
+            If r <> ICOM.SUCCESS Then
                 Return r
             End If
         Next
 
-        Return H2300.I2300ClassData.SUCCESS
+        Return ICOM.SUCCESS
 
     End Function
 #End Region
@@ -312,7 +314,7 @@ Partial Public Class Class235x
         Dim CommRes As Object = OpenComm(Nothing) 'LAN通信では複数リクエストを発行するなら、先にOpen処理をしておかないと、２度目はコネクションで失敗する。
         ' Ten queries at most. OKCount is how many of them produced a usable value.
         For i As Integer = 1 To 10
-            If Send(CommRes, Args) = H2300.I2300ClassData.SUCCESS Then
+            If Send(CommRes, Args) = ICOM.SUCCESS Then
                 Dim ra As CommDriver.ClassRecvArgs2300 = GetRecvArgs(CommRes)
                 If ra IsNot Nothing AndAlso ra.RecvSize >= 6 Then
                     Dim val As Integer

@@ -17,7 +17,7 @@ Partial Public Class Class235x
     '**************************************************************************
     '通信設定変更イベント
     Private Event PcMasterSettingChanged(ByVal sender As Class235x)
-    Public Event WaveCollected(ByVal sender As ClassComModule)
+    Public Event WaveCollected(ByVal id As Integer)
 
 
     '**************************************************************************

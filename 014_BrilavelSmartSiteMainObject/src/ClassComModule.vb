@@ -123,7 +123,7 @@ Public MustInherit Class ClassComModule
         End Set
     End Property
 
-    Public ReadOnly Property FullName() As String
+    Public ReadOnly Property FullName() As String Implements SysDefine.IModule.FullName, SysDefine.ISaveLoadObject.FullName
         Get
             ' ComID 7 gives "COM ID: 07 (" followed by ModuleComment and ")".
             Return "COM ID: " & ComID.ToString("00 ") & "(" & ModuleComment & ")"
@@ -339,7 +339,8 @@ Public MustInherit Class ClassComModule
 #Region "--------- メソッド --------------------------------------------------------------------------------------------------"
 
     Public MustOverride Function SaveFile() As Boolean Implements SysDefine.IModule.SaveFile, SysDefine.ISaveLoadObject.SaveFile
-    Public MustOverride Sub Load(ByVal Node As Windows.Forms.TreeNode, ByVal fNewCreate As Boolean) Implements SysDefine.ISaveLoadObject.Load
+    Public MustOverride Sub Load(ByVal Node As Windows.Forms.TreeNode, ByVal fNewCreate As Boolean)
+    Public MustOverride ReadOnly Property ModuleComment() As String
     Public MustOverride Function AddMeasModule(ByVal ModuleType As Integer) As ClassMeasModule
     Public MustOverride Function IsMeasModuleCountMax() As Boolean
 

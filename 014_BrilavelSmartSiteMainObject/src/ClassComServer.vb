@@ -42,6 +42,13 @@ Public MustInherit Class ClassComServer
 
     Public MustOverride Function SaveFile() As Boolean Implements SysDefine.IModule.SaveFile
     Public MustOverride Sub Load(ByVal fNewCreate As Boolean)
+    Public MustOverride ReadOnly Property ModuleComment() As String
+
+    Public ReadOnly Property FullName() As String Implements SysDefine.IModule.FullName
+        Get
+            Return SysDefine.MakeViewText(Me)
+        End Get
+    End Property
     Protected MustOverride Sub Dispose()
 
     Public ReadOnly Property ID() As Integer Implements SysDefine.IModule.ID

@@ -78,11 +78,16 @@ Public Class ClassMeasMember
         End Get
     End Property
 
-    ReadOnly Property FullName As String
+    ReadOnly Property FullName As String Implements SysDefine.ISaveLoadObject.FullName
         Get
             Return GetFullName()
         End Get
     End Property
+
+    ''' <summary>メンバーの設定は親モジュールの設定ファイルに保存される</summary>
+    Public Function SaveFile() As Boolean Implements SysDefine.ISaveLoadObject.SaveFile
+        Return MeasModule.SaveFile()
+    End Function
 
     ''' <summary>グラフファイル名など、固有名詞ID用の文字列</summary>
     ReadOnly Property IDString() As String

@@ -11,10 +11,11 @@ Imports Brilavel.SmartSite.Data.ModuleRecord
 Partial Public MustInherit Class ClassMeasModule
     Implements SysDefine.IModule, SysDefine.ISaveLoadObject
     Public MustOverride Function SaveFile() As Boolean Implements SysDefine.ISaveLoadObject.SaveFile, SysDefine.IModule.SaveFile
-    Public MustOverride Function LoadFile() As Boolean Implements SysDefine.ISaveLoadObject.LoadFile
-    Public MustOverride ReadOnly Property InternalID As Long Implements SysDefine.ISaveLoadObject.InternalID
-    Public MustOverride Sub SetInternalID(ByVal id As Long) Implements SysDefine.ISaveLoadObject.SetInternalID
-    Public MustOverride ReadOnly Property Version As Integer Implements SysDefine.ISaveLoadObject.Version
+    Public MustOverride Function LoadFile() As Boolean
+    Public MustOverride ReadOnly Property InternalID As Long
+    Public MustOverride Sub SetInternalID(ByVal id As Long)
+    Public MustOverride ReadOnly Property Version As Integer
+    Public MustOverride ReadOnly Property ModuleComment() As String
     Public MustOverride ReadOnly Property IsNeedSendSetting As Boolean
 
     Public MustOverride Overloads Function SettingCheck(ByVal CommRes As Object, ByVal fToPC As Boolean, ByRef fResultSame As Boolean) As Integer
@@ -185,7 +186,7 @@ Partial Public MustInherit Class ClassMeasModule
             ModuleType = m_ModuleType
         End Get
     End Property
-    Public ReadOnly Property FullName() As String
+    Public ReadOnly Property FullName() As String Implements SysDefine.IModule.FullName, SysDefine.ISaveLoadObject.FullName
         Get
             FullName = Me.GetFullName
         End Get

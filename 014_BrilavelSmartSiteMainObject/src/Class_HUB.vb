@@ -314,7 +314,7 @@ Public Class Class_HUB
   ''' <param name="fNewCreate">True 新規追加 False 確認時起動</param>
   ''' <returns>成功時 クラスモジュール 失敗 Nothingが返る</returns>
   ''' <remarks></remarks>
-  Private Function AddMeasModule(ModuleType As Integer, ID As Integer, fNewCreate As Boolean) As ClassMeasModule
+  Private Overloads Function AddMeasModule(ModuleType As Integer, ID As Integer, fNewCreate As Boolean) As ClassMeasModule
     ' 新しいIDを決定する
     If ID = 0 Then
       Dim SearchLock = MeasModuleList.SyncRoot

@@ -178,7 +178,7 @@ Public MustInherit Class Class_RecorderBase
         If ret <> SysDefine.SYS_SUCCEED Then Return ret
 
         ret = Me.RecvFrom2300_Record(CommRes, r)
-        If ret = Brilavel.SmartSite.Lib.SysDefine.SYS_SUCCEED Then
+        If ret = SysDefine.SYS_SUCCEED Then
             ToPCRecord(r, Record)
         End If
         Return ret

@@ -1,4 +1,4 @@
-Partial Module Module2342
+Partial Public Module Module2342
 
     ''' <summary>
     ''' Length of ClassSetting2342.CH, so channel indexes run 0 to 7.

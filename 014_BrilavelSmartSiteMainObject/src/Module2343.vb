@@ -1,4 +1,4 @@
-Partial Module Module2343
+Partial Public Module Module2343
 
     '機器固有コマンドを無視
     Public Const INIT_COMMAND_END_TIME As Integer = 300

@@ -536,6 +536,12 @@ Partial Public Module SysDefine
             End Get
         End Property
 
+        Public ReadOnly Property FullName() As String Implements IModule.FullName
+            Get
+                Return ModuleComment
+            End Get
+        End Property
+
         Public Function ShowSettingForm() As DialogResult Implements IModule.ShowSettingForm
             Return DialogResult.Cancel
         End Function
@@ -547,6 +553,7 @@ Partial Public Module SysDefine
 
     Public Interface IModule
         ReadOnly Property ID() As Integer
+        ReadOnly Property FullName() As String
         ReadOnly Property ModuleType() As Integer
         Function ShowSettingForm() As DialogResult
         Function SaveFile() As Boolean

@@ -3,7 +3,7 @@ Option Explicit On
 
 Imports System
 
-Namespace My.Resources
+Namespace Global.Brilavel.SmartSite.LibForm.My.Resources
     
     '''<summary>
     '''  一个强类型的资源类，用于查找本地化的字符串等。

@@ -2,7 +2,7 @@ Option Strict On
 Option Explicit On
 
 
-Namespace My.Resources
+Namespace Global.Brilavel.SmartSite.LibForm.My.Resources
     
     '''<summary>
     '''  一个强类型的资源类，用于查找本地化的字符串等。

@@ -1,6 +1,6 @@
 Imports System
 
-Namespace My.Resources
+Namespace Global.Brilavel.SmartSite.LibForm.My.Resources
     
     '''<summary>
     '''  A strongly-typed resource class, for looking up localized strings, etc.

@@ -1,6 +1,6 @@
 Imports System
 
-Namespace My.Resources
+Namespace Global.SmartSiteUtility.My.Resources
     
     '''<summary>
     '''  A strongly-typed resource class, for looking up localized strings, etc.

@@ -1,4 +1,4 @@
-Namespace My.Resources
+Namespace Global.Brilavel.SmartSite.LibLayout.My.Resources
     
     '''<summary>
     '''  ローカライズされた文字列などを検索するための、厳密に型指定されたリソース クラスです。

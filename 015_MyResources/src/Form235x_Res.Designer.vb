@@ -1,4 +1,4 @@
-Namespace My.Resources
+Namespace Global.Brilavel.SmartSite.LibForm.My.Resources
     
     <Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Resources.Tools.StronglyTypedResourceBuilder", "16.0.0.0"),  _
      Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _

@@ -1,4 +1,4 @@
-Namespace My.Resources
+Namespace Global.SmartSiteUtility.My.Resources
     
     <Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Resources.Tools.StronglyTypedResourceBuilder", "15.0.0.0"),  _
      Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _

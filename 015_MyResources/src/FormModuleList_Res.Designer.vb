@@ -2,7 +2,7 @@ Option Strict On
 Option Explicit On
 
 
-Namespace My.Resources
+Namespace Global.SmartSiteUtility.My.Resources
     
     '''<summary>
     '''  向けに厳密に型指定されたリソース クラスです。 

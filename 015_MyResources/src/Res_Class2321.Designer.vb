@@ -1,7 +1,7 @@
 Option Strict Off
 Option Explicit On
 
-Namespace My.Resources
+Namespace Global.Brilavel.SmartSite.MainObject.My.Resources
     
     '''<summary>
     '''  一個強型別的資源類別，用於查詢當地語系化的字串等.

@@ -1,7 +1,7 @@
 Option Strict Off
 Option Explicit On
 
-Namespace My.Resources
+Namespace Global.Brilavel.SmartSite.MainObject.My.Resources
     
     '''<summary>
     '''  A strongly-typed resource class, for looking up localized strings, etc.

@@ -1,7 +1,7 @@
 Option Strict On
 Option Explicit On
 
-Namespace My.Resources
+Namespace Global.SmartSiteUtility.My.Resources
     
     '''<summary>
     '''  一個強型別的資源類別，用於查詢當地語系化的字串等.

@@ -3,7 +3,7 @@ Option Explicit On
 
 Imports System
 
-Namespace My.Resources
+Namespace Global.SmartSiteUtility.My.Resources
     
     '''<summary>
     '''  用於查詢當地語系化之類的強型別資源類別

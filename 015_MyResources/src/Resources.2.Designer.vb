@@ -1,4 +1,4 @@
-Namespace My.Resources
+Namespace Global.Brilavel.SmartSite.LibLayout.My.Resources
     
     '''<summary>
     '''  A strongly-typed resource class, for looking up localized strings, etc.
@@ -161,6 +161,9 @@ Namespace My.Resources
             End Get
         End Property
     End Class
+End Namespace
+
+Namespace Global.SmartSiteUtility.My.Resources
     
     '''<summary>
     '''  A strongly-typed resource class, for looking up localized strings, etc.

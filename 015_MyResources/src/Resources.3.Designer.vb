@@ -3,7 +3,7 @@ Option Explicit On
 
 Imports System
 
-Namespace My.Resources
+Namespace Global.Brilavel.SmartSite.LibLayout.My.Resources
     
     '''<summary>
     '''  A strongly-typed resource class, for looking up localized strings, etc.
@@ -158,6 +158,9 @@ Namespace My.Resources
             End Get
         End Property
     End Class
+End Namespace
+
+Namespace Global.Brilavel.SmartSite.MainObject.My.Resources
     
     '''<summary>
     '''  ローカライズされた文字列などを検索するための、厳密に型指定されたリソース クラスです。
@@ -246,6 +249,9 @@ Namespace My.Resources
             End Get
         End Property
     End Class
+End Namespace
+
+Namespace Global.SmartSiteUtility.My.Resources
     
     '''<summary>
     '''  ローカライズされた文字列などを検索するための、厳密に型指定されたリソース クラスです。

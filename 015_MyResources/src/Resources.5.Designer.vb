@@ -1,4 +1,4 @@
-Namespace My.Resources
+Namespace Global.Brilavel.SmartSite.MainObject.My.Resources
     
     '''<summary>
     '''  A strongly-typed resource class, for looking up localized strings, etc.
@@ -401,6 +401,9 @@ Namespace My.Resources
             End Get
         End Property
     End Class
+End Namespace
+
+Namespace Global.Brilavel.SmartSite.LibLayout.My.Resources
     
     '''<summary>
     '''  A strongly-typed resource class, for looking up localized strings, etc.
@@ -914,6 +917,9 @@ Namespace My.Resources
             End Get
         End Property
     End Class
+End Namespace
+
+Namespace Global.Brilavel.SmartSite.MainObject.My.Resources
     
     '''<summary>
     '''  A strongly-typed resource class, for looking up localized strings, etc.

@@ -1,4 +1,4 @@
-Namespace My.Resources
+Namespace Global.Brilavel.SmartSite.MainObject.My.Resources
     
     '''<summary>
     '''  クラスはリソースなどを検索するための、厳密に型指定されたリソース クラスです。
@@ -1193,6 +1193,9 @@ Namespace My.Resources
             End Get
         End Property
     End Class
+End Namespace
+
+Namespace Global.SmartSiteUtility.My.Resources
     
     '''<summary>
     '''  クラスはリソースなどを検索するための、厳密に型指定されたリソース クラスです。
@@ -1328,6 +1331,9 @@ Namespace My.Resources
             End Get
         End Property
     End Class
+End Namespace
+
+Namespace Global.Brilavel.SmartSite.MainObject.My.Resources
     
     '''<summary>
     '''  クラスはリソースなどを検索するための、厳密に型指定されたリソース クラスです。

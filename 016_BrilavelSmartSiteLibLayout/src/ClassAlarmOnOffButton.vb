@@ -26,7 +26,7 @@ Public Class ClassAlarmOnOffButton
         Me.Init(AlarmButton, EnumLayoutPartsType.AlarmOnOff, CreateData, SaveData, EnumAttribute.DispData Or EnumAttribute.ContextEnabled Or EnumAttribute.AllEffectEnabled)
 
         ' Inserted at index 0 so the label editor is the first context menu entry.
-        MenuComment = New MenuItem(My.Resources.Res_Common.Res_MenuONOFF, AddressOf MenuComment_Click)
+        MenuComment = New MenuItem(Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_MenuONOFF, AddressOf MenuComment_Click)
         Me.Context.MenuItems.Add(0, MenuComment)
         MenuComment.Visible = True
         ' Saved labels are used when the save data has monitor settings. Otherwise default labels

@@ -8,6 +8,7 @@ Imports Brilavel.SmartSite.Lib
 Imports System.IO
 Imports Brilavel.SmartSite.MainObject.SysDefine
 Imports Brilavel.SmartSite.LibLayout.My.Resources
+Imports Res_Common = Brilavel.SmartSite.MainObject.My.Resources.Res_Common
 
 Public MustInherit Class ClassFormControl
 

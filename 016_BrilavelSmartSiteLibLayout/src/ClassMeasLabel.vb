@@ -25,7 +25,7 @@ Public Class ClassMeasLabel
         MenuUnit.Checked = True
         Me.Context.MenuItems.Add(0, MenuUnit)
 
-        MenuComment = New System.Windows.Forms.MenuItem(My.Resources.Res_Common.Res_MenuONOFF, AddressOf Me.MenuComment_Click)
+        MenuComment = New System.Windows.Forms.MenuItem(Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_MenuONOFF, AddressOf Me.MenuComment_Click)
         Me.Context.MenuItems.Add(1, MenuComment)
 
         If SaveData IsNot Nothing AndAlso SaveData.Monitor IsNot Nothing Then

@@ -34,7 +34,7 @@ Public Class DialogBaseSettingItem
         Me.Close()
     End Sub
     Private Sub InitResources()
-        Me.Cancel_Button.Text = My.Resources.Res_Common.Res_Cancel
+        Me.Cancel_Button.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_Cancel
         Me.OK_Button.Text = My.Resources.DialogBaseSettingItem_Res.Res_OK
     End Sub
 End Class

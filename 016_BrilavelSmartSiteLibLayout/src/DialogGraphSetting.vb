@@ -194,7 +194,7 @@ Friend Class DialogGraphSetting
     Private Sub InitResources()
 
         Me.OK_Button.Text = My.Resources.DialogGraphSetting_Res.Res_OK
-        Me.Cancel_Button.Text = My.Resources.Res_Common.Res_Cancel
+        Me.Cancel_Button.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_Cancel
 
         Me.G_Graph.Text = My.Resources.DialogGraphSetting_Res.Res_Graph
 

@@ -1,5 +1,6 @@
 Imports Brilavel.SmartSite.Lib
 Imports Brilavel.SmartSite.LibLayout.My.Resources
+Imports Res_Common = Brilavel.SmartSite.MainObject.My.Resources.Res_Common
 
 
 Public Class DialogInputTwoText

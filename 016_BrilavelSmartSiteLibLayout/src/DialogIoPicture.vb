@@ -4,6 +4,7 @@ Imports Brilavel.SmartSite.MainObject
 Imports Brilavel.SmartSite.MainObject.SysDefine
 Imports Brilavel.SmartSite.Lib
 Imports Brilavel.SmartSite.LibLayout.My.Resources
+Imports Res_Common = Brilavel.SmartSite.MainObject.My.Resources.Res_Common
 
 ''' <summary>
 ''' Dialog for ON/OFF indicator settings. Every paired array below uses index 0 for OFF and 1 for

@@ -3,6 +3,7 @@ Imports Brilavel.SmartSite.MainObject
 
 Imports SmartSiteUtility
 Imports Brilavel.SmartSite.LibLayout.My.Resources
+Imports Res_Common = Brilavel.SmartSite.MainObject.My.Resources.Res_Common
 
 Friend Class DialogLayoutSave
 #Region "レイアウト保存名の取得"

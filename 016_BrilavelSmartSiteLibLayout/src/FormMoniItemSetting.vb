@@ -167,7 +167,7 @@ Public Class FormMoniItemSetting
         ' close the dialog.
         If CheckCounter <= 0 Then
             '選択された項目が1つ以上なければNG
-            MsgBox(My.Resources.FormMoniItemSetting_Res.Res_CountCheck, MsgBoxStyle.Exclamation, My.Resources.Res_Common.Res_SmartSiteUtility)
+            MsgBox(My.Resources.FormMoniItemSetting_Res.Res_CountCheck, MsgBoxStyle.Exclamation, Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_SmartSiteUtility)
             ' Resetting to None before the handler returns keeps the modal dialog open.
             DialogResult = Windows.Forms.DialogResult.None
         Else
@@ -191,7 +191,7 @@ Public Class FormMoniItemSetting
     '////////////////////////////////////////////////////////////////////////
     Private Sub InitResources()
         Label1.Text = My.Resources.FormMoniItemSetting_Res.Res_SelectMsg
-        Cancel.Text = My.Resources.Res_Common.Res_Cancel
+        Cancel.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_Cancel
         Save.Text = My.Resources.FormMoniItemSetting_Res.Res_Save
         Me.Text = My.Resources.FormMoniItemSetting_Res.Res_Title
     End Sub

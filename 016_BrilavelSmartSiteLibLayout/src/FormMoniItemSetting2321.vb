@@ -38,7 +38,7 @@ Friend Class FormMoniItemSetting2321
 
         LabelModule.Text = MeasModule.ModuleComment
 
-        GroupCH.Text = My.Resources.Res_Common.Res_MeasItem
+        GroupCH.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_MeasItem
         GroupModule.Text = "CH"
 
         'チェックボックスの表示を設定する
@@ -186,7 +186,7 @@ Friend Class FormMoniItemSetting2321
         'チェックボックスの数のカウント（表示)
         If CHCheck = 0 Or MeasCheck = 0 Then
             ' Saving needs at least one channel and one measurement item checked.
-            MsgBox(My.Resources.FormMoniItemSetting2321_Res.Res_CountCheck, MsgBoxStyle.Exclamation, My.Resources.Res_Common.Res_SmartSiteUtility)
+            MsgBox(My.Resources.FormMoniItemSetting2321_Res.Res_CountCheck, MsgBoxStyle.Exclamation, Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_SmartSiteUtility)
             ' Resetting to None before the handler returns keeps the modal dialog open.
             DialogResult = Windows.Forms.DialogResult.None
         Else
@@ -215,7 +215,7 @@ Friend Class FormMoniItemSetting2321
     Private Sub InitResources()
         ' Called after InitializeComponent so the resource texts replace the designer texts.
         Save.Text = My.Resources.FormMoniItemSetting2321_Res.Res_Save
-        Cancel.Text = My.Resources.Res_Common.Res_Cancel
+        Cancel.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_Cancel
         Label1.Text = My.Resources.FormMoniItemSetting2321_Res.Res_SelectMsg
         Me.Text = My.Resources.FormMoniItemSetting2321_Res.Res_Title
     End Sub

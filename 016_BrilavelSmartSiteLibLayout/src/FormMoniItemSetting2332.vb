@@ -17,7 +17,7 @@ Friend Class FormMoniItemSetting2332
 
     Private Sub FormMoniItemSetting_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         LabelModule.Text = MeasModule.ModuleComment
-        GroupCH.Text = My.Resources.Res_Common.Res_MeasItem
+        GroupCH.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_MeasItem
         GroupModule.Text = GroupName
         SetCheckBox()
     End Sub
@@ -143,7 +143,7 @@ Friend Class FormMoniItemSetting2332
             If MeasItem(j).Checked Then cnt_meas += 1
         Next
         If cnt_ch = 0 Or cnt_meas = 0 Then
-            MsgBox(My.Resources.FormMoniItemSetting2332_Res.Res_CountCheck, MsgBoxStyle.Exclamation, My.Resources.Res_Common.Res_SmartSiteUtility)
+            MsgBox(My.Resources.FormMoniItemSetting2332_Res.Res_CountCheck, MsgBoxStyle.Exclamation, Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_SmartSiteUtility)
             Me.DialogResult = Windows.Forms.DialogResult.None
         Else
             For j = 0 To CHEnabled.GetUpperBound(0)
@@ -159,7 +159,7 @@ Friend Class FormMoniItemSetting2332
     ''' </summary>
     Private Sub InitResources()
         Me.Save.Text = My.Resources.FormMoniItemSetting2332_Res.Res_Save
-        Me.Cancel.Text = My.Resources.Res_Common.Res_Cancel
+        Me.Cancel.Text = Global.Brilavel.SmartSite.MainObject.My.Resources.Res_Common.Res_Cancel
         Me.Label1.Text = My.Resources.FormMoniItemSetting2332_Res.Res_SelectMsg
         Me.Text = My.Resources.FormMoniItemSetting2332_Res.Res_Title
     End Sub

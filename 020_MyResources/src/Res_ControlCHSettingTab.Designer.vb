@@ -1,4 +1,4 @@
-Namespace My.Resources
+Namespace Global.Brilavel.SmartSite.CommonResource.My.Resources
     
     '''<summary>
     '''  ローカライズされた文字列などを検索するための、

@@ -3,7 +3,7 @@ Option Explicit On
 
 Imports System
 
-Namespace My.Resources
+Namespace Global.Brilavel.SmartSite.CommonResource.My.Resources
     
     '''<summary>
     '''  Класс ресурса со строгой типизацией для поиска локализованных строк и т.д.

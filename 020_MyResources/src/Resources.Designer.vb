@@ -1,7 +1,7 @@
 Option Strict On
 Option Explicit On
 
-Namespace My.Resources
+Namespace Global.Brilavel.SmartSite.Lib.My.Resources
     
     '''<summary>
     '''  A strongly-typed resource class, for looking up localized strings, etc.
@@ -108,6 +108,9 @@ Namespace My.Resources
             End Get
         End Property
     End Class
+End Namespace
+
+Namespace Global.Brilavel.SmartSite.CommonResource.My.Resources
     
     '''<summary>
     '''  A strongly-typed resource class, for looking up localized strings, etc.
@@ -878,6 +881,9 @@ Namespace My.Resources
             End Get
         End Property
     End Class
+End Namespace
+
+Namespace Global.Brilavel.SmartSite.Lib.My.Resources
     
     '''<summary>
     '''  A strongly-typed resource class, for looking up localized strings, etc.

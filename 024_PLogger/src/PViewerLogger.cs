@@ -28,7 +28,7 @@ namespace PLogger
             {
                 string app_path = "";
                 string file_version = "";
-                if (!GennectOneUtility.GetLatestExecutable(@"LoggerApp.exe", @"BRILAVEL Logger Utility", @"BRILAVEL", ref app_path, ref file_version))
+                if (!GennectOneUtility.GetLatestExecutable(@"LoggerApp.exe", @"BRILAVEL Logger Utility", @"BRILAVEL", out app_path, out file_version))
                 {
                     MessageBox.Show(Properties.Resources.Message_Viewer_Not_Found);
                     return;
@@ -44,8 +44,8 @@ namespace PLogger
                 foreach (CommonHeader ch in list_common_header)
                 {
                     string file_path = Path.Combine(_data_store, ch.Folder);
-                    list_mem = CommonUtility.GetFiles(file_path, @".MEM", true);
-                    list_csv = CommonUtility.GetFiles(file_path, new List<string> { @".CSV", @".TXT" }, true);
+                    list_mem.AddRange(CommonUtility.GetFiles(file_path, @".MEM", true));
+                    list_csv.AddRange(CommonUtility.GetFiles(file_path, new List<string> { @".CSV", @".TXT" }, true));
                 }
 
                 foreach (string mem in list_mem)

@@ -56,7 +56,7 @@ namespace MonitoringLibrary
                 }
                 MessageDetailFrm frm = new MessageDetailFrm(Resources.Txt_Warn_Instruments_NotConnected, builder.ToString(), MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation);
                 DialogResult result = frm.ShowDialog(parentController.View as IWin32Window);
-                if (result == DialogResult.Cancel)
+                if (result != DialogResult.Yes)
                 {
                     if (parentController.IsViewExsist())
                     {

@@ -61,12 +61,12 @@ namespace MonitoringLibrary
                 }
 
                 AppGlobalVariable.LogManager = new LogManager(parameter["productversion"].ToString());
-                AppGlobalVariable.LogData = new Dictionary<string, long>();
-                AppGlobalVariable.LogOperation = new Dictionary<string, long>();
 
                 AppGlobalVariable.LogManager.SaveDevice(dicDevice);
                 AppGlobalVariable.LogManager.SaveData(AppGlobalVariable.LogData);
                 AppGlobalVariable.LogManager.SaveOperation(AppGlobalVariable.LogOperation);
+                AppGlobalVariable.LogData = new Dictionary<string, long>();
+                AppGlobalVariable.LogOperation = new Dictionary<string, long>();
             }
             catch { }
         }

@@ -36,7 +36,7 @@ namespace PPDF
 				{
 					file_contents = sr.ReadToEnd();
 				}
-				list_common_header = Serializer.JsonSerializer.Deserialize<List<CommonHeader>>(file_contents, null);
+				list_common_header = JsonSerializer.Deserialize<List<CommonHeader>>(file_contents, null);
 
 				foreach (var common_header in list_common_header)
 				{

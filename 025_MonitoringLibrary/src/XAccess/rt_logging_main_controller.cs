@@ -4,7 +4,6 @@ using System.Linq;
 using System.Text;
 using System.Data;
 
-using ED;
 
 using BRILAVEL;
 using BRILAVEL.GENNECT.Communication;

@@ -36,7 +36,8 @@ using BRILAVEL.GENNECT.One.Common.View;
 using Brilavel.SmartSite.MainObject;
 
 using MonitoringLibrary.Properties;
-using MonitoringLibrary.XAccess.Logging;
+using static MonitoringLibrary.XAccess.Logging;
+using Logging = BRILAVEL.GENNECT.Communication.Logging;
 
 using PluginContract.Helper;
 

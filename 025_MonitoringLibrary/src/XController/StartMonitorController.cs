@@ -6,6 +6,7 @@ using GENNECTXHelper;
 using BRILAVEL.GENNECT.Communication;
 using MonitoringLibrary.XAccess;
 using System.ComponentModel;
+using Logging = BRILAVEL.GENNECT.Communication.Logging;
 
 namespace MonitoringLibrary.XController
 {

@@ -1,0 +1,59 @@
+using System;
+using System.Windows.Forms;
+using GENNECTXHelper;
+using WeifenLuo.WinFormsUI.Docking;
+
+namespace PBatteryViewer
+{
+    /// <summary>
+    /// バッテリビューワのメインフォーム: データ一覧 (左)、データビュー (右上)、情報 (右下)
+    /// </summary>
+    public class FrmBatteryViewer : Form, IView
+    {
+        private BatteryViewerController mController;
+
+        public FrmDataMgr DataMgr { get; private set; }
+        public FrmDataViewer DataViewer { get; private set; }
+        public FrmInformation Information { get; private set; }
+
+        public FrmBatteryViewer(string ipc, string header_file)
+        {
+            Text = "PBatteryViewer";
+            Width = 1280;
+            Height = 800;
+            new BatteryViewerFactory().Initialize(this);
+
+            DataMgr = new FrmDataMgr(mController);
+            DataViewer = new FrmDataViewer(mController);
+            Information = new FrmInformation(mController);
+
+            SplitContainer main = new SplitContainer { Dock = DockStyle.Fill, SplitterDistance = 320 };
+            SplitContainer right = new SplitContainer { Dock = DockStyle.Fill, Orientation = Orientation.Horizontal, SplitterDistance = 520 };
+            Host(main.Panel1, DataMgr);
+            Host(right.Panel1, DataViewer);
+            Host(right.Panel2, Information);
+            main.Panel2.Controls.Add(right);
+            Controls.Add(main);
+
+            if (!string.IsNullOrEmpty(header_file))
+            {
+                mController.LoadHeaderFile(header_file);
+            }
+        }
+
+        /// <summary>DockContent をパネルの中に表示する (ドッキングはしない)</summary>
+        private static void Host(Control parent, DockContent content)
+        {
+            content.TopLevel = false;
+            content.FormBorderStyle = FormBorderStyle.None;
+            content.Dock = DockStyle.Fill;
+            parent.Controls.Add(content);
+            content.Show();
+        }
+
+        public void AddController(IController controller)
+        {
+            mController = (BatteryViewerController)controller;
+        }
+    }
+}

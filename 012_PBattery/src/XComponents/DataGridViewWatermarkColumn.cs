@@ -1,0 +1,9 @@
+namespace PBattery.XComponents
+{
+    /// <summary>
+    /// 025 の MonitoringLibrary.XComponents.DataGridViewWatermarkColumn (このプロジェクトにリンク) をこの名前で使う
+    /// </summary>
+    public class DataGridViewWatermarkColumn : MonitoringLibrary.XComponents.DataGridViewWatermarkColumn
+    {
+    }
+}

@@ -1,0 +1,76 @@
+using Brilavel.SmartSite.MainObject;
+using BRILAVEL.GENNECT.One.Common.Model;
+using MonitoringLibrary.XAccess;
+using System;
+using System.Collections.Generic;
+using System.Linq;
+using System.Windows.Forms;
+
+namespace MonitoringLibrary.XController
+{
+    /// <summary>
+    /// マップエディタ(LAN機器と監視チャンネルの選択)のコントローラ
+    /// </summary>
+    public class MapEditorFunctionController : MapEditorBaseController
+    {
+        private List<Dictionary<string, object>> mProductInfo = new List<Dictionary<string, object>>();
+
+        public MapEditorFunctionController(MainViewController mainController, ClassSystemManager systemManager)
+            : base(mainController)
+        {
+            SystemManager = systemManager;
+        }
+
+        public ClassSystemManager SystemManager { get; private set; }
+
+        /// <summary>
+        /// 編集されたか
+        /// </summary>
+        public bool IsEdited { get; set; }
+
+        /// <summary>
+        /// 終了時の選択結果(Yes:保存して終了)
+        /// </summary>
+        public DialogResult DlgResult { get; set; } = DialogResult.None;
+
+        /// <summary>
+        /// チャンネル選択のリポジトリ
+        /// </summary>
+        public MonitoringChannelRepository ChannelRepository { get; private set; }
+
+        /// <summary>
+        /// チャンネル選択が用意できた時のイベント
+        /// </summary>
+        public event EventHandler ChannelSelectionReady;
+
+        public void SetChannelSelection(List<Dictionary<string, object>> productInfo, MonitoringChannelRepository repository)
+        {
+            mProductInfo = productInfo;
+            ChannelRepository = repository;
+            IsEdited = true;
+            ChannelSelectionReady?.Invoke(this, EventArgs.Empty);
+        }
+
+        /// <summary>
+        /// 選択した機器とチャンネルを保存し、本体にモジュールの作り直しを通知する
+        /// </summary>
+        public bool SaveMapEditorSetting()
+        {
+            RealTimeLoggingMainController rt = MainController.RTMainController;
+            if (rt == null || ChannelRepository == null)
+            {
+                return true;
+            }
+            List<string> uuids = mProductInfo.Select(p => ((BRILAVEL.GENNECT.Communication.ConnectionLan)p["connection"]).Uuid).ToList();
+            rt.Instruments = RepositoryView.LanRepository.Where(l => !l.IsEmpty && uuids.Contains(l.Uuid)).ToList();
+            rt.UpdateProduct(mProductInfo);
+            rt.UpdateSelectedChannels(ChannelRepository.GetAllChecked());
+            if (SystemManager != null)
+            {
+                rt.SaveInstrumentsChannels(SystemManager);
+            }
+            rt.UpdateInstrumentsChannels();
+            return true;
+        }
+    }
+}

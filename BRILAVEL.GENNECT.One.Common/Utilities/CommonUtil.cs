@@ -1,0 +1,67 @@
+using System;
+using System.IO;
+using System.Linq;
+using System.Reflection;
+using System.Runtime.Serialization;
+using System.Runtime.Serialization.Json;
+using System.Text;
+
+namespace BRILAVEL.GENNECT.One.Common.Utilities
+{
+    /// <summary>Small helpers for parsing and comparing.</summary>
+    public static class CommonUtil
+    {
+        /// <summary>Splits the text and trims every part.</summary>
+        public static string[] SplitTrim(string text, char[] separators, StringSplitOptions options = StringSplitOptions.None)
+        {
+            if (text == null) return new string[0];
+            string[] parts = text.Split(separators, StringSplitOptions.None).Select(s => s.Trim()).ToArray();
+            return options == StringSplitOptions.RemoveEmptyEntries ? parts.Where(s => s.Length > 0).ToArray() : parts;
+        }
+
+        /// <summary>
+        /// True when every public property of a equals that of b; with b null, true when a is null
+        /// or holds nothing (every property null or an empty string).
+        /// </summary>
+        public static bool ComparePropertiesTo(this object a, object b)
+        {
+            if (a == null) return b == null;
+            PropertyInfo[] props = a.GetType().GetProperties(BindingFlags.Public | BindingFlags.Instance)
+                .Where(p => p.CanRead && p.GetIndexParameters().Length == 0).ToArray();
+            if (b == null)
+                return props.All(p => { object v = p.GetValue(a, null); return v == null || (v is string && ((string)v).Length == 0); });
+            if (a.GetType() != b.GetType()) return false;
+            return props.All(p => Equals(p.GetValue(a, null), p.GetValue(b, null)));
+        }
+
+        /// <summary>A deep copy of a [Serializable] object graph (binary serialization).</summary>
+        public static T DeepClone<T>(this T src)
+        {
+            if (src == null) return default(T);
+            using (var ms = new MemoryStream())
+            {
+                var bf = new System.Runtime.Serialization.Formatters.Binary.BinaryFormatter();
+                bf.Serialize(ms, src);
+                ms.Position = 0;
+                return (T)bf.Deserialize(ms);
+            }
+        }
+
+        /// <summary>An object of the given DataContract type read from JSON; null when the JSON does not fit.</summary>
+        public static object GetJsonObject(Type type, string json)
+        {
+            if (type == null || string.IsNullOrEmpty(json)) return null;
+            try
+            {
+                using (var ms = new MemoryStream(Encoding.UTF8.GetBytes(json)))
+                {
+                    return new DataContractJsonSerializer(type, new DataContractJsonSerializerSettings { UseSimpleDictionaryFormat = true }).ReadObject(ms);
+                }
+            }
+            catch (SerializationException)
+            {
+                return null;
+            }
+        }
+    }
+}

@@ -1,0 +1,51 @@
+// Stand-in for OxyPlot.WindowsForms.PlotView (package not served): a plain control that holds the
+// PlotModel it is given and shows its title and series names; it does not render the plot.
+using System.Drawing;
+using System.Linq;
+using System.Windows.Forms;
+
+namespace OxyPlot.WindowsForms
+{
+    public class PlotView : Control
+    {
+        private PlotModel mModel;
+
+        public PlotModel Model
+        {
+            get { return mModel; }
+            set { mModel = value; InvalidatePlot(true); }
+        }
+
+        public PlotModel ActualModel
+        {
+            get { return mModel; }
+        }
+
+        public Cursor PanCursor { get; set; }
+        public Cursor ZoomHorizontalCursor { get; set; }
+        public Cursor ZoomRectangleCursor { get; set; }
+        public Cursor ZoomVerticalCursor { get; set; }
+
+        public void InvalidatePlot(bool updateData)
+        {
+            Invalidate();
+        }
+
+        protected override void OnPaint(PaintEventArgs e)
+        {
+            base.OnPaint(e);
+            if (mModel == null) return;
+            string text = (mModel.Title ?? "") + "\n" + string.Join("\n", mModel.Series.Select(s => s.Title ?? s.GetType().Name));
+            e.Graphics.DrawString(text, Font, Brushes.Black, 4, 4);
+        }
+    }
+
+    /// <summary>Converts a mouse location to an OxyPlot screen point.</summary>
+    public static class ConverterExtensions
+    {
+        public static ScreenPoint ToScreenPoint(this Point p)
+        {
+            return new ScreenPoint(p.X, p.Y);
+        }
+    }
+}

@@ -1,0 +1,164 @@
+using System;
+using System.Collections.Generic;
+using System.Globalization;
+using System.IO;
+using System.Linq;
+using System.Threading;
+using System.Windows.Forms;
+using BRILAVEL.GENNECT.Communication;
+using BRILAVEL.GENNECT.One.Common.Model;
+using GENNECTXHelper;
+using InstrumentStandIn;
+using MonitoringLibrary;
+using MonitoringLibrary.XAccess;
+using MonitoringLibrary.XController;
+using MonitoringLibrary.XHelper;
+using Xunit;
+
+namespace MonitoringLibrary.Tests
+{
+    /// <summary>The host window as 008's FormMDI is to the factories: it receives the controllers.</summary>
+    public class HostView : Form, IView
+    {
+        public List<IController> Controllers { get; } = new List<IController>();
+
+        public void AddController(IController controller)
+        {
+            Controllers.Add(controller);
+        }
+    }
+
+    [Collection("ui")]
+    public class MonitoringTests : IDisposable
+    {
+        private static readonly string PluginDir = Path.Combine(Path.GetDirectoryName(Application.ExecutablePath), "plugin");
+        private static readonly string SuitePluginDir = Path.GetFullPath(Path.Combine(Path.GetDirectoryName(typeof(MonitoringTests).Assembly.Location), "../../../../out/plugin"));
+
+        private readonly InstrumentServer mInstrument;
+        private readonly HostView mView;
+
+        public MonitoringTests()
+        {
+            // The plug-in folder beside the program, filled with the suite's built plug-ins.
+            Directory.CreateDirectory(PluginDir);
+            if (Directory.Exists(SuitePluginDir))
+            {
+                foreach (string dll in Directory.GetFiles(SuitePluginDir, "*.dll"))
+                {
+                    string target = Path.Combine(PluginDir, Path.GetFileName(dll));
+                    if (!File.Exists(target)) File.Copy(dll, target);
+                }
+            }
+            mInstrument = new InstrumentServer("LR8450", "250101001", "CH1:Voltage:V:1.5,CH2:Temperature:degC:25", 0);
+            mInstrument.Start();
+            Settings_BrilavelCommunicationLib.Default.ScanAddresses = "127.0.0.1";
+            Settings_BrilavelCommunicationLib.Default.jsonPortDefine = "{\"ports\":[{\"model\":\"LR8450\",\"port\":" + mInstrument.Port + "}]}";
+            mView = new HostView();
+        }
+
+        public void Dispose()
+        {
+            mInstrument.Stop();
+            mView.Dispose();
+        }
+
+        private MainViewController CreateMainController()
+        {
+            new FactoryMainView().Initialize(mView);
+            return mView.Controllers.OfType<MainViewController>().Last();
+        }
+
+        private static void WaitFor(Func<bool> done)
+        {
+            DateTime limit = DateTime.Now.AddSeconds(15);
+            while (!done() && DateTime.Now < limit)
+            {
+                Application.DoEvents();
+                Thread.Sleep(20);
+            }
+        }
+
+        [Fact]
+        public void PluginManager_LoadsThePluginsOfThePluginFolder()
+        {
+            var expected = new Dictionary<string, string> { { "PBattery.dll", "battery" }, { "PGeneral.dll", "general" }, { "PLogging.dll", "logging" }, { "PPDF.dll", "pdf" } }
+                .Where(p => File.Exists(Path.Combine(PluginDir, p.Key))).Select(p => p.Value).ToList();
+            var manager = new PluginManager();
+
+            manager.InitUpdatePlugins();
+
+            List<string> names = manager.mPdefinePlugins.Select(p => p.Metadata.Name).ToList();
+            Assert.Subset(new HashSet<string>(names), new HashSet<string>(expected));
+            foreach (PluginItem item in manager.PluginItemCollection.DicDefine.Values)
+            {
+                Assert.False(string.IsNullOrEmpty(item.Name));
+            }
+        }
+
+        [Fact]
+        public void LanScan_FindsTheInstrumentOnThisMachine()
+        {
+            MainViewController controller = CreateMainController();
+            bool updated = false;
+            controller.Model.RepositoryInterface.LanUpdator.LanRepositoryUpdated += (s, e) => updated = true;
+
+            controller.Execute(controller.CommandStartLanScan, new Dictionary<string, object> { { "isConsoleCall", false } }, null);
+            WaitFor(() => updated);
+
+            LanInterface lan = controller.Model.RepositoryInterface.LanRepository.Single(l => !l.IsEmpty);
+            Assert.Equal("LR8450", lan.Instrument);
+            Assert.Equal("250101001", lan.Serial);
+            Assert.Equal("127.0.0.1", lan.Ip);
+            Assert.Equal(mInstrument.Port.ToString(), lan.Port);
+            Assert.Equal(ELanReadyState.Discovered, lan.ReadyState);
+        }
+
+        [Fact]
+        public void Monitor_DeliversTheValueOfTheSelectedChannel()
+        {
+            MainViewController main = CreateMainController();
+            new FactoryRealTimeLogging().Initialize(mView, main);
+            RealTimeLoggingMainController controller = mView.Controllers.OfType<RealTimeLoggingMainController>().Last();
+            mView.Show();
+            var products = new ProductList();
+            products.AddProduct("BRILAVEL", "LR8450", "250101001", "V1.00",
+                new ConnectionLan("127.0.0.1", mInstrument.Port.ToString(), Guid.NewGuid().ToString(), "", "LR8450", false),
+                new Dictionary<string, object> { { "channels", new Dictionary<string, string> { { "CH1", "Voltage" } } } });
+            var configuration = new Dictionary<string, object>
+            {
+                { "intervalMs", 1000 }, { "intervalMonitorMs", 200 }, { "duration", TimeSpan.Zero }, { "devideCount", 0L },
+                { "timeoutConnect", 1000 }, { "timeoutReceive", 1000 },
+            };
+            List<Dictionary<string, object>> qmeas = null;
+            controller.MeasurementNotify += p => qmeas = ((QmeasCompletedEventArgs)p["QmeasCompletedEventArgs"]).Qmeas;
+
+            controller.SetProducts(products, configuration, main);
+            controller.QMeasStart();
+            WaitFor(() => qmeas != null);
+            controller.QMeasStop(false);
+
+            Dictionary<string, object> ch1 = Assert.Single(qmeas);
+            Assert.Equal("CH1", ((Dictionary<string, string>)ch1["sensor"])["ch"]);
+            Assert.Equal("V", ch1["unit"]);
+            Assert.InRange(double.Parse((string)ch1["value"], CultureInfo.InvariantCulture), 1.35, 1.65);
+        }
+
+        [Fact]
+        public void SaveLog_WritesTheOperationsCountedSinceTheLastSave()
+        {
+            MainViewController controller = CreateMainController();
+            AppGlobalVariable.LogOperation = null;
+            AppGlobalVariable.UpdateOperation("function_map_editor");
+            AppGlobalVariable.UpdateOperation("function_map_editor");
+
+            controller.Execute(controller.CommandSaveLog, new Dictionary<string, object> { { "productversion", "1.0" } }, null);
+
+            var log = new LogManager("1.0");
+            log.Load();
+            var operation = Assert.Single(log._Log.Log.LogOperationSummary);
+            Assert.Equal("function_map_editor", operation.Type);
+            Assert.Equal("2", operation.Count);
+            Assert.Empty(AppGlobalVariable.LogOperation);
+        }
+    }
+}
