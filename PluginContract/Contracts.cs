@@ -124,7 +124,6 @@ namespace PluginContract
     [Flags]
     public enum EPluginInterface
     {
-        None = 0,
         File = 1,
         Folder = 2,
         USB = 4,
@@ -137,10 +136,10 @@ namespace PluginContract
         public List<string> SupportDevicve { get; set; } = new List<string>();
     }
 
-    /// <summary>Options the host hands to every plug-in call.</summary>
+    /// <summary>Options the host hands to every plug-in call (Lang: two-letter ISO name, as CommonUtility.GetIsoLanguageName).</summary>
     public class PCommonOpt
     {
-        public string Lang { get; set; } = "en-US";
+        public string Lang { get; set; } = "en";
         public string Decimal { get; set; } = ".";
         public string Separator { get; set; } = ",";
     }

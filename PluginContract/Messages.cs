@@ -6,7 +6,6 @@ namespace PluginContract
     public enum EPMessageType
     {
         Information = 0,
-        MESSAGE_PLUGIN_INFORMATION = Information,
         Warning = 1,
         WARNING = Warning,
         Alert = Warning,

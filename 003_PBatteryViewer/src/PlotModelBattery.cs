@@ -252,7 +252,7 @@ namespace PBatteryViewer
             Battery battery = property.Battery;
             if (battery == null) return color;
 
-            ColorSet color_set = battery.Color;
+            Battery.BColor color_set = battery.Color;
             if (color_set == null) return color;
 
             switch (view_parameter)

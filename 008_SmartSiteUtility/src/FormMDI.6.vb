@@ -435,7 +435,7 @@ Partial Public Class FormMDI
             Return
         End If
 
-        If Me.mMainController.IsExternalCommunicationRunning(MainViewController.CommSubFeatureType.MapEditor) Then
+        If Me.mMainController.IsExternalCommunicationRunning(MainViewController.CommSubFeatureType.Map) Then
             Return
         End If
 

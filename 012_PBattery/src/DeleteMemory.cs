@@ -64,6 +64,7 @@ namespace PBattery
                     {
                         return bRet;
                     }
+                    _deleted.Add(BatteryConst.GetUnitNameSys(e_mem));
                 }
             }
             catch (Exception ee)

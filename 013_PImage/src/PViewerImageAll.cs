@@ -80,7 +80,7 @@ namespace PImage
                 foreach (CommonHeader chTemp in lcHeader)
                 {
                     string strImageFilePath = "";
-                    if(CommonHeaderUtility.GetDataFileList(EDataGroupDB.Default, chTemp.Folder, out _, out List<string> lstDataFile))
+                    if(CommonHeaderUtility.GetDataFileList(CommonHeaderUtility.GetDataGroup(chTemp.Type), chTemp.Folder, out _, out List<string> lstDataFile))
                     {
                         strImageFilePath = lstDataFile[0];
 

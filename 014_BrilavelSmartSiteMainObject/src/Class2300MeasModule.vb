@@ -546,8 +546,7 @@ ExitTryReadCif:
 
     Public ReadOnly Property RecClassSize(Optional ByVal RecordMode As Integer = -1) As Integer
         Get
-            Dim IDs As Integer() = Me.RecClassID(RecordMode)
-            Return H2300.GetClassSize(IDs, IDs.GetLength(0))
+            Return H2300.GetClassSize(Me.RecClassID(RecordMode), Me.RecMember(RecordMode).GetLength(0))
         End Get
     End Property
 
@@ -894,7 +893,7 @@ ExitTryReadCif:
                 End If
                 CurrentDateTime = AlarmDate
                 If BaseHrpFolder = "" Then
-                    CurrentFolder = ClassRecMan.GetRecFolderEveryComModule(Parent, ClassRecMan.CurrentRecFolder(True))
+                    CurrentFolder = ClassRecMan.GetRecFolderEveryComModule(Parent, ClassRecMan.RecordDataPath(True))
                 Else
                     CurrentFolder = BaseHrpFolder
                 End If

@@ -31,7 +31,7 @@ Public Class Class2300MemoryBlockParser
     Public Shared Function ReadOneBlock(ByVal MeasModule As Class2300MeasModule, ByVal Block As MemoryStream, ByVal GetTime As Integer, ByRef BlockSectNo As Integer) As List(Of H2300.ClassMeasAssmbly)
         Dim RetVal As New List(Of H2300.ClassMeasAssmbly)
         Dim ClassID As Byte
-        ClassID = CByte(MeasModule(-1))
+        ClassID = CByte(MeasModule.RecClassID(-1))
         Dim ModuleID As Integer
         ModuleID = MeasModule.ModuleID
 

@@ -12,6 +12,8 @@ Imports Brilavel.SmartSite.ModuleMeasMember
 Public Class Class230x
     Inherits Class2300MeasModule
 
+    Private LowPower As Module230x.ClassLowPower
+
 
     Public Sub New(ByVal Manager As ClassModuleManager, ByVal ModuleType As Integer, ByVal ModuleID As Integer, _
                                        ByVal ComModule As ClassComModule, ByVal fNewCreate As Boolean)

@@ -8,6 +8,8 @@ Imports Brilavel.SmartSite.MainObject.My.Resources
 
 Public Class Class2341 : Inherits Class2300MeasModule
 
+    Private Setting2341 As Module2341.ClassSetting2341
+
     Public Sub New(ByVal Manager As ClassModuleManager, ByVal ModuleType As Integer, ByVal ModuleID As Integer, ByVal ComModule As ClassComModule _
                      , ByVal fNewCreate As Boolean)
         MyBase.New(Manager, ModuleType, ModuleID, ComModule, fNewCreate)

@@ -5,6 +5,12 @@ Imports Brilavel.SmartSite.Lib
 Public Class Class2342
     Inherits Class2300MeasModule
 
+    Private Setting2342 As Module2342.ClassSetting2342
+    ''' <summary>通信関数の戻り値</summary>
+    Public Enum CommStatusEnum As Integer
+        Success = CommDriver.COMM_OK
+    End Enum
+
     'Handler DefineS
     Sub New(ByVal Manager As ClassModuleManager, ByVal ModuleType As Integer, ByVal ModuleID As Integer, _
             ByVal ComModule As ClassComModule, ByVal fNewCreate As Boolean)

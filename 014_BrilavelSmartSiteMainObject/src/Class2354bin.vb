@@ -245,10 +245,10 @@ EndSub:
 
     Private Function MakeCsvFile(iTime As Integer, mSetting As classMSetting, baseHrpFolder As String, ByRef strErr As String) As Boolean
         Dim sFile As String
-        sFile = Path.Combine(CFSetting.Setting.RecFolder, GetDataFileName(mSetting.CommID, mSetting.ModuleID, iTime, phaseOK:=False))
+        sFile = Path.Combine(CFSetting.Setting.RecFolder, GetDataFileName(mSetting.CommID, mSetting.ModuleID, iTime, fCsvFile:=False))
 
         Dim strHrpFile As String
-        strHrpFile = Path.Combine(baseHrpFolder, GetDataFileName(mSetting.CommID, mSetting.ModuleID, iTime, phaseOK:=True))
+        strHrpFile = Path.Combine(baseHrpFolder, GetDataFileName(mSetting.CommID, mSetting.ModuleID, iTime, fCsvFile:=True))
 
         ' A day with no source file is not an error.
         If Not File.Exists(sFile) Then  ' nodata 
@@ -302,9 +302,9 @@ EndSub:
     ''' </summary>
     Private Function MakeAlarmFile(iTime As Integer, mSetting As classMSetting, baseHrpFolder As String, ByRef strErr As String) As Boolean
         Dim sFile As String
-        sFile = Path.Combine(CFSetting.Setting.RecFolder, GetAlarmFileName(mSetting.CommID, mSetting.ModuleID, iTime, phaseOK:=False))
+        sFile = Path.Combine(CFSetting.Setting.RecFolder, GetAlarmFileName(mSetting.CommID, mSetting.ModuleID, iTime, fCsvFile:=False))
         Dim dstAlarm As String
-        dstAlarm = Path.Combine(baseHrpFolder, GetAlarmFileName(mSetting.CommID, mSetting.ModuleID, iTime, phaseOK:=True))
+        dstAlarm = Path.Combine(baseHrpFolder, GetAlarmFileName(mSetting.CommID, mSetting.ModuleID, iTime, fCsvFile:=True))
 
         Dim dstWave As String = baseHrpFolder & "\"
 

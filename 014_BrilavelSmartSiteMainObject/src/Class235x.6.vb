@@ -209,7 +209,7 @@ Partial Public Class Class235x
 
                     ' Exit For leaves only this channel's wave loop, so a missing or unsaved wave
                     ' moves on to the next channel without being cleared.
-                    If Data Is Nothing OrElse WC.MeasModule.MakeWVFile(Data, "") = 0 Then Exit For
+                    If Data Is Nothing OrElse CType(WC.MeasModule, Class2321).MakeWVFile(Data, "") = 0 Then Exit For
 
                     'データバッファから波形データを消去する
                     '-------------------------------

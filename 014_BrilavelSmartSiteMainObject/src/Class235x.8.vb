@@ -32,6 +32,11 @@ Partial Public Class Class235x
     ''' <summary>メール送信先の最大数。アラーム種別ではこれより小さい値が測定値アラーム</summary>
     Public Const MAX_SEND_ADR As Integer = 16
 
+    ''' <summary>2300 クラスID</summary>
+    Public Enum EnumClass235x As Byte
+        classClass2300Record = H2300.CLASSID_RECORD
+    End Enum
+
     ''' <summary>通信関数の戻り値</summary>
     Public Enum ICOM As Integer
         ERR = 0

@@ -79,6 +79,7 @@ Public Class ClassAlarmManager
     Private AlarmOptionData As ClassAlarmOptionSoltetia
 
     Partial Private Class ClassOut2342CH
+        Private Obj As Class2342
         Private ChIndex As Integer
         Private fOutAnd As Boolean
         Private ReservedOutValue As Boolean
@@ -377,19 +378,19 @@ Public Class ClassAlarmManager
     'アラームハンドル　実処理
     Private Sub AlarmOccurFunc(ByVal sender As ClassMeasMember, ByVal Value As Single,
                                ByVal LoValue As Single, ByVal HiValue As Single, ByVal OccurDate As Date)
-        AlarmOccurMeas(sender, Value, "", LoValue, HiValue, OccurDate, ClassAlarmData.AlarmTypeItem.Measure_Hi_Lo)
+        AlarmOccurMeas(sender, Value, "", LoValue, HiValue, OccurDate, ClassAlarmData.AlarmTypeItem.MEAS)
     End Sub
 
     'アラームハンドル　実処理
     'logic不要（文字表示あり）版
     Private Sub AlarmOccurMonitoringFunc(ByVal sender As ClassMeasMember, ByVal Value As Single, ByVal strValue As String,
                                ByVal LoValue As Single, ByVal HiValue As Single, ByVal OccurDate As Date)
-        AlarmOccurMeas(sender, Value, strValue, LoValue, HiValue, OccurDate, ClassAlarmData.AlarmTypeItem.Measure_Hi_Lo)
+        AlarmOccurMeas(sender, Value, strValue, LoValue, HiValue, OccurDate, ClassAlarmData.AlarmTypeItem.MEAS)
     End Sub
     'アラームハンドル　実処理
     Private Sub NearAlarmOccurFunc(ByVal sender As ClassMeasMember, ByVal Value As Single,
                                    ByVal NearLoValue As Single, ByVal NearHiValue As Single, ByVal OccurDate As Date)
-        AlarmOccurMeas(sender, Value, "", NearLoValue, NearHiValue, OccurDate, ClassAlarmData.AlarmTypeItem.Measure_NearHi_NearLo)
+        AlarmOccurMeas(sender, Value, "", NearLoValue, NearHiValue, OccurDate, ClassAlarmData.AlarmTypeItem.NEAR_MEAS)
     End Sub
 
     'メンバーアラーム実処理　注意、通常アラーム関係なく処理
@@ -440,10 +441,10 @@ Public Class ClassAlarmManager
     End Sub
 
     Private Sub AlarmRecoveryFunc(ByVal sender As ClassMeasMember, ByVal RecoveryDate As Date)
-        AlarmRecoveryMeas(sender, RecoveryDate, ClassAlarmData.AlarmTypeItem.Measure_Hi_Lo)
+        AlarmRecoveryMeas(sender, RecoveryDate, ClassAlarmData.AlarmTypeItem.MEAS)
     End Sub
     Private Sub NearAlarmRecoveryFunc(ByVal sender As ClassMeasMember, ByVal RecoveryDate As Date)
-        AlarmRecoveryMeas(sender, RecoveryDate, ClassAlarmData.AlarmTypeItem.Measure_NearHi_NearLo)
+        AlarmRecoveryMeas(sender, RecoveryDate, ClassAlarmData.AlarmTypeItem.NEAR_MEAS)
     End Sub
 
     'メンバーアラーム復帰　実処理　注意、通常アラーム関係なく処理
@@ -492,7 +493,7 @@ Public Class ClassAlarmManager
         Next
 
         Dim alarm As New ClassAlarmData(ComModule)
-        alarm.AlarmType = ClassAlarmData.AlarmTypeItem.CommError
+        alarm.AlarmType = ClassAlarmData.AlarmTypeItem.COMERROR
         alarm.AlarmDate = OccurDate
         alarm.RecoveryDate = Date.MinValue
         alarm.RecognizedDate = Date.MinValue
@@ -548,14 +549,14 @@ Public Class ClassAlarmManager
 
         'List の中に該当データがあるならば削除Queueに移す
         For Each a As ClassAlarmData In AlarmList
-            If a.AlarmModule Is MeasModule AndAlso a.AlarmType = ClassAlarmData.AlarmTypeItem.MeasNotExistAlarm Then
+            If a.AlarmModule Is MeasModule AndAlso a.AlarmType = ClassAlarmData.AlarmTypeItem.NOT_EXIST Then
                 RemoveAlarm(a) '復帰、未認識を記録
                 Exit For
             End If
         Next
 
         Dim alarm As New ClassAlarmData(MeasModule) '自動でMeasID などセットされる
-        alarm.AlarmType = ClassAlarmData.AlarmTypeItem.MeasNotExistAlarm
+        alarm.AlarmType = ClassAlarmData.AlarmTypeItem.NOT_EXIST
         alarm.AlarmDate = Now
         alarm.RecoveryDate = Date.MinValue
         alarm.RecognizedDate = Date.MinValue
@@ -579,7 +580,7 @@ Public Class ClassAlarmManager
     Public Sub AlarmMeasExist(ByVal MeasModule As ClassMeasModule)
         Dim a As ClassAlarmData = Nothing
         For Each o As ClassAlarmData In AlarmList
-            If o.AlarmModule Is MeasModule AndAlso o.AlarmType = ClassAlarmData.AlarmTypeItem.MeasNotExistAlarm Then
+            If o.AlarmModule Is MeasModule AndAlso o.AlarmType = ClassAlarmData.AlarmTypeItem.NOT_EXIST Then
                 a = o
                 Exit For
             End If
@@ -608,7 +609,7 @@ Public Class ClassAlarmManager
 
         'List の中に該当データがあるならば削除する
         For Each a As ClassAlarmData In AlarmList
-            If a.AlarmMember Is Member AndAlso a.AlarmType = ClassAlarmData.AlarmTypeItem.WaveTrigger Then
+            If a.AlarmMember Is Member AndAlso a.AlarmType = ClassAlarmData.AlarmTypeItem.TRIGGER Then
                 RemoveAlarm(a)
                 Exit For
             End If
@@ -616,7 +617,7 @@ Public Class ClassAlarmManager
 
         Dim alarm As New ClassAlarmData(Member)
         With alarm
-            .AlarmType = ClassAlarmData.AlarmTypeItem.WaveTrigger
+            .AlarmType = ClassAlarmData.AlarmTypeItem.TRIGGER
             .AlarmDate = Trig.AlarmDate
             .Value = Trig.WaveTriggerType
             .LoValue = Trig.WaveAreaNo
@@ -767,7 +768,7 @@ Public Class ClassAlarmManager
     End Sub
 
     Public Function GetWaveFileName(ByVal a As ClassAlarmData, Optional ByVal fMsg As Boolean = True) As List(Of String)
-        If a.AlarmType <> ClassAlarmData.AlarmTypeItem.WaveTrigger Then Return Nothing
+        If a.AlarmType <> ClassAlarmData.AlarmTypeItem.TRIGGER Then Return Nothing
         ' Value holds the trigger type and LoValue the area number, as stored by AlarmWaveTrigger.
         Dim WaveList As List(Of String) = DirectCast(a.AlarmMember.Parent, Class2321).GetWaveFile(a.AlarmMember, a.AlarmDate, CUShort(a.Value), CInt(a.LoValue))
         If WaveList Is Nothing OrElse WaveList.Count < 1 Then
@@ -783,7 +784,7 @@ Public Class ClassAlarmManager
     End Function
 
     Public Sub OpenWaveViewer(ByVal a As ClassAlarmData, Optional ByVal fMsg As Boolean = True)
-        If a.AlarmType <> ClassAlarmData.AlarmTypeItem.WaveTrigger Then Exit Sub
+        If a.AlarmType <> ClassAlarmData.AlarmTypeItem.TRIGGER Then Exit Sub
         Try
             Dim WaveList As List(Of String) = GetWaveFileName(a, fMsg)
             If WaveList Is Nothing OrElse WaveList.Count < 1 Then Exit Sub
@@ -813,7 +814,7 @@ Public Class ClassAlarmManager
     '全てのOkaecrアラームが認識されたかどうかを調べる
     Private Function IsAllComErrorAlarmRecognized() As Boolean
         For Each a As ClassAlarmData In AlarmList
-            If ((a.AlarmType = ClassAlarmData.AlarmTypeItem.CommError) OrElse (a.AlarmType = ClassAlarmData.AlarmTypeItem.MeasNotExistAlarm)) AndAlso
+            If ((a.AlarmType = ClassAlarmData.AlarmTypeItem.COMERROR) OrElse (a.AlarmType = ClassAlarmData.AlarmTypeItem.NOT_EXIST)) AndAlso
                (a.RecognizedDate = Date.MinValue) Then Return False
         Next
         Return True
@@ -840,7 +841,7 @@ Public Class ClassAlarmManager
         GetAlarmStatus = EnumAlarmStatus.Normal
         AlarmMeasValue = Member.MeasValue
         For Each a As ClassAlarmData In AlarmList
-            If (a.AlarmType = ClassAlarmData.AlarmTypeItem.Measure_Hi_Lo) AndAlso (a.AlarmMember Is Member) Then
+            If (a.AlarmType = ClassAlarmData.AlarmTypeItem.MEAS) AndAlso (a.AlarmMember Is Member) Then
                 If a.RecognizedDate = Date.MinValue Then GetAlarmStatus = GetAlarmStatus Or EnumAlarmStatus.UnRecognizing
                 If a.RecoveryDate = Date.MinValue Then GetAlarmStatus = GetAlarmStatus Or EnumAlarmStatus.Occur
                 AlarmMeasValue = a.Value
@@ -853,7 +854,7 @@ Public Class ClassAlarmManager
     Public Function GetErrorStatus(ByVal MeasModule As ClassMeasModule) As EnumAlarmStatus
         GetErrorStatus = EnumAlarmStatus.Normal
         For Each a As ClassAlarmData In AlarmList
-            If (a.AlarmType = ClassAlarmData.AlarmTypeItem.MeasNotExistAlarm) AndAlso (a.AlarmModule Is MeasModule) Then
+            If (a.AlarmType = ClassAlarmData.AlarmTypeItem.NOT_EXIST) AndAlso (a.AlarmModule Is MeasModule) Then
                 If a.RecognizedDate = Date.MinValue Then GetErrorStatus = GetErrorStatus Or EnumAlarmStatus.UnRecognizing
                 ' A recovered entry can report only UnRecognizing.
                 If a.RecoveryDate <> Date.MinValue Then Exit For
@@ -867,7 +868,7 @@ Public Class ClassAlarmManager
     Public Function GetErrorStatus(ByVal ComModule As ClassComModule) As EnumAlarmStatus
         GetErrorStatus = EnumAlarmStatus.Normal
         For Each a As ClassAlarmData In AlarmList
-            If (a.AlarmType = ClassAlarmData.AlarmTypeItem.CommError) AndAlso (a.ErrorComModule Is ComModule) Then
+            If (a.AlarmType = ClassAlarmData.AlarmTypeItem.COMERROR) AndAlso (a.ErrorComModule Is ComModule) Then
                 If a.RecognizedDate = Date.MinValue Then GetErrorStatus = GetErrorStatus Or EnumAlarmStatus.UnRecognizing
                 If a.RecoveryDate <> Date.MinValue Then Exit For
                 GetErrorStatus = GetErrorStatus Or EnumAlarmStatus.Occur
@@ -883,7 +884,7 @@ Public Class ClassAlarmManager
         ' Recognized Hi/Lo alarms whose member no longer has alarms enabled would never get a
         ' recovery event, so they are closed here.
         For Each a As ClassAlarmData In AlarmList
-            If (a.AlarmType = ClassAlarmData.AlarmTypeItem.Measure_Hi_Lo) _
+            If (a.AlarmType = ClassAlarmData.AlarmTypeItem.MEAS) _
             AndAlso (a.RecognizedDate <> Date.MinValue) _
             AndAlso (a.AlarmMember.AlarmEnabled = False) Then
                 Call RecoveryList.Add(a)
@@ -936,7 +937,7 @@ Public Class ClassAlarmManager
             ' Only alarms recognized with a real time repeat. FromOADate(0) means marked, not
             ' acknowledged. With ReAlarmInterval 300, an alarm recognized at 10:00:00 fires again
             ' on the first tick at or after 10:05:00.
-            If (a.AlarmType = ClassAlarmData.AlarmTypeItem.Measure_Hi_Lo) _
+            If (a.AlarmType = ClassAlarmData.AlarmTypeItem.MEAS) _
             AndAlso (a.RecognizedDate <> Date.MinValue) _
             AndAlso (a.RecognizedDate <> Date.FromOADate(0)) _
             AndAlso (CInt(DateDiff(DateInterval.Second, a.RecognizedDate, Now)) >= ss.ReAlarmInterval) Then
@@ -970,7 +971,7 @@ Public Class ClassAlarmManager
                 '  モジュール変更：．Removing　からAddAlarm(ComID, ModuleID) 呼ばれる
                 '  Zero変更　　　：．UpdateSettingからAddAlarm(ComID, ModuleID) 呼ばれる
                 Dim alarm As New ClassAlarmData(a.AlarmModule)
-                alarm.AlarmType = ClassAlarmData.AlarmTypeItem.Information
+                alarm.AlarmType = ClassAlarmData.AlarmTypeItem.COMMENT
                 alarm.AlarmDate = a.AlarmDate
                 alarm.RecoveryDate = a.PowerRecoveryDate
                 alarm.RecognizedDate = Date.FromOADate(0)
@@ -1174,7 +1175,7 @@ Public Class ClassAlarmManager
                         End If
                     End If
                 End If
-            ElseIf a.AlarmType = ClassAlarmData.AlarmTypeItem.CommError Then
+            ElseIf a.AlarmType = ClassAlarmData.AlarmTypeItem.COMERROR Then
                 Com = Me.SystemManager.GetComModule(a.ComID)
                 If Com IsNot Nothing Then
                     a.SetAlarmObject(Com)
@@ -1364,15 +1365,15 @@ Public Class ClassAlarmManager
                     tw.Write("," + a.rpID)
                     tw.Write("," + a.rpModuleComment)
                     tw.Write("," + a.rpAlarmComment)
-                    If (a.AlarmType = ClassAlarmData.AlarmTypeItem.Measure_Hi_Lo) _
-                        OrElse (a.AlarmType = ClassAlarmData.AlarmTypeItem.Measure_NearHi_NearLo) Then
+                    If (a.AlarmType = ClassAlarmData.AlarmTypeItem.MEAS) _
+                        OrElse (a.AlarmType = ClassAlarmData.AlarmTypeItem.NEAR_MEAS) Then
                         ' A logic member whose value is 3.4E+38F is written as "1".
                         If a.Value = 3.4E+38F AndAlso a.AlarmMember.IsLogic Then
                             tw.Write(",1")
                         Else
                             tw.Write("," + a.rpAlarmValueString)
                         End If
-                    ElseIf (a.AlarmType = ClassAlarmData.AlarmTypeItem.WaveTrigger) AndAlso (a.HiValue <> 3.4E+38F) Then
+                    ElseIf (a.AlarmType = ClassAlarmData.AlarmTypeItem.TRIGGER) AndAlso (a.HiValue <> 3.4E+38F) Then
                         '2300/2320
                         Dim s1 As String = ""
                         Dim s2 As String = ""
@@ -1581,7 +1582,7 @@ Public Class ClassAlarmManager
             End Try
         End If
         For Each a As ClassAlarmData In l
-            If a.AlarmType = ClassAlarmData.AlarmTypeItem.Measure_Hi_Lo Then
+            If a.AlarmType = ClassAlarmData.AlarmTypeItem.MEAS Then
                 OutEventFile(a, fOccur)
             End If
         Next

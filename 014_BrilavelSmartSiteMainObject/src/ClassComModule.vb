@@ -340,7 +340,7 @@ Public MustInherit Class ClassComModule
 
     Public MustOverride Function SaveFile() As Boolean Implements SysDefine.IModule.SaveFile, SysDefine.ISaveLoadObject.SaveFile
     Public MustOverride Sub Load(ByVal Node As Windows.Forms.TreeNode, ByVal fNewCreate As Boolean)
-    Public MustOverride ReadOnly Property ModuleComment() As String
+    Public MustOverride ReadOnly Property ModuleComment() As String Implements SysDefine.IModule.ModuleComment
     Public MustOverride Function AddMeasModule(ByVal ModuleType As Integer) As ClassMeasModule
     Public MustOverride Function IsMeasModuleCountMax() As Boolean
 

@@ -42,7 +42,7 @@ Public MustInherit Class ClassComServer
 
     Public MustOverride Function SaveFile() As Boolean Implements SysDefine.IModule.SaveFile
     Public MustOverride Sub Load(ByVal fNewCreate As Boolean)
-    Public MustOverride ReadOnly Property ModuleComment() As String
+    Public MustOverride ReadOnly Property ModuleComment() As String Implements SysDefine.IModule.ModuleComment
 
     Public ReadOnly Property FullName() As String Implements SysDefine.IModule.FullName
         Get

@@ -825,7 +825,7 @@ Public Class ClassFileMapTG
             ' コンフィグファイルをロード
             TempConfigData = _
                 CType(ModuleSystem.ObjectDeserialize(GetConfigFileName(path_name), _
-                                                     TempConfigData.GetType, ModuleSystem.SerializeType.XML), _
+                                                     TempConfigData.GetType), _
                       List(Of ClassTGMember))
             ' シリアライズ データ無し
             If TempConfigData Is Nothing Then

@@ -15,7 +15,7 @@ Partial Public MustInherit Class ClassMeasModule
     Public MustOverride ReadOnly Property InternalID As Long
     Public MustOverride Sub SetInternalID(ByVal id As Long)
     Public MustOverride ReadOnly Property Version As Integer
-    Public MustOverride ReadOnly Property ModuleComment() As String
+    Public MustOverride ReadOnly Property ModuleComment() As String Implements SysDefine.IModule.ModuleComment
     Public MustOverride ReadOnly Property IsNeedSendSetting As Boolean
 
     Public MustOverride Overloads Function SettingCheck(ByVal CommRes As Object, ByVal fToPC As Boolean, ByRef fResultSame As Boolean) As Integer
@@ -209,6 +209,7 @@ Partial Public MustInherit Class ClassMeasModule
     Public Enum DefaultUnitType
         Normal = 0
         ContainsSub = 1
+        Number = Normal     '定数表示(モジュールのデフォルト単位のみ)
     End Enum
     Overridable ReadOnly Property UnitType() As DefaultUnitType
         Get

@@ -12,6 +12,11 @@ Imports SmartSiteUtility
 Public Class ClassModuleManager
     Implements IDisposable
 
+    ''' <summary>記録・アラーム保存の判定に使うモジュール種別(2321 のバイナリ/アンプ形はどちらも 2321)</summary>
+    Public Const MODULE_TYPE_2321_BIN As Integer = SysDefine.MODULE_2321
+    Public Const MODULE_TYPE_2321_AMP As Integer = SysDefine.MODULE_2321
+    Public Const MODULE_TYPE_2354 As Integer = SysDefine.MODULE_2354
+
     Const TREE_INI As String = "tree.ini"
     Const TREE_XML As String = "tree.xml"
     Const UPDATE_MARK_FILE As String = "UpdateCompleted"
@@ -309,7 +314,7 @@ Public Class ClassModuleManager
         Try
             ' Any read or parse failure shows the message and returns Nothing. Callers treat that
             ' as no tree.
-            SaveData = CType(ModuleSystem.ObjectDeserialize(FileName, SaveData.GetType, CInt(ModuleSystem.en_SerializeType.SRLZ_XML)), StructSaveTree)
+            SaveData = CType(ModuleSystem.ObjectDeserialize(FileName, SaveData.GetType), StructSaveTree)
         Catch ex As Exception
             ' Show the exception's message.
             MessageBox.Show(ex.Message)
@@ -537,7 +542,7 @@ Public Class ClassModuleManager
 
     'XMLモジュールの復元
     Public Function DeserializeSetting(ByVal ModuleObj As SysDefine.IModule, ByVal SaveObjType As Type) As Object
-        Return ModuleSystem.ObjectDeserialize(Me.GetSettingFileName(ModuleObj), SaveObjType, ModuleSystem.en_SerializeType.SRLZ_XML)
+        Return ModuleSystem.ObjectDeserialize(Me.GetSettingFileName(ModuleObj), SaveObjType)
     End Function
 
     '設定ファイルが存在するかどうか。

@@ -180,7 +180,7 @@ Public Class ClassRecordCollection
                     '日付を作る
                     SelectedDay = TimeStamp(i).Day
                     SelectedYear = TimeStamp(i).Month
-                    CsvFolderPath = IO.Path.Combine(RecordManager.GetRecFolderEveryComModule(MeasModule.Parent, RecordManager(True)), "Y" & HL.ModuleString.getCEDateString(TimeStamp(i), True, True, False, False, "_"))
+                    CsvFolderPath = IO.Path.Combine(RecordManager.GetRecFolderEveryComModule(MeasModule.Parent, RecordManager.RecordDataPath(True)), "Y" & HL.ModuleString.getCEDateString(TimeStamp(i), True, True, False, False, "_"))
 
                     Try
                         ' Does nothing if the folder already exists.

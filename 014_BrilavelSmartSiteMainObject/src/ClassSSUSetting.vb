@@ -283,7 +283,7 @@ Public Module ModuleAppSetting
     ''' The result depends on the current login user, not on ManageModeSetting.fManageMode.
     ''' </summary>
     Public Function IsManageMode() As Boolean
-        Return ClassLoginUser.CurrentMode <> LoginUserType.None
+        Return ClassLoginUser.CurrentMode <> ClassLoginUser.EnumLoginMode.User
     End Function
 
     Public Function IsLoginMode() As Boolean

@@ -230,7 +230,7 @@ FILE_ERROR:
     End Sub
 
     Protected Overrides Function ShowSettingFormFunc() As DialogResult
-        Return ClassBridge.ShowSettingFormFunc(Me, SystemManager.InMapEditor, Brilavel.SmartSite.Page.enmMapTab.Measure)
+        Return ClassBridge.ShowSettingFormFunc(Me, SystemManager.InMapEditor, 0)
     End Function
 #End Region
 

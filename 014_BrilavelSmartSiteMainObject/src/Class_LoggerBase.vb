@@ -985,7 +985,7 @@ Public MustInherit Class Class_LoggerBase
                     '書き込み先フォルダ決定
                     If BaseHrpFolder = "" Then
                         'HrpPath
-                        folder = RecMan.GetRecFolderEveryComModule(Me.Parent, RecMan.RecordFolder(True))
+                        folder = RecMan.GetRecFolderEveryComModule(Me.Parent, RecMan.RecordDataPath(True))
                     Else
                         'RecFolder取得
                         folder = BaseHrpFolder

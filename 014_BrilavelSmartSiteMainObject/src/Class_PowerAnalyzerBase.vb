@@ -564,8 +564,7 @@ Public MustInherit Class Class_PowerAnalyzerBase
     ''' <remarks></remarks>
     ReadOnly Property RecClassSize(Optional ByVal RecordMode As Integer = -1) As Integer
         Get
-            Dim f() As Byte = Me.RecMemberEnabledInfo(RecordMode)
-            Return H2300.GetClassSize(f, f.GetLength(0))
+            Return H2300.GetClassSize(Me.RecClassID(RecordMode), Me.RecMember(RecordMode).GetLength(0))
         End Get
     End Property
     Public NotOverridable Overrides Sub SetRecordSetting(ByVal s As ModuleRecord.ClassRecordSetting)
@@ -948,7 +947,7 @@ Public MustInherit Class Class_PowerAnalyzerBase
                     RecYMD = RecYMD2
 
                     If BaseHrpFolder = "" Then
-                        Folder = rm.GetRecFolderEveryComModule(Me.Parent, rm.Get1DayRecord)
+                        Folder = rm.GetRecFolderEveryComModule(Me.Parent, rm.RecordDataPath(True))
                     Else
                         Folder = BaseHrpFolder
                     End If

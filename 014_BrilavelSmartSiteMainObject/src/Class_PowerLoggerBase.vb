@@ -41,7 +41,7 @@ Public MustInherit Class Class_PowerLoggerBase
     Protected Overrides Sub RemoveFunc()
         ' Inside the map editor the settings file is left in place. A failed delete is only
         ' logged.
-        If InMapEditor = False Then
+        If SystemManager.InMapEditor = False Then
             Try
                 System.IO.File.Delete(Me.GetAlarmSettingFileName)
             Catch ex As Exception
@@ -226,7 +226,7 @@ Public MustInherit Class Class_PowerLoggerBase
 
         ' Refused while the parent device is already busy, which keeps a command from being
         ' sent twice.
-        If StartAsyncComm(Device) = False Then Return False    ''再送抑止
+        If SystemManager.StartAsyncComm(Device) = False Then Return False    ''再送抑止
 
         Me.CommRes_smcc = Device.OpenComm(AddressOf SendCompleted)
 
@@ -250,7 +250,7 @@ Public MustInherit Class Class_PowerLoggerBase
         Me.CommRes_smcc = Nothing
         Dim CallBackDelegate As Delegate_ArgumentIsInteger = Me.CallBackDelegate_Completed
         Me.CallBackDelegate_Completed = Nothing
-        CompletedAsyncComm(Me.Parent)
+        SystemManager.CompletedAsyncComm(Me.Parent)
         CallBackDelegate.Invoke(Status)
     End Sub
 
@@ -757,7 +757,7 @@ Public MustInherit Class Class_PowerLoggerBase
         If ModuleType <> ClassModuleManager.MODULE_TYPE_2321_BIN AndAlso Not IsRecordSaveAlarm Then
             Return True
         End If
-        Dim rm As ClassRecordManager = GetRecordManager()
+        Dim rm As ClassRecordManager = SystemManager.GetRecordManager()
         Dim sDir As String
         Dim sFile As String
         Dim fno As Integer = FreeFile()
@@ -773,13 +773,13 @@ Public MustInherit Class Class_PowerLoggerBase
                 If sDir = "" Then
                     ' Without a base folder, the folder comes from the current local time
                     ' rather than the alarm date. The month folder below uses the alarm date.
-                    sDir = rm.GetRecFolderEveryComModule(Parent, rm.LocalTime(True))
+                    sDir = rm.GetRecFolderEveryComModule(Parent, rm.RecordDataPath(True))
                 End If
                 sDir += "Y" & d.Year.ToString("0000") & d.Month.ToString("_00") & "\Alarm"
                 Try
                     System.IO.Directory.CreateDirectory(sDir)
                 Catch ex As Exception
-                    SystemError(ex)
+                    ModuleApp.SystemError(ex)
                     Return False
                 End Try
                 ' Day 7, ComID 1 and ModuleID 3 give A07_01_03.csv.
@@ -793,7 +793,7 @@ Public MustInherit Class Class_PowerLoggerBase
                         PrintLine(fno, "BRILAVEL 2300s Alarm File Format Version,1")
                     End If
                 Catch ex As Exception
-                    SystemError(ex)
+                    ModuleApp.SystemError(ex)
                     Return False
                 End Try
             End If
@@ -802,7 +802,7 @@ Public MustInherit Class Class_PowerLoggerBase
                 PrintLine(fno, str)
             Catch ex As Exception
                 FileClose(fno)
-                SystemError(ex)
+                ModuleApp.SystemError(ex)
                 Return False
             End Try
         Next

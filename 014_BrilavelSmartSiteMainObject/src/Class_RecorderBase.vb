@@ -887,7 +887,7 @@ Public MustInherit Class Class_RecorderBase
                 PrevDate = curDate
 
                 If BaseHrpFolder = "" Then
-                    FolderName = Manager.GetRecFolderEveryComModule(Me.Parent, Manager(True))
+                    FolderName = Manager.GetRecFolderEveryComModule(Me.Parent, Manager.RecordDataPath(True))
                 Else
                     FolderName = BaseHrpFolder
                 End If

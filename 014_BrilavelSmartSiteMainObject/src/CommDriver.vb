@@ -230,7 +230,7 @@ Public Module CommDriver
             If TypeOf ComModule Is Class_HUB Then
 
                 Dim HubModule As Class_HUB = ComModule
-                Dim HubSetting As ModuleHubSetting = HubModule.GetSetting
+                Dim HubSetting As ClassCOMHUBSetting = HubModule.GetSetting
 
                 ' A hub always gets a new driver entry of its own, without a search and without a
                 ' native registration.
@@ -278,7 +278,7 @@ Public Module CommDriver
                 ' Registration continues after this message, and the module is still added to a
                 ' driver.
                 If ErrorStatus = 0 Then
-                    BugMsgBox(My.Resources.Res_CommDriver.Res_DLLEntry)
+                    ModuleApp.BugMsgBox(My.Resources.Res_CommDriver.Res_DLLEntry)
                 End If
 
                 If ComModule.ModuleType = 9 OrElse ComModule.ModuleType = 16 Then  '405x ,3803

@@ -968,6 +968,13 @@ Public Module H2300
     End Interface
 
     Public Interface I2300ComModule
+        ''' <summary>SetAttributeAll / GetAttributeAll のインスタンスに渡す保存先</summary>
+        Enum SaveMode As Integer
+            RAM = 1
+        End Enum
+        Enum GetMode As Integer
+            RAM = 1
+        End Enum
         Function SetAttributeAll(ByVal CommRes As Object, ByVal i2300 As I2300ClassData, ByVal ModuleID As Integer, ByVal InstID As Integer) As Integer
         Function GetAttributeAll(ByVal CommRes As Object, ByRef i2300 As I2300ClassData, ByVal ModuleID As Integer, ByVal InstID As Integer) As Integer
         Function SetAttributeSingle(ByVal CommRes As Object, ByVal Bytes() As Byte, ByVal ModuleID As Integer, ByVal ClassID As Integer, ByVal InstID As Integer, ByVal AttID As Integer) As Integer

@@ -8,6 +8,7 @@ Imports Brilavel.SmartSite.H2300
 Public Module Module2341
 
     Public Const CH_COUNT_2341 As Integer = 8
+    Public Const ConstCHNumPerModule As Integer = CH_COUNT_2341
     ''' <summary>
     ''' Members without an explicit value continue from Off, so OnUnitSec=1, OnUnitMin=2 and
     ''' OnUnitHour=3. Err (-1) lies outside the values listed here.

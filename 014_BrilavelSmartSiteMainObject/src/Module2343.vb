@@ -88,6 +88,8 @@ Partial Public Module Module2343
         ModbusRTU = 4
         Mewtocol = 5
         AsciiFix = 6
+        Binary = BinaryBig
+        Modbus = ModbusRTU
     End Enum
 
     ''' <summary>
@@ -120,6 +122,8 @@ Partial Public Module Module2343
         BRILAVEL_3193 = 3
         MODEL_MELSEC = 4
         MODEL_ANY = 5
+        Melsec = MODEL_MELSEC
+        Other = MODEL_ANY      'LINK
     End Enum
 
     ''' <summary>

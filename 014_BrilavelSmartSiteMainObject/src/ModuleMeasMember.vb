@@ -91,6 +91,11 @@ Public Module ModuleMeasMember
 
       <Serializable()> _
       Public Structure StructDisp
+          ''' <summary>ScaleMode の値(0:スケーリングなし)</summary>
+          Public Enum ScaleModeEnum As Integer
+              SCALE_OFF = 0
+              SCALE_USER = 1
+          End Enum
           Public DgtCustomized As Boolean
           Public UnitWithoutExp As String
           Public DgtNum As Integer

@@ -28,6 +28,41 @@ Partial Public Module SysDefine
         GL850 = -13
     End Enum
 
+    ''' <summary>モジュール種別の別名(各クラスが比較に使う名前)</summary>
+    Public Const Module2301 As Integer = MODULE_2301
+    Public Const Module2302 As Integer = MODULE_2302
+    Public Const Module2303 As Integer = MODULE_2303
+    Public Const Module2304 As Integer = MODULE_2304
+    Public Const Module2305 As Integer = MODULE_2305
+    Public Const KIND_CALCULATION As Integer = MODULE_CALC
+
+    ''' <summary>PW3151_LR8400 はこのシステムに無い種別で、どの種別とも一致しない</summary>
+    Public Enum enmModuleType As Integer
+        PW3360 = MODULE_PW3360
+        PW3151_LR8400 = -30
+    End Enum
+
+    Public Enum ModuleTypeEnum As Integer
+        M2342 = MODULE_2342
+    End Enum
+
+    Public Enum MODULE_TYPE As Integer
+        C7_235x = MODULE_2351       '無線(2351)通信モジュール
+        PW_2342 = MODULE_2342
+    End Enum
+
+    ''' <summary>LR8400 のモニタ/記録クラスID(瞬時・積算・抵抗)</summary>
+    Public Enum enmMonitorClass As Integer
+        LR8400 = H2300.CLASSID_MEAS_2CH_INST
+        LR8400Integrate = H2300.CLASSID_MEAS_2CH_AVE
+        LR8400Resistance = H2300.CLASSID_MEAS_2CH_INSTAVE
+    End Enum
+
+    ''' <summary>ClassConstTimer の動作モード(2:指定時刻リスト)</summary>
+    Public Enum TIMER_ID As Integer
+        RADIO_LOG = 2
+    End Enum
+
     ''' <summary>
     ''' モジュールツリー上で保存・読み込みの対象となるオブジェクト
     ''' (ClassComModule, ClassMeasModule, ClassMeasMember)

@@ -530,7 +530,7 @@ Partial Public Module SysDefine
             End Get
         End Property
 
-        Public ReadOnly Property ModuleComment() As String
+        Public ReadOnly Property ModuleComment() As String Implements IModule.ModuleComment
             Get
                 Return My.Resources.Res_Common.Res_PC
             End Get
@@ -554,6 +554,7 @@ Partial Public Module SysDefine
     Public Interface IModule
         ReadOnly Property ID() As Integer
         ReadOnly Property FullName() As String
+        ReadOnly Property ModuleComment() As String
         ReadOnly Property ModuleType() As Integer
         Function ShowSettingForm() As DialogResult
         Function SaveFile() As Boolean

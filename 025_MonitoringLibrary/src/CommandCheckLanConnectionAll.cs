@@ -1,5 +1,6 @@
 using BRILAVEL.GENNECT.Communication;
 using BRILAVEL.GENNECT.One.Common.Model;
+using MonitoringLibrary.XAccess;
 using MonitoringLibrary.XController;
 using System;
 using System.Collections.Generic;

@@ -1,6 +1,7 @@
 using BRILAVEL.GENNECT.One.Common.Lan;
 using BRILAVEL.GENNECT.One.Common.Model;
 using MonitoringLibrary.Properties;
+using MonitoringLibrary.XAccess;
 using MonitoringLibrary.XController;
 using MonitoringLibrary.XViews;
 using PluginContract.Helper;

@@ -10,7 +10,13 @@ namespace BRILAVEL.GENNECT.One.Common.Model
     /// (see CommonHeaderUtility for the file and folder rules).
     /// </summary>
     [DataContract]
-    public class CommonHeader
+    public class CommonHeaderBase
+    {
+        [DataMember(Name = "title", Order = 6)] public string Title { get; set; } = "";
+    }
+
+    [DataContract]
+    public class CommonHeader : CommonHeaderBase
     {
         [DataMember(Name = "uuid", Order = 0)] public string Uuid { get; set; } = "";
         [DataMember(Name = "type", Order = 1)] public string Type { get; set; } = "";
@@ -18,7 +24,6 @@ namespace BRILAVEL.GENNECT.One.Common.Model
         [DataMember(Name = "co_folders", Order = 3)] public List<string> CoFolders { get; set; } = new List<string>();
         [DataMember(Name = "group_path", Order = 4)] public string GroupPath { get; set; } = "";
         [DataMember(Name = "data_group_db", Order = 5)] public int DataGroupDB { get; set; }
-        [DataMember(Name = "title", Order = 6)] public string Title { get; set; } = "";
         [DataMember(Name = "comment", Order = 7)] public string Comment { get; set; } = "";
         [DataMember(Name = "datetime", Order = 8)] public string Datetime { get; set; } = "";
         [DataMember(Name = "date", Order = 9)] public string Date { get; set; } = "";

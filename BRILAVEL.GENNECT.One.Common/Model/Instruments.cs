@@ -54,6 +54,7 @@ namespace BRILAVEL.GENNECT.One.Common.Model
         [DataMember(Name = "version")] public string Version { get; set; } = "";
         [DataMember(Name = "checked")] public bool IsChecked { get; set; }
         [DataMember(Name = "enabled")] public bool Enabled { get; set; } = true;
+        [DataMember(Name = "ready")] public bool Ready { get; set; }
     }
 
     /// <summary>An instrument on the LAN.</summary>
@@ -61,11 +62,10 @@ namespace BRILAVEL.GENNECT.One.Common.Model
     public class LanInterface : InstInterfaceBase
     {
         [DataMember(Name = "ip")] public string Ip { get; set; } = "";
-        [DataMember(Name = "port")] public int Port { get; set; }
+        [DataMember(Name = "port")] public string Port { get; set; } = "";
         [DataMember(Name = "mac")] public string Mac { get; set; } = "";
         [DataMember(Name = "instrument_port")] public string InstrumentPort { get; set; } = "";
         [DataMember(Name = "icon")] public string Icon { get; set; } = "";
-        [DataMember(Name = "ready")] public bool Ready { get; set; }
         [DataMember(Name = "ready_state")] public ELanReadyState ReadyState { get; set; } = ELanReadyState.Generated;
         [DataMember(Name = "manual_tcp")] public bool IsManualTcp { get; set; }
         [DataMember(Name = "ftp_file_on")] public bool IsFtpFileOn { get; set; }
@@ -73,8 +73,27 @@ namespace BRILAVEL.GENNECT.One.Common.Model
         [DataMember(Name = "remote_control_supported")] public bool IsRemoteControlSupported { get; set; }
         public List<string> PluginCandidateList { get; set; } = new List<string>();
         public List<Icon> IconCandidateList { get; set; } = new List<Icon>();
+
+        [OnDeserialized]
+        private void OnDeserialized(StreamingContext context)
+        {
+            PluginCandidateList = new List<string>();
+            IconCandidateList = new List<Icon>();
+        }
         public object ReadyObj { get; set; }
         public object IconObj { get; set; }
+
+        /// <summary>True while the instrument port is the instrument's own (its model name).</summary>
+        public bool IsDefaultPort
+        {
+            get { return string.IsNullOrEmpty(InstrumentPort) || InstrumentPort == Instrument; }
+        }
+
+        /// <summary>"model_serial" of the instrument; empty until both are known.</summary>
+        public string InstrumentId
+        {
+            get { return string.IsNullOrEmpty(Instrument) || string.IsNullOrEmpty(Serial) ? "" : Instrument + "_" + Serial; }
+        }
 
         /// <summary>True while no instrument has been found at this entry.</summary>
         public bool IsEmpty

@@ -71,14 +71,15 @@ namespace BRILAVEL.GENNECT.One.Common.Utilities
     /// Rules (kept by every plug-in and viewer):
     /// - Root: appSetting "GennectCommonDir", else environment variable GENNECT_COMMON_DIR, else
     ///   &lt;CommonApplicationData&gt;/BRILAVEL/GENNECT. GetProgramFilesCommonDir(GENNECT) and (Brilavel) are this
-    ///   root, which is the data bank; ADD_WORKDIR is &lt;root&gt;/work, SmartDevice &lt;root&gt;/SmartDevice,
-    ///   Plugin_X &lt;root&gt;/plugin/&lt;x&gt;.
+    ///   root, which is the data bank (the _data_store the host hands to plug-ins); ADD_WORKDIR is &lt;root&gt;/work,
+    ///   SmartDevice &lt;root&gt;/SmartDevice, Plugin_X &lt;root&gt;/plugin/&lt;x&gt;.
     /// - Data bank: one folder per data set, &lt;root&gt;/&lt;CommonHeader.Folder&gt; (a GUID; an absolute Folder is
     ///   taken as it is), holding the data files directly. JSON data groups (Default, Logging, RTLogging,
-    ///   ReportLogging, Setting) have *.json data files; BINARY (images, PDF) has the other files.
-    /// - Header file: UTF-8 JSON array of CommonHeader (DataMember names), any file name, *.json by custom.
+    ///   ReportLogging, Setting) have *.json data files; BINARY ("*_img", "pdf") has the other files.
+    /// - Header file: UTF-8 JSON array of CommonHeader (DataMember names). One handed to a viewer lies alone
+    ///   in a folder of its own (the viewer deletes that folder when done).
     /// - .hok archive: a zip holding header file(s) (*.json) at its root and one folder per data set named
-    ///   by its header's Folder.
+    ///   by its header's Folder, holding that set's data file.
     /// </summary>
     public static class CommonHeaderUtility
     {
@@ -173,16 +174,6 @@ namespace BRILAVEL.GENNECT.One.Common.Utilities
             headers = JsonSerializer.Deserialize<List<CommonHeader>>(File.ReadAllText(file, Encoding.UTF8));
             if (headers == null) return false;
             headers.RemoveAll(h => h == null);
-            return true;
-        }
-
-        /// <summary>Writes a header file (JSON array of CommonHeader, UTF-8).</summary>
-        public static bool SetHeader(string file, List<CommonHeader> headers)
-        {
-            if (string.IsNullOrEmpty(file) || headers == null) return false;
-            string dir = Path.GetDirectoryName(Path.GetFullPath(file));
-            Directory.CreateDirectory(dir);
-            JsonSerializer.SerializeToFile(file, headers, Encoding.UTF8);
             return true;
         }
 

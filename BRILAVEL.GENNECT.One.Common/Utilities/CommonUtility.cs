@@ -26,7 +26,7 @@ namespace BRILAVEL.GENNECT.One.Common.Utilities
             eYear,
         }
 
-        public static string CrLfStr = "\r\n";
+        public static readonly string CrLfStr = "\r\n";
 
         /// <summary>Image file extensions the viewers open (with the dot, any case).</summary>
         public static readonly HashSet<string> SupportedImageExtensions =
@@ -165,6 +165,19 @@ namespace BRILAVEL.GENNECT.One.Common.Utilities
             }
         }
         #endregion
+
+        /// <summary>A deep copy of a [Serializable] object graph (binary serialization).</summary>
+        public static T DeepClone<T>(this T src)
+        {
+            if (src == null) return default(T);
+            using (var ms = new MemoryStream())
+            {
+                var bf = new System.Runtime.Serialization.Formatters.Binary.BinaryFormatter();
+                bf.Serialize(ms, src);
+                ms.Position = 0;
+                return (T)bf.Deserialize(ms);
+            }
+        }
 
         #region files
         /// <summary>Files under dir whose extension is ext (any case).</summary>

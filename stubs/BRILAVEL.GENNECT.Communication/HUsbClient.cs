@@ -1,10 +1,12 @@
 // Stand-in for the instrument client library's USB client (BRILAVEL.GENNECT.Communication.HUsbClient):
-// an instrument on a USB virtual COM port, talked to over a real serial port (System.IO.Ports) -
-// on this machine a pseudo-terminal served by stubs/BT3554StandIn.
+// an instrument on a USB virtual COM port, talked to through the port's device file (a serial tty;
+// on this machine a pseudo-terminal served by stubs/BT3554StandIn, where Mono's SerialPort fails on
+// the modem-line ioctls).
 using System;
 using System.Collections.Generic;
-using System.IO.Ports;
+using System.IO;
 using System.Text;
+using System.Threading.Tasks;
 
 namespace BRILAVEL.GENNECT.Communication
 {
@@ -12,7 +14,11 @@ namespace BRILAVEL.GENNECT.Communication
     {
         private readonly string mCom;
         private readonly int mBaudRate;
-        private SerialPort mPort;
+        private FileStream mPort;
+        private Task<int> mPending;
+        private readonly byte[] mBuffer = new byte[256];
+        private readonly Queue<byte> mReceived = new Queue<byte>();
+        private int mTimeout = 1000;
 
         public HUsbClient(string com, int baudRate)
         {
@@ -26,10 +32,9 @@ namespace BRILAVEL.GENNECT.Communication
             try
             {
                 Close();
-                mPort = new SerialPort(mCom, mBaudRate > 0 ? mBaudRate : 9600, Parity.None, 8, StopBits.One);
-                mPort.Encoding = Encoding.ASCII;
-                mPort.Open();
-                mPort.DiscardInBuffer();
+                mPort = new FileStream(mCom, FileMode.Open, FileAccess.ReadWrite, FileShare.ReadWrite, 1);
+                mReceived.Clear();
+                mPending = null;
                 return true;
             }
             catch (Exception)
@@ -95,18 +100,25 @@ namespace BRILAVEL.GENNECT.Communication
         private void Send(string command, int timeout)
         {
             if (mPort == null) throw new InvalidOperationException("Not connected: " + mCom);
-            mPort.ReadTimeout = timeout;
-            mPort.WriteTimeout = timeout;
-            mPort.DiscardInBuffer();
+            mTimeout = timeout;
+            mReceived.Clear();
             byte[] bytes = Encoding.ASCII.GetBytes(command);
             mPort.Write(bytes, 0, bytes.Length);
+            mPort.Flush();
         }
 
         private byte ReadByte()
         {
-            int b = mPort.ReadByte();
-            if (b < 0) throw new TimeoutException();
-            return (byte)b;
+            while (mReceived.Count == 0)
+            {
+                if (mPending == null) mPending = mPort.ReadAsync(mBuffer, 0, mBuffer.Length);
+                if (!mPending.Wait(mTimeout)) { Close(); throw new TimeoutException(); }
+                int n = mPending.Result;
+                mPending = null;
+                if (n <= 0) throw new EndOfStreamException();
+                for (int i = 0; i < n; i++) mReceived.Enqueue(mBuffer[i]);
+            }
+            return mReceived.Dequeue();
         }
 
         private static bool EndsWith(List<byte> line, byte[] term)

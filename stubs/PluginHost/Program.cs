@@ -119,7 +119,7 @@ namespace PluginHost
                 List<CommonHeader> all;
                 if (!CommonHeaderUtility.GetHeader(args[3], out all)) all = new List<CommonHeader>();
                 all.AddRange(headers);
-                CommonHeaderUtility.SetHeader(args[3], all);
+                WriteHeaders(args[3], all);
                 Console.WriteLine("headers written to {0}", args[3]);
             }
             return ret > 0 ? 0 : 1;
@@ -153,7 +153,7 @@ namespace PluginHost
             // The host hands a viewer a temporary copy of the headers; viewers may delete its folder.
             string tmp = Path.Combine(CommonHeaderUtility.GetProgramFilesCommonDir(ProgramFilesCommonDirType.ADD_WORKDIR, true),
                 Guid.NewGuid().ToString(), "common_header.json");
-            CommonHeaderUtility.SetHeader(tmp, ReadHeaders(args[2]));
+            WriteHeaders(tmp, ReadHeaders(args[2]));
             Console.WriteLine("RunViewer {0} header={1} exe={2}", viewer.Metadata.Name, tmp, viewer.Metadata.Executable);
             viewer.Value.RunViewer(tmp, store, viewer.Metadata.Executable, opt);
             Console.WriteLine("viewer returned");
@@ -173,6 +173,12 @@ namespace PluginHost
             return headers;
         }
 
+        private static void WriteHeaders(string file, List<CommonHeader> headers)
+        {
+            Directory.CreateDirectory(Path.GetDirectoryName(Path.GetFullPath(file)));
+            File.WriteAllText(file, JsonSerializer.Serialize(headers));
+        }
+
         private static void PrintHeaders(List<CommonHeader> headers)
         {
             if (headers == null) return;
@@ -183,7 +189,7 @@ namespace PluginHost
         private static void PrintMessages(List<PMessagePlugin> messages)
         {
             if (messages == null) return;
-            foreach (PMessagePlugin m in messages.Where(m => m != null))
+            foreach (PMessagePlugin m in messages.Where(m => m != null && !string.IsNullOrEmpty(m.Message)))
                 Console.WriteLine("message {0}: {1}: {2}", m.MessageType, m.Title, m.Message);
         }
 

@@ -32,7 +32,7 @@ namespace MonitoringLibrary.Tests
     public class MonitoringTests : IDisposable
     {
         private static readonly string PluginDir = Path.Combine(Path.GetDirectoryName(Application.ExecutablePath), "plugin");
-        private static readonly string SuitePluginDir = Path.GetFullPath(Path.Combine(Path.GetDirectoryName(typeof(MonitoringTests).Assembly.Location), "../../../../out/plugin"));
+        private static readonly string SuitePluginDir = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../out/plugin"));
 
         private readonly InstrumentServer mInstrument;
         private readonly HostView mView;
@@ -45,8 +45,7 @@ namespace MonitoringLibrary.Tests
             {
                 foreach (string dll in Directory.GetFiles(SuitePluginDir, "*.dll"))
                 {
-                    string target = Path.Combine(PluginDir, Path.GetFileName(dll));
-                    if (!File.Exists(target)) File.Copy(dll, target);
+                    File.Copy(dll, Path.Combine(PluginDir, Path.GetFileName(dll)), true);
                 }
             }
             mInstrument = new InstrumentServer("LR8450", "250101001", "CH1:Voltage:V:1.5,CH2:Temperature:degC:25", 0);

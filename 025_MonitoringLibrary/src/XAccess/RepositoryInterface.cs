@@ -14,6 +14,7 @@ using MonitoringLibrary.Properties;
 using MonitoringLibrary.XController;
 using PluginContract;
 using PluginContract.Helper;
+using Serializer = BRILAVEL.GENNECT.One.Common.Utilities.Serializer;
 
 namespace MonitoringLibrary.XAccess
 {

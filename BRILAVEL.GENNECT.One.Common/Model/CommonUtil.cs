@@ -6,9 +6,9 @@ using System.Runtime.Serialization;
 using System.Runtime.Serialization.Json;
 using System.Text;
 
-namespace BRILAVEL.GENNECT.One.Common.Utilities
+namespace BRILAVEL.GENNECT.One.Common.Model
 {
-    /// <summary>Small helpers for parsing and comparing.</summary>
+    /// <summary>Small helpers for parsing and comparing (in Model: every caller imports that namespace).</summary>
     public static class CommonUtil
     {
         /// <summary>Splits the text and trims every part.</summary>
@@ -32,19 +32,6 @@ namespace BRILAVEL.GENNECT.One.Common.Utilities
                 return props.All(p => { object v = p.GetValue(a, null); return v == null || (v is string && ((string)v).Length == 0); });
             if (a.GetType() != b.GetType()) return false;
             return props.All(p => Equals(p.GetValue(a, null), p.GetValue(b, null)));
-        }
-
-        /// <summary>A deep copy of a [Serializable] object graph (binary serialization).</summary>
-        public static T DeepClone<T>(this T src)
-        {
-            if (src == null) return default(T);
-            using (var ms = new MemoryStream())
-            {
-                var bf = new System.Runtime.Serialization.Formatters.Binary.BinaryFormatter();
-                bf.Serialize(ms, src);
-                ms.Position = 0;
-                return (T)bf.Deserialize(ms);
-            }
         }
 
         /// <summary>An object of the given DataContract type read from JSON; null when the JSON does not fit.</summary>
