@@ -1,7 +1,6 @@
 using BRILAVEL.GENNECT.One.Common;
 using BRILAVEL.GENNECT.One.Common.Model;
 using PLogging.Helper;
-using PLogging.Model;
 using PLoggingViewer.XCommands;
 using PLoggingViewer.XController;
 using System;

@@ -5,7 +5,6 @@ using BRILAVEL.GENNECT.One.Common.Model;
 using BRILAVEL.GENNECT.One.Common.Model.Info.Order.Body;
 using BRILAVEL.GENNECT.One.Common.Utilities;
 using PLogging.Helper;
-using PLogging.Model;
 using System;
 using System.Collections.Generic;
 

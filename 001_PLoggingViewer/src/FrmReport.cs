@@ -6,6 +6,7 @@ using Microsoft.Reporting.WinForms;
 using PluginContract.Helper;
 using PLogging;
 using PLoggingViewer.XComponents;
+using PLoggingViewer.XReportSource;
 using System;
 using System.Collections.Generic;
 using System.Drawing;

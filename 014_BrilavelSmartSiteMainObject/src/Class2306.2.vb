@@ -6,8 +6,8 @@ Partial Public Class Class2306
     Private Multi As Module2306.ClassMulti
     ''' <summary>フィルタ設定(Multi.filter)の表示名</summary>
     Private FilterName() As String
-    ''' <summary>前回モニタ時のデータ更新フラグ</summary>
-    Private OldReNewData As Boolean
+    ''' <summary>前回モニタ時のデータ更新カウンタ</summary>
+    Private OldReNewData As Integer
 
     Friend Shared DgtNum2306V() As Integer
     Friend Shared DgtExpIndex2306V() As Integer

@@ -725,7 +725,7 @@ confirm:
 
     Private Sub GetDefaultDispSetting(ByVal ChIndex As Integer, ByVal Range As Integer, ByRef UnitWithoutExp As String _
                                 , ByRef DgtNum As Integer, ByRef DgtExpIndex As Integer)
-        Dim w_Meas As Module2306.MeasID = Module2306.RangeTOMeas(Range)
+        Dim w_Meas As Module2306.MeasID = CType(Module2306.RangeTOMeas(Range), Module2306.MeasID)
         Select Case w_Meas
             Case Module2306.MeasID.TEMP, Module2306.MeasID.HUMI
                 UnitWithoutExp = My.Resources.Res_Class2306.Res_UnitMeasTCPT

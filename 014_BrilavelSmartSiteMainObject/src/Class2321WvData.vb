@@ -315,7 +315,7 @@ Public Class Class2321WvData
             ' An existing judge file with the same name is overwritten.
             My.Computer.FileSystem.WriteAllBytes(real_file, Mem.ToArray, False)
         Catch e As Exception
-            ModuleSystem.ClassLog.OutLog("MakeWVFile: " & e.Message, LogLevel.Warning)
+            ModuleSystem.ClassLog.OutLog("MakeWVFile: " & e.Message, 900)
             Return String.Empty
         End Try
         Return real_file

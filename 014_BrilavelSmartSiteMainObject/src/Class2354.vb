@@ -1625,7 +1625,7 @@ END_SUB:
             bw.Write(CType(mm.RecMemberCount(-1), Short))
             bw.Write(CType(mm.RecIntervalSec, Short))
             bw.Write(CType(mm.ModuleType, Short))
-            bw.Write(CType(mm(-1), Short))
+            bw.Write(CType(mm.RecClassID(-1), Short))
             bw.Write(CType(mm.RecClassSize(-1), Short))
 
             Dim arr() As Byte = mm.RecMemberEnabledInfo(-1)

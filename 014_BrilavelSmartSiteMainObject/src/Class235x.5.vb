@@ -682,7 +682,7 @@ CONTINURE_SOME_DATA:
 
     '-------------------------------------------------------------------
     '波形クリア
-    Private Function SendTo2300_WaveClear(ByVal CommRes As Object, ByVal ModuleID As Integer, ByVal CHNo As Integer) As Integer
+    Friend Function SendTo2300_WaveClear(ByVal CommRes As Object, ByVal ModuleID As Integer, ByVal CHNo As Integer) As Integer
         Dim tmp As String = ""
         Dim res As Integer
         If SIMULATION Then Return 1

@@ -1120,7 +1120,7 @@ Public MustInherit Class Class_LoggerBase
         ' One real-channel number is appended per match; for DCOffset, every channel sharing
         ' the dependent channel index is listed. No match adds no column.
         If AlarmItem.AlarmType <> Data.Module2300Alarm.Enum2300Alarm.DCOffset Then
-            Dim MeasMemberList() As ClassMeasMember = Me.RealChMeasValList '微妙に記録時と変わる可能性有
+            Dim MeasMemberList() As ClassMeasMember = Me.RecMember '微妙に記録時と変わる可能性有
             For RealChIndexBox As Integer = 0 To MeasMemberList.GetUpperBound(0)
                 If AlarmItem.AlarmMember Is MeasMemberList(RealChIndexBox) Then
                     Result &= "," & (RealChIndexBox + 1).ToString
@@ -1128,7 +1128,7 @@ Public MustInherit Class Class_LoggerBase
             Next
         Else
             Dim CurrentDependentCHIndex As Integer = Class2321.GetDependentCHIndex(ClassAlarmMember)
-            Dim MeasMemberList() As ClassMeasMember = Me.RealChMeasValList '微妙に記録時と変わる可能性有
+            Dim MeasMemberList() As ClassMeasMember = Me.RecMember '微妙に記録時と変わる可能性有
             For RealChIndexBox As Integer = 0 To MeasMemberList.GetUpperBound(0)
                 If Class2321.GetDependentCHIndex(MeasMemberList(RealChIndexBox)) = CurrentDependentCHIndex Then
                     Result &= "," & (RealChIndexBox + 1).ToString

@@ -363,7 +363,7 @@ Public Class Class_PW3365
         .ModuleAlarmFilter = False
         With .Disp
           .DgtCustomized = False
-          .ScaleMode = ModuleValue.enumModuleScaleMode.Linear
+          .ScaleMode = ModuleMeasMember.DispScaleMode.ZZMD_UNUSE
         End With
       End With
     Next
@@ -438,7 +438,7 @@ Public Class Class_PW3365
         ElseIf IsScaleSame(ch, Source, Member(ch)) = False Then
 
           Member(ch).ClearScale()
-          Member(ch).Disp.ScaleMode = ModuleValue.enumModuleScaleMode.Expression
+          Member(ch).Disp.ScaleMode = ModuleMeasMember.DispScaleMode.ZZMD_CONST_SCL
           Member(ch).Disp.ScaleA = .Scale(ch).A
           Member(ch).Disp.ScaleB = .Scale(ch).B
           Member(ch).Disp.DgtExpIndex = ToExpIndex(.scale_exp(ch))
@@ -508,7 +508,7 @@ Public Class Class_PW3365
         End If
 
         'スケール
-        If Member(ch).Disp.ScaleMode = ModuleValue.enumModuleScaleMode.Linear Then
+        If Member(ch).Disp.ScaleMode = ModuleMeasMember.DispScaleMode.ZZMD_UNUSE Then
           .Scale(ch).A = 1.0#
           .Scale(ch).B = 0.0#
           .scale_exp(ch) = 0
@@ -575,7 +575,7 @@ Public Class Class_PW3365
   Private Function IsScaleSame(ByVal ChIndex As Integer, ByVal l As ClassPW3365LowPower, ByVal Member As ModuleMeasMember.ClassMeasMemberSetting) As Boolean
     With Member
       ' A linear channel never matches, so any non-identity device scale is applied.
-      Return .Disp.ScaleMode <> ModuleValue.enumModuleScaleMode.Linear And _
+      Return .Disp.ScaleMode <> ModuleMeasMember.DispScaleMode.ZZMD_UNUSE And _
              .Disp.ScaleA = l.Scale(ChIndex).A And _
              .Disp.ScaleB = l.Scale(ChIndex).B And _
              .Disp.DgtExpIndex = ToExpIndex(l.scale_exp(ChIndex)) And _
@@ -592,7 +592,7 @@ Public Class Class_PW3365
       With Member(ch).Disp
         .DefUnitWithoutExp = Unit : .DefDgtNum = DgtNum : .DefDgtExpIndex = DgtIndex
         ' Only linear channels follow the defaults. Customized digit settings are kept.
-        If .ScaleMode = ModuleValue.enumModuleScaleMode.Linear Then
+        If .ScaleMode = ModuleMeasMember.DispScaleMode.ZZMD_UNUSE Then
           .UnitWithoutExp = .DefUnitWithoutExp
           If .DgtCustomized = False Then
             .DgtExpIndex = .DefDgtExpIndex : .DgtNum = .DefDgtNum

@@ -930,7 +930,7 @@ Public MustInherit Class Class_PowerLoggerBase
 
 #Region "Alarm"
     Public Overridable Sub CopyPCAlarmToIntAlarm()
-        For Each ms As ModuleMeasMember.ClassMeasMemberSetting In Me.MeasMemberSetting()
+        For Each ms As ModuleMeasMember.ClassMeasMemberSetting In Me.MeasMemberSetting
             ' A disabled PC alarm leaves the internal alarm unchanged.
             If ms.Alarm.Enabled = False Then Continue For
             With ms.Alarm

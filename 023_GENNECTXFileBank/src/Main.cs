@@ -252,17 +252,17 @@ namespace GENNECTXFileBank
             if (model.StartsWith("PW"))
             {
 
-                string firstFolder = ftpFileName.Split(Path.AltDirectorySeparatorChar)[1];
-                string secondFolder = ftpFileName.Split(Path.AltDirectorySeparatorChar)[2];
+                string firstFolder = ftpFileName.Split('/')[1];
+                string secondFolder = ftpFileName.Split('/')[2];
                 int i = -1;
 
-                foreach (var l in ftpFileName.Split(Path.AltDirectorySeparatorChar))
+                foreach (var l in ftpFileName.Split('/'))
                 {
                     i++;
                     switch (i)
                     {
                         case 0:
-                            destIisFileName = Path.AltDirectorySeparatorChar.ToString();
+                            destIisFileName = "/";
                             continue;
                         case 1:
                             destIisFileName += l;
@@ -271,7 +271,7 @@ namespace GENNECTXFileBank
                             destIisFileName += ("_" + l);
                             continue;
                         default:
-                            destIisFileName += (Path.AltDirectorySeparatorChar + l);
+                            destIisFileName += ("/" + l);
                             continue;
                     }
                 }

@@ -12,6 +12,7 @@ namespace GENNECTXFileBank
     {
         static void Main(string[] args)
         {
+            System.Environment.CurrentDirectory = AppDomain.CurrentDomain.BaseDirectory; // relative paths of app.config lie beside the exe
 
             //--------------------------------------------
             #region IpcReceiverGuid,CultureInfo

@@ -24,6 +24,7 @@ Public Class DataReaderTests
         dr.ReadMode = IDataReader.idrReadMode.The0HourIsToday
         Dim Members As List(Of ClassRecMember) = dr.GetAllMember()
         dr.ReadMemberInfo(Members)
+        Members.ForEach(Sub(m) m.CreateMeasData())
         dr.ReadData(Members, Day, Day)
         Return Members
     End Function

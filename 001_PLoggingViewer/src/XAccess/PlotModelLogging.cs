@@ -4,7 +4,6 @@ using System.Linq;
 using System.Drawing;
 using OxyPlot;
 using OxyPlot.Axes;
-using OxyPlot.Reporting;
 using OxyPlot.Series;
 using OxyPlot.Annotations;
 using System.Globalization;

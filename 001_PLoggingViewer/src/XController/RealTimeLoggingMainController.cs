@@ -6,16 +6,10 @@ using System.Linq;
 using System.Runtime.CompilerServices;
 using System.Windows.Forms;
 using BRILAVEL.GENNECT.Communication;
-using BRILAVEL.GENNECT.LicenseManager;
 using BRILAVEL.GENNECT.One.Common.Model;
 using BRILAVEL.GENNECT.One.Common.Utilities;
-using BRILAVEL.GENNECT.SaveFileDialogEx;
-using ImageViewerEx.ViewModel;
-using LogInfo.Utilities;
-using LogInfo.Utilities.Models;
 using PLogging;
 using PLogging.Helper;
-using PLogging.LoggingEx;
 using GENNECTXHelper;
 using GENNECTXHelper.Controller;
 using GENNECTXHelper.UIHelper.CustomMessageBoxHelper;
@@ -26,17 +20,7 @@ using PLoggingViewer.Properties;
 using PLoggingViewer.XAccess;
 using PLoggingViewer.XCommands;
 using PLoggingViewer.XHelper;
-using PLoggingViewer.XHelper.CSVSaveHelper;
-using PLoggingViewer.XHelper.RealTime_TotalPower;
-using PLoggingViewer.XHelper.ToSnapShot;
-using PLoggingViewer.XHelper.ToSnapShot.LT;
-using PLoggingViewer.XHelper.Wave;
-using PLoggingViewer.XTemplate;
 using PLoggingViewer.XViews;
-using PLoggingViewer.XViews.CommonHeaderPopup;
-using PLoggingViewer.XViews.ExportPopup;
-using PLoggingViewer.XViews.ToSnapShot;
-using PLoggingViewer.XViews.WaveAnalyzerView;
 
 
 namespace PLoggingViewer.XController
@@ -990,6 +974,16 @@ namespace PLoggingViewer.XController
         public void Execute(ICommand command, Dictionary<string, object> parameter, Action<object> completion)
         {
             command.Execute(parameter, completion);
+        }
+
+        public void Execute(ICommand command)
+        {
+            command.Execute(new Dictionary<string, object>(), null);
+        }
+
+        public void Execute(ICommand command, Dictionary<string, object> parameter)
+        {
+            command.Execute(parameter, null);
         }
 
         public void PLoggingViewerMainStartUp(RealTimeLoggingMain dataView)

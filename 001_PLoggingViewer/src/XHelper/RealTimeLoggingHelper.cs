@@ -320,7 +320,7 @@ namespace PLoggingViewer.XHelper
         /// <param name="index"></param>
         /// <param name="channelCount"></param>
         /// <returns></returns>
-        private static string GetChannelColor(Logging logging, int index, int channelCount)
+        internal static string GetChannelColor(Logging logging, int index, int channelCount)
         {
             if (logging != null)
             {
@@ -340,7 +340,7 @@ namespace PLoggingViewer.XHelper
         }
 
 
-        private static string GetInstrument(Logging logging, int index, int channelCount)
+        internal static string GetInstrument(Logging logging, int index, int channelCount)
         {
             if (logging == null) return "";
             if (logging.Instruments == null) return "";
@@ -349,7 +349,7 @@ namespace PLoggingViewer.XHelper
             return logging.Instruments[index];
         }
 
-        private static bool GetChannelVisibility(Logging logging, int index, int channelCount)
+        internal static bool GetChannelVisibility(Logging logging, int index, int channelCount)
         {
             bool isVisible = false;
 
@@ -382,7 +382,7 @@ namespace PLoggingViewer.XHelper
         /// <param name="index"></param>
         /// <param name="channelCount"></param>
         /// <returns></returns>
-        private static string GetChannelName(Logging logging, int index, int channelCount)
+        internal static string GetChannelName(Logging logging, int index, int channelCount)
         {
             if (logging != null)
             {

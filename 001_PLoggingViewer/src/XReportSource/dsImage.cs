@@ -1,6 +1,6 @@
 namespace PLoggingViewer.XReportSource
 {
-    public class dsImage
+    public partial class dsImage
     {
         public dsImage()
         {

@@ -1,6 +1,6 @@
 namespace PLoggingViewer.XReportSource
 {
-    public class dsResult
+    public partial class dsResult
     {
         public dsResult()
         {

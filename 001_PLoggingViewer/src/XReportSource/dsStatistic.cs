@@ -1,6 +1,6 @@
 namespace PLoggingViewer.XReportSource
 {
-    public class dsStatistic
+    public partial class dsStatistic
     {
         public dsStatistic()
         {

@@ -1,4 +1,3 @@
-using PLogging.LoggingEx;
 using PLoggingViewer.XAccess;
 using PLoggingViewer.XComponents;
 using PLoggingViewer.XController;

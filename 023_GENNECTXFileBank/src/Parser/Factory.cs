@@ -230,7 +230,7 @@ namespace GENNECTXFileBank.Parser
         }
 
         //----------測定器移動（ファイル移動時に移動）対応
-        private static string dataRootDir(string filePath)
+        internal static string dataRootDir(string filePath)
         {
             string[] dirList = filePath.Split(new char[] { Path.DirectorySeparatorChar, '/', '\\' });
             string fileExt = Path.GetExtension(filePath).ToLower();

@@ -20,7 +20,7 @@ namespace GENNECTXFileBank.Parser
 
             if (!File.Exists(filePath)) return commonHeader;
             
-            string rootPath = dataRootDir(filePath);
+            string rootPath = Factory.dataRootDir(filePath);
             searchFileTimeStamp(new DirectoryInfo(rootPath));
 
 
@@ -72,7 +72,7 @@ namespace GENNECTXFileBank.Parser
             {
                 if (file.Extension.ToLower() == ".evt")
                 {
-                    PQ3198Event evtInfo = new PQ3198Event(file.DirectoryName + "\\" + file.Name,
+                    PQ3198Event evtInfo = new PQ3198Event(file.FullName,
                                                                   this.serial, this.model);
                     evtInfo.Parse();
                     if (evtInfo.EventTime > fileTime)
@@ -83,11 +83,11 @@ namespace GENNECTXFileBank.Parser
                 else if (file.Extension.ToLower() == ".itv")
                 {
                     PQ3198Interval itvInfo = new PQ3198Interval(
-                        file.DirectoryName + "\\" + file.Name, this.serial, this.model);
+                        file.FullName, this.serial, this.model);
                     itvInfo.Parse();
-                    if (File.GetLastWriteTime(file.DirectoryName + "\\" + file.Name) > fileTime)
+                    if (File.GetLastWriteTime(file.FullName) > fileTime)
                     {
-                        fileTime = File.GetLastWriteTime(file.DirectoryName + "\\" + file.Name);
+                        fileTime = File.GetLastWriteTime(file.FullName);
                     }
                 }
             }

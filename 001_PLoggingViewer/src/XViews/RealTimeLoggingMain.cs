@@ -1,0 +1,98 @@
+using System.Collections.Generic;
+using System.Windows.Forms;
+using BRILAVEL.GENNECT.One.Common.Model;
+using PLoggingViewer.XController;
+using WeifenLuo.WinFormsUI.Docking;
+
+namespace PLoggingViewer.XViews
+{
+    /// <summary>
+    /// ロギングデータの表示画面: グラフ (上)、チャンネルモニター (右)、データ一覧 (下) をまとめる
+    /// </summary>
+    public class RealTimeLoggingMain : DockContent
+    {
+        private readonly RealTimeLoggingMainController mController;
+        private readonly Label mLblDataCount = new Label { Dock = DockStyle.Fill, TextAlign = System.Drawing.ContentAlignment.MiddleLeft };
+        private readonly BindingSource mBsLoggingEx = new BindingSource();
+
+        public RealTimeGraphFrm GraphFrm { get; private set; }
+        public RealTimeMonitorFrm MonitorFrm { get; private set; }
+        public LoggingDataListFrm DataListFrm { get; private set; }
+
+        /// <summary>データ数の表示</summary>
+        public Label LblDataCount { get { return mLblDataCount; } }
+
+        /// <summary>表示中のロギングデータ</summary>
+        public BindingSource BsLoggingEx { get { return mBsLoggingEx; } }
+
+        public RealTimeLoggingMain(ProductList products, Dictionary<string, object> parameters, FrmViewerEx owner, RealTimeLoggingMainController controller)
+        {
+            mController = controller;
+            Text = "Logging";
+            CloseButtonVisible = false;
+
+            GraphFrm = new RealTimeGraphFrm(controller);
+            MonitorFrm = new RealTimeMonitorFrm(controller);
+            DataListFrm = new LoggingDataListFrm(controller);
+
+            SplitContainer main = new SplitContainer { Dock = DockStyle.Fill, Orientation = Orientation.Horizontal };
+            SplitContainer top = new SplitContainer { Dock = DockStyle.Fill, FixedPanel = FixedPanel.Panel2 };
+            Panel countPanel = new Panel { Dock = DockStyle.Bottom, Height = 20 };
+            countPanel.Controls.Add(mLblDataCount);
+            Host(top.Panel1, GraphFrm);
+            Host(top.Panel2, MonitorFrm);
+            Host(main.Panel2, DataListFrm);
+            main.Panel1.Controls.Add(top);
+            Controls.Add(main);
+            Controls.Add(countPanel);
+
+            Load += (s, e) =>
+            {
+                main.SplitterDistance = main.Height * 2 / 3;
+                top.SplitterDistance = System.Math.Max(100, top.Width - 320);
+            };
+
+            controller.PLoggingViewerMainStartUp(this);
+        }
+
+        /// <summary>DockContent をパネルの中に表示する (ドッキングはしない)</summary>
+        private static void Host(Control parent, DockContent content)
+        {
+            content.TopLevel = false;
+            content.FormBorderStyle = FormBorderStyle.None;
+            content.Dock = DockStyle.Fill;
+            parent.Controls.Add(content);
+            content.Show();
+        }
+    }
+
+    /// <summary>
+    /// 表示範囲のロギングデータ一覧
+    /// </summary>
+    public class LoggingDataListFrm : DockContent
+    {
+        private readonly RealTimeLoggingMainController mController;
+
+        internal DataGridView customDataGridView1 = new DataGridView
+        {
+            Dock = DockStyle.Fill,
+            ReadOnly = true,
+            AllowUserToAddRows = false,
+            AllowUserToDeleteRows = false,
+            RowHeadersVisible = false,
+            SelectionMode = DataGridViewSelectionMode.FullRowSelect,
+            AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells,
+        };
+
+        /// <summary>一覧を作り直したか (作り直すときに false にする)</summary>
+        public bool IsListInitialized { get; set; }
+
+        public LoggingDataListFrm(RealTimeLoggingMainController controller)
+        {
+            mController = controller;
+            Text = "List";
+            Controls.Add(customDataGridView1);
+            Load += (s, e) => mController.LoggingDataListStartUp(this);
+        }
+    }
+}
