@@ -6,7 +6,6 @@ using Microsoft.Reporting.WinForms;
 using PluginContract.Helper;
 using PLogging;
 using PLoggingViewer.XComponents;
-using PLoggingViewer.XReportSource;
 using System;
 using System.Collections.Generic;
 using System.Drawing;

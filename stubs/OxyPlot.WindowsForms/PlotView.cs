@@ -26,6 +26,13 @@ namespace OxyPlot.WindowsForms
         public Cursor ZoomRectangleCursor { get; set; }
         public Cursor ZoomVerticalCursor { get; set; }
 
+        /// <summary>The controller that would handle mouse and key input (held; this stand-in takes no input).</summary>
+        public IPlotController Controller { get; set; }
+
+        public void HideTracker()
+        {
+        }
+
         public void InvalidatePlot(bool updateData)
         {
             Invalidate();
@@ -46,6 +53,20 @@ namespace OxyPlot.WindowsForms
         public static ScreenPoint ToScreenPoint(this Point p)
         {
             return new ScreenPoint(p.X, p.Y);
+        }
+    }
+}
+
+namespace OxyPlot.Axes
+{
+    /// <summary>Stand-in for the axis member of the OxyPlot build the viewers were made with.</summary>
+    public static class AxisExtensions
+    {
+        /// <summary>Resets the axis to its full range without raising AxisChanged.</summary>
+        public static void ResetWithoutNotification(this Axis axis)
+        {
+            typeof(Axis).GetProperty("ViewMinimum").SetValue(axis, double.NaN, null);
+            typeof(Axis).GetProperty("ViewMaximum").SetValue(axis, double.NaN, null);
         }
     }
 }

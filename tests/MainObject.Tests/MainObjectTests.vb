@@ -16,6 +16,8 @@ Public Class MainObjectTests
     <Fact>
     Public Sub SystemManagerWritesAndReadsSystemXml()
         ModuleSystem.SetSIMULATION(True)
+        ModuleAppSetting.InitSSUSetting()
+        ClassLogEx.LogStart()
         Dim name As String = "T" & Guid.NewGuid().ToString("N").Substring(0, 8)
         Dim sm As New ClassSystemManager(name, False, Nothing)
         Dim xml As String = IO.Path.Combine(sm.GetConfigurationPath(False), "System.xml")
@@ -23,6 +25,7 @@ Public Class MainObjectTests
         Assert.True(IO.File.Exists(xml))
         Dim again As New ClassSystemManager(name, False, Nothing)
         Assert.Equal(sm.CommErrorFilterWidth, again.CommErrorFilterWidth)
+        IO.Directory.Delete(sm.GetConfigurationPath(False), True)
     End Sub
 
 End Class

@@ -393,7 +393,6 @@ namespace PLoggingViewer.XAccess
             retPlotModel.LegendPosition = OxyPlot.LegendPosition.RightTop;
             retPlotModel.LegendItemAlignment = OxyPlot.HorizontalAlignment.Left;
             retPlotModel.LegendFontSize = 8;
-            retPlotModel.SyncRootObject = syncrootobj;
             #region X
             //Axis
             var dtAxisX = new DateTimeAxis();

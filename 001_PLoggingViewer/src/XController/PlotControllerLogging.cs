@@ -18,9 +18,9 @@ namespace PLoggingViewer.XController
         public bool IsCursor { get { return isCursor; } set { isCursor = value; } }
         private bool isCursor = true;
 
-        public PlotControllerLogging(bool _isPanning = false,bool _isCursor = false)
+        public PlotControllerLogging(bool m_isPanning = false,bool m_isCursorVisible = false)
         {
-            InitializePlotControllerLogging(_isPanning, _isCursor);
+            InitializePlotControllerLogging(m_isPanning, m_isCursorVisible);
         }
 
         public PlotControllerLogging(bool isPanning = false)

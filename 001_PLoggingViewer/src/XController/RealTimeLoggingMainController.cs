@@ -10,6 +10,7 @@ using BRILAVEL.GENNECT.One.Common.Model;
 using BRILAVEL.GENNECT.One.Common.Utilities;
 using PLogging;
 using PLogging.Helper;
+using static PLogging.LoggingEx;
 using GENNECTXHelper;
 using GENNECTXHelper.Controller;
 using GENNECTXHelper.UIHelper.CustomMessageBoxHelper;
@@ -25,7 +26,7 @@ using PLoggingViewer.XViews;
 
 namespace PLoggingViewer.XController
 {
-    public class RealTimeLoggingMainController : IController
+    public class RealTimeLoggingMainController : GENNECTXHelper.IController
     {
         #region メンバ
 
@@ -956,7 +957,7 @@ namespace PLoggingViewer.XController
 
         #endregion
 
-        public void Initiate(IView view, IModel model)
+        public void Initiate(GENNECTXHelper.IView view, IModel model)
         {
             if (!(view is FrmViewerEx))
             {

@@ -3,7 +3,7 @@
 using System;
 using System.Data;
 
-namespace PLoggingViewer.XReportSource
+namespace PLoggingViewer
 {
     public partial class dsCover : ReportDataSet
     {

@@ -1,7 +1,7 @@
 using System;
 using System.Data;
 
-namespace PLoggingViewer.XReportSource
+namespace PLoggingViewer
 {
     /// <summary>
     /// 帳票のデータセット: 型付きテーブルを名前で一つずつ持つ

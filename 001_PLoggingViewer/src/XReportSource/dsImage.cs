@@ -1,6 +1,6 @@
 namespace PLoggingViewer.XReportSource
 {
-    public partial class dsImage
+    public class dsImage
     {
         public dsImage()
         {

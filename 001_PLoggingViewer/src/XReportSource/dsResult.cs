@@ -1,6 +1,6 @@
 namespace PLoggingViewer.XReportSource
 {
-    public partial class dsResult
+    public class dsResult
     {
         public dsResult()
         {

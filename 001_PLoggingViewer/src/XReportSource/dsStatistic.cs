@@ -1,6 +1,6 @@
 namespace PLoggingViewer.XReportSource
 {
-    public partial class dsStatistic
+    public class dsStatistic
     {
         public dsStatistic()
         {

@@ -73,6 +73,7 @@ namespace PLoggingViewer.XViews
             mFrmDataViewer.TopLevel = false;
 
             //Style
+            dockPanelMain.Theme = new DockPanelTheme.PlainTheme();
             dockPanelMain.DockLeftPortion = 300;
             dockPanelMain.DocumentStyle = WeifenLuo.WinFormsUI.Docking.DocumentStyle.DockingSdi;
 

@@ -1,6 +1,6 @@
 using System.Collections.Generic;
 using System.Windows.Forms;
-using BRILAVEL.GENNECT.One.Common.Model;
+using BRILAVEL.GENNECT.Communication;
 using PLoggingViewer.XController;
 using WeifenLuo.WinFormsUI.Docking;
 

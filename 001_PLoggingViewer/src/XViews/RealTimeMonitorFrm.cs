@@ -1,3 +1,4 @@
+using static PLogging.LoggingEx;
 using PLoggingViewer.XAccess;
 using PLoggingViewer.XComponents;
 using PLoggingViewer.XController;

@@ -38,6 +38,13 @@ namespace PBatteryViewer.XComponents
             FillGrid();
         }
 
+        /// <summary>Shows these items; the second argument names a column to group by ("" keeps GroupTemplate's).</summary>
+        public void BindData(IEnumerable items, string groupColumnName)
+        {
+            if (!string.IsNullOrEmpty(groupColumnName) && Columns.Contains(groupColumnName)) GroupTemplate.Column = Columns[groupColumnName];
+            BindData(items);
+        }
+
         /// <summary>Orders the items with the comparer and shows them again.</summary>
         public new void Sort(IComparer comparer)
         {
