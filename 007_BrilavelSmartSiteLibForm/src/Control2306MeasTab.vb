@@ -1,0 +1,3 @@
+Public Class Control2306MeasTab
+ Inherits UserControl
+End Class

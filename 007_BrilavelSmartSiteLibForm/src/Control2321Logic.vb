@@ -1,0 +1,3 @@
+Public Class Control2321Logic
+ Inherits UserControl
+End Class

@@ -1,0 +1,3 @@
+Public Class ControlCHSetting
+ Inherits UserControl
+End Class
