@@ -124,13 +124,13 @@ namespace PBatteryViewer
 
         public void UpdateGraph(EViewParameter view_parameter, EViewAxisX axis_x, EViewAxisY axis_y, BatteryProperty property)
         {
-            if (property == null || property.BatteryPlot == null) { return; }
+            if (property == null || property.BatteryPlot == null || mView.DataViewer == null) { return; }
             mView.DataViewer.PltvGraph.Model = PlotModelBattery.GetColumnChartModel(property.BatteryPlot, property, view_parameter, axis_x, axis_y);
         }
 
         public void UpdateJudgeCount(BatteryProperty property)
         {
-            if (property == null) { return; }
+            if (property == null || mView.DataViewer == null) { return; }
             mView.DataViewer.SetJudgeCount(property.JudgeCount);
         }
 
@@ -151,12 +151,15 @@ namespace PBatteryViewer
 
         public void UpdateDgvTrend()
         {
+            if (mView.DataViewer == null) { return; }
             mView.DataViewer.DgvTrend.DataSource = null;
             mView.DataViewer.DgvTrend.DataSource = mTrends.Trends.ToList();
         }
 
         public void UpdateGraphTrend(EViewParameter view_parameter, EViewTrendAxisX axis_x, EViewAxisY axis_y)
         {
+            // the viewer's combo boxes call this while it is being made
+            if (mView.DataViewer == null) { return; }
             mView.DataViewer.PlvTrend.Model = PlotModelBattery.GetTrendChartPlotModel(view_parameter, axis_x, axis_y, mTrends.Trends.Where(t => t.Selected).ToList());
         }
 

@@ -644,7 +644,7 @@ Public Class FormMeas2321
 
         ' ALL is enabled only while recording and only when at least one channel button is
         ' enabled. SetTriggerButtonEnabled applies the same rule.
-        If GetRecordManager().IsRecording() Then
+        If SystemManager.GetRecordManager().IsRecording() Then
             Me.ButtonALL.Enabled = Me.ButtonCH1.Enabled OrElse Me.ButtonCH2.Enabled
         Else
             Me.ButtonALL.Enabled = False
@@ -660,7 +660,7 @@ Public Class FormMeas2321
         ButtonCH1.Enabled = IsUseCH(0)
         ButtonCH2.Enabled = IsUseCH(1)
 
-        If GetRecordManager().IsRecording() Then
+        If SystemManager.GetRecordManager().IsRecording() Then
             ButtonALL.Enabled = ButtonCH1.Enabled OrElse ButtonCH2.Enabled
         Else
             ButtonALL.Enabled = False
@@ -752,7 +752,7 @@ Public Class FormMeas2321
 
         ' While recording, Step1 and Step3 are not sent. The user gets a message and the controls
         ' come back at once.
-        If GetRecordManager().IsRecording() Then
+        If SystemManager.GetRecordManager().IsRecording() Then
             Dim w_msgbox As New FormMessageBox(Me, My.Resources.FormMeas2321_Res.Res_SendTrigger)
             w_msgbox.ShowDialog()
             w_msgbox.Close()
@@ -763,7 +763,7 @@ Public Class FormMeas2321
             AddHandler MeasModule.SendSoftTrigger_Step1Completed, AddressOf Event_SoftTrigger_Step1Completed
             MeasModule.SendSoftTrigger_Step1()
             'wait create
-            If GetRecordManager().IsRecording() = False Then
+            If SystemManager.GetRecordManager().IsRecording() = False Then
                 frmWait = New FormWait
                 With frmWait
                     .ProgressStyle = ProgressBarStyle.Continuous

@@ -223,7 +223,7 @@ namespace PBattery
                 DataGridViewRow row = dgv.Rows[e.RowIndex];
                 if (row == null) { return; }
                 DataGridViewCell cell = row.Cells["Col_MenuID"];
-                if (cell == null) { return; }
+                if (cell == null || cell.Value == null) { return; }
 
                 switch ((EPMenuID)cell.Value)
                 {

@@ -17,6 +17,13 @@ Imports System.IO
 Public MustInherit Class Class2300MeasModule
     Inherits ClassMeasModule
 
+    ''' <summary>ModuleType の別名(警報出力 2342、16bit警報 2341、湿度 2301)</summary>
+    Public Enum EnumModuleType As Integer
+        AlarmOut = SysDefine.MODULE_2342
+        Alarm16Bit = SysDefine.MODULE_2341
+        Humidity = SysDefine.MODULE_2301
+    End Enum
+
     'Wrapper2300のコンストラクタで作成されるので初期値の無い変数を追加することができない
     Protected Record As New H2300.ClassRecord
     Protected Identity As New H2300.ClassModuleIdentity

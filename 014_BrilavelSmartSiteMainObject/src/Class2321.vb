@@ -450,13 +450,14 @@ ErrPart:
         Return p
     End Function
 
-    Public Function CheckAreaFile(ByVal Area As Module2321.ClassSetting2321.ClassComp.ClassCompArea) As Boolean
+    ''' <summary>送るエリアファイル(空はファイル無し)が1つ以上あり、すべて存在するか</summary>
+    Public Function CheckAreaFile(ByVal Area As List(Of String)) As Boolean
         If Area Is Nothing Then Return False
-        Dim f As String = Setting2321.AreaFile(Math.Max(0, Area.UseFileNo - 1))
-        Return Not String.IsNullOrEmpty(f) AndAlso File.Exists(Path.Combine(GetAreaDataFolder(), f))
+        Dim Files As List(Of String) = Area.FindAll(Function(f) Not String.IsNullOrEmpty(f))
+        Return Files.Count > 0 AndAlso Files.TrueForAll(Function(f) File.Exists(f))
     End Function
 
-    Public Sub SendAreaData(ByVal Area As Module2321.ClassSetting2321.ClassComp.ClassCompArea, ByVal CHIndex As Integer)
+    Public Sub SendAreaData(ByVal Area As List(Of String), ByVal CH As List(Of Integer))
         Dim t As New Threading.Thread(
             Sub()
                 Dim CommRes As Object = OpenComm(Nothing)

@@ -18,6 +18,8 @@ Public Class ClassMeasMember
     ''' Starts out invalid per IsMeasValueValid until the first reading is stored.
     ''' </summary>
     Private m_MeasValue As Single = Single.MaxValue
+    ''' <summary>これ以上の絶対値は無効値・無限大(IsMeasValueValid の境界)</summary>
+    Public Const INVALID_AND_INFINITE_VALUE As Single = 1.0E+15F
     Private m_strMeasValue As String = ""
 
     Private _MeasDate As Date = Date.MinValue

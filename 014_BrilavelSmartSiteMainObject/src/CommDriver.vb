@@ -106,6 +106,7 @@ Public Module CommDriver
         COMM_NOT_OPEN = 4
         COMM_NONEXISTENT = 5
         COMM_DISABLE = 6
+        OK = COMM_OK
     End Enum
 
 #Region "ClassDriverManager"

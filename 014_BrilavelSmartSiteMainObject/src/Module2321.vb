@@ -1048,6 +1048,8 @@ Public Module Module2321
         Down = 1
         WindowOut = 2
         WindowIn = 3
+        Level_High = Up
+        Level_Low = Down
     End Enum
 
     ''' <summary>
@@ -1062,6 +1064,7 @@ Public Module Module2321
         p_p = 5
         Ap = 6
         CF = 7
+        Analog = Inst
     End Enum
 
     ''' <summary>
@@ -1078,6 +1081,7 @@ Public Module Module2321
         Continuous = 0
         Timer = 1
         WaveExist = 2
+        Extend = Timer
     End Enum
 
     Public Enum Enum2321TimerInterval
@@ -1090,6 +1094,7 @@ Public Module Module2321
         t30Min = 6
         t1Hour = 7
         t1Day = 8
+        Day = t1Day
     End Enum
 
 #End Region

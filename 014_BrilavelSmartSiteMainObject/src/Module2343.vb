@@ -109,6 +109,10 @@ Partial Public Module Module2343
         Int32       '5        -2147483648～2147483647
         Float       '6
         UInt32      '7        0～4294967295
+        WordSign = Int16
+        WordUnSign = UInt16
+        [Double] = Int32
+        DoubleUnSign = UInt32
     End Enum
 
     ''' <summary>

@@ -56,6 +56,12 @@ Public Module ModuleMeasMember
           LoInvalid
           HiInvalid
           Reverse
+          Correct = OK
+          LoError = LoInvalid
+          ErrorLo = LoInvalid
+          ErrorHi = HiInvalid
+          Normal = OK
+          Input_Error_Lo = LoInvalid
       End Enum
 
       ''' <summary>

@@ -10,6 +10,38 @@ Partial Public Module SysDefine
     ''' <summary>モジュール種別の別名</summary>
     Public Enum EnumModuleType As Integer
         Mod2331 = MODULE_2331
+        mLogic = -45
+        mLogicComp = -46
+    End Enum
+
+    ''' <summary>
+    ''' 設定画面が比較に使うモジュール種別の別名。HiStation_LAN, Recorder と 235M31X は
+    ''' このシステムに無い種別で、どの種別とも一致しない値にしている。
+    ''' </summary>
+    Public Enum ModuleType As Integer
+        AC230xxx = MODULE_2304
+        AC2305xx = MODULE_2305
+        HiStation_LAN = -40
+        Recorder = -41
+        ModuleType2331 = MODULE_2331
+        ModuleType2332_Thermo = MODULE_2332
+        ModuleType2330 = -43
+        ModuleType2810 = -44
+    End Enum
+
+    Public Enum ModuleTypeBase As Integer
+        SubModuleType235M31X = -42
+    End Enum
+
+    ''' <summary>ComSetting.CommDevice の値</summary>
+    Public Enum CommDeviceType As Integer
+        RS232C = 0
+        LAN = 1
+    End Enum
+
+    ''' <summary>Disp.ScaleMode の値(auto:スケーリングなし、単位は既定単位)</summary>
+    Public Enum eScaleMode As Integer
+        auto = ModuleMeasMember.ClassMeasMemberSetting.StructDisp.ScaleModeEnum.SCALE_OFF
     End Enum
 
     Public Enum eLMSystem As Integer

@@ -14,7 +14,7 @@ Public Class ClassComment
         ' Forms.Controlsにadd
         a_Parent.Controls.Add(Label1)
         ' 基本設定 LayoutControlプロパティに設定
-        Call Init(Label1, LibBridge.EnumLayoutPartsType.Comment, CreateData, SaveData, EnumAttribute.NA) '空のEnumを指定するとcompile errorになったので暫定対応 2012/08/16
+        Call Init(Label1, EnumLayoutPartsType.Comment, CreateData, SaveData, EnumAttribute.NA) '空のEnumを指定するとcompile errorになったので暫定対応 2012/08/16
 
         MenuChange = New System.Windows.Forms.MenuItem(My.Resources.Res_ClassLayout.Res_ChangeComment, AddressOf ChangeComment_Click)
         Me.Context.MenuItems.Add(0, MenuChange)

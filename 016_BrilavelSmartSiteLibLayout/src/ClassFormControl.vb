@@ -25,6 +25,13 @@ Public MustInherit Class ClassFormControl
         DisableAutoSize = 32
         EnableClickEvent = 64
         Disable2ForeColors = 128
+        AllEffectEnabled = 256
+        CanBootLogon = 512
+        ContextEnabled = 1024
+        DeleteEnabled = 2048
+        DispData = 4096
+        MoveEnabled = 8192
+        SetImageEnabled = 16384
     End Enum
 
     Protected SysManager As ClassSystemManager 'システムマネージャオブジェクト

@@ -1,5 +1,6 @@
 Imports System.Xml.Serialization
 Imports Brilavel.SmartSite.MainObject.SysDefine
+Imports Brilavel.SmartSite.MainObject
 Imports Brilavel.SmartSite.LibBridge
 
 ''' <summary>レイアウトファイル(レイアウト名.xml)の内容</summary>
@@ -78,6 +79,9 @@ Public Class MonitorItem
     Public AlarmColor As Integer
     ''' <summary>単位を表示するか</summary>
     Public Unit As Boolean = True
+    ''' <summary>ON/OFF表示の文字(Nothing は既定の表示)</summary>
+    Public OnComment As String
+    Public OffComment As String
     ''' <summary>旧形式の単一測定項目</summary>
     Public InternalID As Long
     Public ComID As Integer
@@ -123,6 +127,70 @@ Public Class ComButtonItem
     Public CommandNoList As New List(Of Integer)
     ''' <summary>旧形式: 全モジュール共通のコマンド番号</summary>
     Public CommandNo As Integer
+End Class
+
+''' <summary>リニアバーの設定</summary>
+<Serializable()> _
+Public Class GraphicItem
+    Public GraphicMax As Single = 1
+    Public GraphicMin As Single = 0
+    ''' <summary>移動方向(0-Left～1-Right)</summary>
+    Public Direction As Integer
+    Public LimitLineEnabled As Boolean
+    Public LimitLineColor As Integer
+    Public GaugeEnabled As Boolean
+    Public PanelColor As Integer
+    Public ScaleNumber As Integer = 1
+    Public AssistScaleNumber As Integer = 1
+    Public ScaleColor As Integer
+End Class
+
+''' <summary>画像部品の設定</summary>
+<Serializable()> _
+Public Class PictureItem
+    Public ImageFileFullPath As String
+    ''' <summary>自動更新(2枚の画像を交互に表示)</summary>
+    Public AutoRefresh As Boolean
+    Public RefreshIntervalSec As Integer
+    Public changeImageFileFullPath As String
+End Class
+
+''' <summary>LED(測定項目のON/OFFで画像か色を切り替える)の設定</summary>
+<Serializable()> _
+Public Class IoPictureItem
+    ''' <summary>(0):OFF時の画像 (1):ON時の画像</summary>
+    Public Images As String() = {"", ""}
+    Public UseImage As Boolean
+    Public BorderStyle As BorderStyle = BorderStyle.None
+    ''' <summary>アラーム状態を表示するか(クリックで異常認識)</summary>
+    Public fDispAlarmStatus As Boolean
+    ''' <summary>拡張モード: ONになった項目ごとの画像(先頭優先)</summary>
+    Public ImageExMode As Boolean
+    Public ImageExList As List(Of ImageEx)
+
+    ''' <summary>測定項目ごとの画像</summary>
+    <Serializable()> _
+    Public Class ImageEx
+        Public Image As String
+        Public ObjSL As MeasMemberSaveLoad
+    End Class
+
+    ''' <summary>公開フィールドの複製</summary>
+    Public Function ClonePublicObject() As IoPictureItem
+        Return DirectCast([Lib].ModuleSystem.CloneSerializableObject(Me), IoPictureItem)
+    End Function
+End Class
+
+''' <summary>EVA表示オブジェクトの設定</summary>
+<Serializable()> _
+Public Class DispObjectItem
+    ''' <summary>0:文字 1:色 2:ボタン</summary>
+    Public ControlType As Integer
+    Public ObjectID As Long
+    Public ItemIndex As Integer
+    ''' <summary>ボタンの表示文字(空は項目名)</summary>
+    Public Text As String
+    Public BorderStyle As BorderStyle = BorderStyle.None
 End Class
 
 ''' <summary>グラフ関連データの管理</summary>

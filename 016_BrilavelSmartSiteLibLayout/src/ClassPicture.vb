@@ -390,7 +390,7 @@ Public Class ClassIoPicture
         ' Only measurement alarms for members in this part's list matter. One redraw is done
         ' per event, however many entries match.
         For Each alarm As ClassAlarmData In aList
-            If alarm.AlarmType = EnumAlarmType.EnumAlarm_Meas Then
+            If alarm.AlarmType = ClassAlarmData.AlarmTypeItem.MEAS Then
                 If MeasMemberList.IndexOf(CType(alarm.AlarmMember, SysDefine.ISaveLoadObject)) >= 0 Then
                     Call ov_UpdateMeasValue()
                     Exit For
@@ -599,7 +599,7 @@ Public Class ClassIoPicture
             Dim m As MainObject.ClassMeasMember = CType(o, MainObject.ClassMeasMember)
 
             If (Setting.fDispAlarmStatus = True) Then
-                Return CBool(SysManager.GetAlarmManager.GetAlarmStatus(m) And EnumAlarmStatus.Occuring)
+                Return CBool(SysManager.GetAlarmManager.GetAlarmStatus(m) And ClassAlarmManager.EnumAlarmStatus.Occur)
 
             Else
                 If m.IsLogic = True Then
@@ -615,7 +615,7 @@ Public Class ClassIoPicture
             Dim m As MainObject.ClassMeasModule = CType(o, MainObject.ClassMeasModule)
 
             If (Setting.fDispAlarmStatus = True) Then
-                Return CBool(SysManager.GetAlarmManager.GetErrorStatus(m) And EnumAlarmStatus.Occuring)
+                Return CBool(SysManager.GetAlarmManager.GetErrorStatus(m) And ClassAlarmManager.EnumAlarmStatus.Occur)
             Else
                 'モジュールが存在しない場合をアラーム
                 Return (m.IsExist = False)
@@ -626,7 +626,7 @@ Public Class ClassIoPicture
             Dim m As MainObject.ClassComModule = CType(o, MainObject.ClassComModule)
 
             If (Setting.fDispAlarmStatus = True) Then
-                Return CBool(SysManager.GetAlarmManager.GetErrorStatus(m) And EnumAlarmStatus.Occuring)
+                Return CBool(SysManager.GetAlarmManager.GetErrorStatus(m) And ClassAlarmManager.EnumAlarmStatus.Occur)
             Else
                 'モジュールが存在しない場合をアラーム
                 Return m.IsInCommError

@@ -249,7 +249,7 @@ Public Class ControlMonitor
     ''' Size 3 returns a fixed 19 to match the 19-pixel rows set in SizeExr_Min. An unknown size
     ''' shows the message and returns 0.
     ''' </summary>
-    Public ReadOnly Property DefaultHeight() As Integer
+    Public ReadOnly Property DefaultHeight() As Integer Implements IControlMonitor.DefaultHeight
         Get
             Select Case MoniSize
                 Case 0, 1, 2
@@ -261,7 +261,7 @@ Public Class ControlMonitor
             End Select
         End Get
     End Property
-    Public Property MonitorSize() As Integer
+    Public Property MonitorSize() As Integer Implements IControlMonitor.MonitorSize
         Get
             Return MoniSize
         End Get

@@ -212,7 +212,7 @@ Public Class ControlMonitor234x
         End Get
     End Property
 
-    Public ReadOnly Property DefaultHeight() As Integer
+    Public ReadOnly Property DefaultHeight() As Integer Implements IControlMonitor.DefaultHeight
         Get
             Return Me.Height
         End Get
@@ -222,7 +222,7 @@ Public Class ControlMonitor234x
 
 
     '２３４２の時
-    Public Property MonitorSize() As Integer
+    Public Property MonitorSize() As Integer Implements IControlMonitor.MonitorSize
         Get
             Return MoniSize
         End Get

@@ -26,6 +26,10 @@ Public Interface IControlMonitor
     ReadOnly Property UnitWidth As Integer
     ''' <summary>単位部最大幅設定</summary>
     WriteOnly Property SetUnitMaxWidth As Integer
+    ''' <summary>現在のサイズでの1項目の高さ</summary>
+    ReadOnly Property DefaultHeight As Integer
+    ''' <summary>表示サイズ(MONITOR_SIZE)</summary>
+    Property MonitorSize As Integer
 
 
     ''' <summary>計測値更新</summary>

@@ -7,6 +7,9 @@ Public Module ModuleBaseMonitor
     Public Const MIN As Integer = 2
     Public Const EXR_MIN As Integer = 3
     Public Const MIN_BUTTON As Integer = 4
+    ''' <summary>モニター画面の初期サイズ、ボタン(アイコン)サイズ</summary>
+    Public Const WINDOW_SIZE_MIN As Integer = MIN
+    Public Const WINDOW_SIZE_BUTTON As Integer = MIN_BUTTON
     'CheckBox Visible,Checked
     Public Const ITEM_VISIBLE_FALSE As Integer = 0
     Public Const ITEM_CHECKED_TRUE As Integer = 1
@@ -46,3 +49,38 @@ Public Module ModuleBaseMonitor
     End Sub
 
 End Module
+
+''' <summary>モニターの表示サイズ(ModuleBaseMonitor の MAX～MIN_BUTTON)</summary>
+Public Enum MONITOR_SIZE As Integer
+    Max = ModuleBaseMonitor.MAX
+    Mdl = ModuleBaseMonitor.MDL
+    Min = ModuleBaseMonitor.MIN
+    Exr_Min = ModuleBaseMonitor.EXR_MIN
+    Min_Button = ModuleBaseMonitor.MIN_BUTTON
+End Enum
+
+''' <summary>モニターの表示サイズ(2332用の名前)</summary>
+Public Enum MonitorSize As Integer
+    LARGE = MONITOR_SIZE.Max
+    MIDDLE = MONITOR_SIZE.Mdl
+    SMALL = MONITOR_SIZE.Min
+    MINIMUM = MONITOR_SIZE.Exr_Min
+    SMALLEST = MONITOR_SIZE.Min_Button
+End Enum
+
+''' <summary>定数</summary>
+Public Class Constants
+    ''' <summary>モニターの表示サイズ</summary>
+    Public Class Monitor
+        Public Const DefaultSize As Integer = MONITOR_SIZE.Max
+        Public Const MiddleSize As Integer = MONITOR_SIZE.Mdl
+        Public Const SmallSize As Integer = MONITOR_SIZE.Min
+        Public Const MiniSize As Integer = MONITOR_SIZE.Exr_Min
+        Public Const IconSize As Integer = MONITOR_SIZE.Min_Button
+    End Class
+End Class
+
+''' <summary>サイズ変更のつまみ位置(0:つまみ外)</summary>
+Public Enum EnumGripPos As Integer
+    None = 0
+End Enum

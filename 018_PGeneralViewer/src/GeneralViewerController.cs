@@ -792,7 +792,7 @@ namespace PGeneralViewer
 
                 using (StreamWriter sw = new StreamWriter(content_path, false, Encoding.UTF8))
                 {
-                    string strJson = Serializer.JsonSerializer.Serialize<General>(general);
+                    string strJson = BRILAVEL.GENNECT.One.Common.Utilities.Serializer.JsonSerializer.Serialize<General>(general);
                     sw.Write(strJson);
                 }
             }

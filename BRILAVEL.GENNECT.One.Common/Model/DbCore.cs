@@ -18,12 +18,20 @@ namespace BRILAVEL.GENNECT.One.Common.Model
     /// <summary>Fields of the GRID table that callers name.</summary>
     public enum DBFieldGrid { UUID, TYPE, name, uuid }
 
+    /// <summary>Fields of a data set's header record that callers name (its key and its folder).</summary>
+    public enum DBFieldHeader { key, base_dir }
+
     /// <summary>Field names of the tables.</summary>
     public static class DBFieldManager
     {
         public static string GetFieldName(DBFieldGrid field)
         {
             return field.ToString().ToLowerInvariant();
+        }
+
+        public static string GetFieldName(DBFieldHeader field)
+        {
+            return field.ToString();
         }
     }
 

@@ -30,8 +30,8 @@ namespace BRILAVEL.GENNECT.One.Common.Model
         Unchecked,
         Discovered,
         Connected,
-        ConnectSuccessful,
-        ready_ok,
+        ConnectSuccessful = Connected,
+        ready_ok = Connected,
         ready_ng,
     }
 

@@ -3,11 +3,16 @@ Imports Brilavel.SmartSite.Data
 Imports Xunit
 
 Public Class DataReaderTests
+    Implements IDisposable
     Private ReadOnly Dir As String = Path.Combine(Path.GetTempPath(), "DataTests_" & Guid.NewGuid.ToString("N"))
     Private ReadOnly Day As New Date(2024, 5, 6)
 
     Public Sub New()
         Directory.CreateDirectory(Dir)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Directory.Delete(Dir, True)
     End Sub
 
     Private Function Write(ByVal RelPath As String, ByVal ParamArray Lines() As String) As String

@@ -161,3 +161,42 @@ namespace MonitoringLibrary.Tests
         }
     }
 }
+
+namespace MonitoringLibrary.Tests
+{
+    public class ClassHelperTests
+    {
+        [Fact]
+        public void SetSetting_WritesWhatGetSettingReadsBack()
+        {
+            Brilavel.SmartSite.Lib.ModuleSystem.SetSIMULATION(true);
+            Brilavel.SmartSite.MainObject.ModuleAppSetting.InitSSUSetting();
+            Brilavel.SmartSite.MainObject.ClassLogEx.LogStart();
+            var manager = new Brilavel.SmartSite.MainObject.ClassSystemManager("T" + Guid.NewGuid().ToString("N").Substring(0, 8), false, null);
+            try
+            {
+                TreeNode node = manager.GetModuleManager.GetRouteTreeNode();
+                var com = manager.GetModuleManager.AddModuleCom(17, node);
+                var module = manager.GetModuleManager.AddModuleMeas(124, Brilavel.SmartSite.MainObject.SysDefine.SearchTreeNode(node, com));
+                Brilavel.SmartSite.MainObject.H2300.ClassRecord record = null;
+                Brilavel.SmartSite.MainObject.Module230x.ClassLowPower lowPower = null;
+                Brilavel.SmartSite.MainObject.ModuleMeasMember.ClassMeasMemberSetting[] members = null;
+
+                ClassHelper.GetSetting(module, ref record, ref lowPower, ref members);
+                lowPower.Comment = "monitored";
+                members[0].Comment = "first channel";
+                ClassHelper.SetSetting(module, record, lowPower, members, module.ModuleID);
+                lowPower = null;
+                members = null;
+                ClassHelper.GetSetting(module, ref record, ref lowPower, ref members);
+
+                Assert.Equal("monitored", lowPower.Comment);
+                Assert.Equal("first channel", members[0].Comment);
+            }
+            finally
+            {
+                Directory.Delete(manager.GetConfigurationPath(false), true);
+            }
+        }
+    }
+}

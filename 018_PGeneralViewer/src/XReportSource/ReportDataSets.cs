@@ -93,7 +93,7 @@ namespace PGeneralViewer
 
         public class dtResultDataTable : ReportTable<dtResultRow>
         {
-            public dtResultDataTable() : base("dtResult", b => new dtResultRow(b), "D_Num", "Date", "Time", "Instrument", "Model", "Mode", "Function", "Segment", "Filter", "BLevel", "RFStrength", "Value", "Unit", "Status_1", "Status_2", "Comment", "BackColor") { }
+            public dtResultDataTable() : base("dtResult", b => new dtResultRow(b), "D_Num", typeof(long), "Date", "Time", "Instrument", "Model", "Mode", "Function", "Segment", "Filter", "BLevel", "RFStrength", "Value", "Unit", "Status_1", "Status_2", "Comment", "BackColor") { }
             public dtResultRow NewdtResultRow() { return NewTypedRow(); }
             public void AdddtResultRow(dtResultRow row) { AddTypedRow(row); }
         }
@@ -101,7 +101,7 @@ namespace PGeneralViewer
         public class dtResultRow : ReportRow
         {
             internal dtResultRow(DataRowBuilder builder) : base(builder) { }
-            public string D_Num { get { return Get<string>("D_Num"); } set { Set("D_Num", value); } }
+            public long D_Num { get { return Get<long>("D_Num"); } set { Set("D_Num", value); } }
             public string Date { get { return Get<string>("Date"); } set { Set("Date", value); } }
             public string Time { get { return Get<string>("Time"); } set { Set("Time", value); } }
             public string Instrument { get { return Get<string>("Instrument"); } set { Set("Instrument", value); } }

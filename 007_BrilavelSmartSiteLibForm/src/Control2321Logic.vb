@@ -1,3 +1,0 @@
-Public Class Control2321Logic
- Inherits UserControl
-End Class
