@@ -78,15 +78,15 @@ namespace PLoggingViewer.XViews
             dockPanelMain.DocumentStyle = WeifenLuo.WinFormsUI.Docking.DocumentStyle.DockingSdi;
 
             //DockPanel ActiveCaptiopnBackColor 濃青
-            dockPanelMain.Skin.DockPaneStripSkin.ToolWindowGradient.ActiveCaptionGradient.StartColor = System.Drawing.Color.FromArgb(61, 96, 175);
-            dockPanelMain.Skin.DockPaneStripSkin.ToolWindowGradient.ActiveCaptionGradient.EndColor = System.Drawing.Color.FromArgb(61, 96, 175);
+            dockPanelMain.Theme.Skin.DockPaneStripSkin.ToolWindowGradient.ActiveCaptionGradient.StartColor = System.Drawing.Color.FromArgb(61, 96, 175);
+            dockPanelMain.Theme.Skin.DockPaneStripSkin.ToolWindowGradient.ActiveCaptionGradient.EndColor = System.Drawing.Color.FromArgb(61, 96, 175);
             //DockPanel ActiveCaption
-            dockPanelMain.Skin.DockPaneStripSkin.ToolWindowGradient.ActiveCaptionGradient.TextColor = System.Drawing.SystemColors.ControlLightLight;
+            dockPanelMain.Theme.Skin.DockPaneStripSkin.ToolWindowGradient.ActiveCaptionGradient.TextColor = System.Drawing.SystemColors.ControlLightLight;
             //DockPanel InactiveCaptionBackColor 濃青
-            dockPanelMain.Skin.DockPaneStripSkin.ToolWindowGradient.InactiveCaptionGradient.StartColor = System.Drawing.Color.FromArgb(61, 96, 175);
-            dockPanelMain.Skin.DockPaneStripSkin.ToolWindowGradient.InactiveCaptionGradient.EndColor = System.Drawing.Color.FromArgb(61, 96, 175);
+            dockPanelMain.Theme.Skin.DockPaneStripSkin.ToolWindowGradient.InactiveCaptionGradient.StartColor = System.Drawing.Color.FromArgb(61, 96, 175);
+            dockPanelMain.Theme.Skin.DockPaneStripSkin.ToolWindowGradient.InactiveCaptionGradient.EndColor = System.Drawing.Color.FromArgb(61, 96, 175);
             //DockPanel InactiveCaption
-            dockPanelMain.Skin.DockPaneStripSkin.ToolWindowGradient.InactiveCaptionGradient.TextColor = System.Drawing.SystemColors.ControlLightLight;
+            dockPanelMain.Theme.Skin.DockPaneStripSkin.ToolWindowGradient.InactiveCaptionGradient.TextColor = System.Drawing.SystemColors.ControlLightLight;
 
             //ファイルドラッグ
             AllowDrop = true;

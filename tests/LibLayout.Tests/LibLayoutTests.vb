@@ -1,0 +1,142 @@
+Imports System.IO
+Imports Brilavel.SmartSite.Lib
+Imports Brilavel.SmartSite.MainObject
+Imports Brilavel.SmartSite.LibBridge
+Imports Brilavel.SmartSite.LibLayout
+Imports Xunit
+
+Public Class LibLayoutTests
+    Implements IDisposable
+
+    Private Shared Current As ClassLayoutManager
+    Private ReadOnly Sm As ClassSystemManager
+    Private ReadOnly Main As New Form
+    Private ReadOnly Owner As New Panel With {.Dock = DockStyle.Fill, .AutoScroll = True}
+    Private ReadOnly Meas As ClassMeasModule
+
+    ''' <summary>A module list made under /SIM with a 2351 and a 2301, shown on a panel as FormMDI does.</summary>
+    Public Sub New()
+        ModuleSystem.SetSIMULATION(True)
+        ModuleAppSetting.InitSSUSetting()
+        ClassLogEx.LogStart()
+        ClassBridge.ComModuleCreator = Function(mm, t, id, f) New Class235x(DirectCast(mm, ClassModuleManager), t, id)
+        ClassBridge.MeasModuleCreator = Function(mm, t, id, c, f) ModuleHelper.CreateMeasModule(DirectCast(c, ClassComModule), DirectCast(mm, ClassModuleManager), t, id, f)
+        ClassBridge.MonitorWindowCreator = Function(o, s) New FormMonitor(Current, DirectCast(o, ClassMeasModule), s)
+        Sm = New ClassSystemManager("T" & Guid.NewGuid().ToString("N").Substring(0, 8), False, Nothing)
+        Dim pic As New PictureBox
+        Owner.Controls.Add(pic)
+        Main.Controls.Add(Owner)
+        Main.Show()
+        Sm.LayoutOwnerControl = Owner
+        Sm.LayoutPictureBox = pic
+        Sm.GetModuleManager.AddModuleCom(SysDefine.MODULE_2351, Sm.GetRouteTreeNode)
+        Meas = Sm.GetModuleManager.AddModuleMeas(SysDefine.MODULE_2301, Sm.GetRouteTreeNode.LastNode)
+    End Sub
+
+    Private Function NewManager() As ClassLayoutManager
+        Current = New ClassLayoutManager(Sm)
+        Current.CurrentLayout = ClassCurrentLayout.Load()
+        Return Current
+    End Function
+
+    Private Function LayoutFile(name As String) As String
+        Return Sm.GetLayoutSettingPath(True) & name & ".xml"
+    End Function
+
+    <Fact>
+    Public Sub LayoutSavedLoadsBackTheSame()
+        Dim lm As ClassLayoutManager = NewManager()
+        Dim png As String = Sm.GetLayoutSettingPath(True) & "p.png"
+        Using b As New Bitmap(8, 8)
+            b.Save(png, Imaging.ImageFormat.Png)
+        End Using
+        lm.AddLayoutParts(EnumLayoutPartsType.PictureBox, png, Nothing, New Point(10, 10))
+        lm.AddLayoutParts(EnumLayoutPartsType.Comment, "Hall", Nothing, New Point(10, 40))
+        Dim link As New ControlSave With {.ControlType = EnumLayoutPartsType.Button, .LinkName = "Next", .Point = New Point(10, 80), .Size = New Size(60, 24),
+            .FontSize = New ControlSave.FontSave With {.Name = "Arial", .Size = 9, .GraphicsUnit = GraphicsUnit.Point},
+            .LinkButton = New LinkButtonItem With {.ButtonText = "Go", .Password = "pw"}}
+        lm.AddLayoutParts(link)
+        Meas.ShowMonitor(Nothing)
+        lm.SaveLayout("L1")
+        lm.Close()
+
+        Dim again As ClassLayoutManager = NewManager()
+        again.LoadLayout("L1")
+        Assert.Equal(3, again.GetAllLayoutParts().Length)
+        Assert.Equal(1, Sm.GetAllMonitorFormList().Count)
+        again.SaveLayout("L2")
+        Assert.Equal(File.ReadAllText(LayoutFile("L1")), File.ReadAllText(LayoutFile("L2")))
+        Dim saved As ClassLayoutSave = again.ReadLayoutXmlFile("L2")
+        Dim button As ControlSave = saved.LayoutParts.Single(Function(p) p.ControlTypeForXml = EnumLayoutPartsType.Button)
+        Assert.Equal("Next", button.LinkName)
+        Assert.Equal("pw", button.LinkButton.Password)
+    End Sub
+
+    <Fact>
+    Public Sub DeletedLayoutLeavesTreeAndFolder()
+        Dim lm As ClassLayoutManager = NewManager()
+        lm.SaveLayout("Gone")
+        Dim node As TreeNode = lm.GetLayoutTreeNode().Nodes.Cast(Of TreeNode).Single(Function(n) n.Text = "Gone")
+        AnswerNextDialog(DialogResult.OK)
+        lm.DeleteLayout(node)
+        Assert.False(File.Exists(LayoutFile("Gone")))
+        Assert.DoesNotContain("Gone", lm.GetAllLayoutName())
+        Assert.DoesNotContain("Gone", NewManager().GetAllLayoutName())
+    End Sub
+
+    <Fact>
+    Public Sub LinkButtonPasswordDialogRefusesWrongConfirmation()
+        Using d As New DialogInputPassword With {.Password = "abc", .ConfirmPassword = "abd"}
+            d.Show()
+            d.AcceptButton.PerformClick()
+            Assert.NotEqual(DialogResult.OK, d.DialogResult)
+            d.ConfirmPassword = "abc"
+            d.AcceptButton.PerformClick()
+            Assert.Equal(DialogResult.OK, d.DialogResult)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MonitorWindowShowsMembersValues()
+        NewManager()
+        Meas.ShowMonitor(Nothing)
+        Meas.SetMeasValue(New Single(Meas.MeasMember.Length - 1) {})
+        Dim monitor As Control = DirectCast(Sm.GetAllMonitorFormList().Single(), Control)
+        Dim texts As New List(Of String)
+        CollectTexts(monitor, texts)
+        For Each m As ClassMeasMember In Meas.MeasMember.Where(Function(x) x.Enabled)
+            Assert.True(m.IsMeasValueValid)
+            Dim v As String = Nothing, u As String = Nothing
+            m.Format(m.MeasValue, v, u)
+            Assert.Contains(v, texts)
+        Next
+    End Sub
+
+    Private Shared Sub CollectTexts(c As Control, texts As List(Of String))
+        texts.Add(c.Text)
+        For Each child As Control In c.Controls
+            CollectTexts(child, texts)
+        Next
+    End Sub
+
+    ''' <summary>Answers the next modal message box (MsgBox) with the given result.</summary>
+    Private Sub AnswerNextDialog(result As DialogResult)
+        Dim t As New Timer With {.Interval = 200}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                   If f IsNot Main AndAlso f.Modal Then
+                                       t.Stop()
+                                       f.DialogResult = result
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If Current IsNot Nothing Then Current.Close()
+        Main.Dispose()
+        Sm.ShutDown()
+        Directory.Delete(Sm.GetConfigurationPath(False), True)
+    End Sub
+End Class
