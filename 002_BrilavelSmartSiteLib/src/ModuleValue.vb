@@ -42,7 +42,7 @@ Public Module ModuleValue
         Const SECOND As Long = 10L * 1000L * 1000L   '1秒
 
         ' Truncates to whole seconds. 12,345,678 ticks becomes 10,000,000.
-        Return New Date(d.Ticks \ SECOND * SECOND)  '秒
+        Return New Date((d.Ticks \ SECOND) * SECOND)  '秒
 
     End Function
 

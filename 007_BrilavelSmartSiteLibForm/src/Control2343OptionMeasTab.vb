@@ -161,7 +161,8 @@ Public Class Control2343OptionMeasTab
                 txtSeparate.Visible = False
             End If
 
-            TxtCommand.Lines = .CommandList
+            ' A new module has no command list yet; Mono's TextBox.Lines does not accept Nothing.
+            TxtCommand.Lines = If(.CommandList, New String() {})
 
             Call SetReadDataRows(.AnalyzeType, .ReadList)
 

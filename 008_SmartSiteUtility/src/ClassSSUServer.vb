@@ -128,7 +128,7 @@ Public Class ClassSSUServer
                         Dim val As Single
                         If MainObject.ModuleAppSetting.ServerSetting.fMeasValueHoldInAlarm Then
                             ' Alarm中は計測値ホールドオプションが設定されていたら
-                            If (SysMain.GetCurrentSystemManager.GetAlarmManager.GetAlarmStatus(Module1.MeasMember(i), val) And MainObject.EnumAlarmStatus.NowAlarm) <> 0 Then
+                            If (SysMain.GetCurrentSystemManager.GetAlarmManager.GetAlarmStatus(Module1.MeasMember(i), val) And Brilavel.SmartSite.MainObject.ClassAlarmManager.EnumAlarmStatus.Occur) <> 0 Then
                                 ' アラーム中は古い値を設定
                             Else
                                 ' アラーム中でなければ、新しい値を設定

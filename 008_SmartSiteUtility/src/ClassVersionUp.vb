@@ -93,7 +93,7 @@ Friend Class ClassVersionUp
         Dim fModuleStop As Boolean = False
         Dim MsgToUser As String = ""
         Dim dt_Start As Date = Now
-        Dim CommRes = ComModule.OpenComm()
+        Dim CommRes = ComModule.OpenComm(Nothing)
         Dim strm As MemoryStream = Nothing
         Dim PhysicalID As Integer = VerupModule.ID
         ' PhysicalID 0 means the communication module updates itself. In that case no
@@ -104,7 +104,7 @@ Friend Class ClassVersionUp
         ' The retry count is raised to at least 15 for GP1 and at least 2 for other types. It
         ' is put back at EndVersionUp, which every path reaches.
         Dim organaryRetry As Integer = ComModule.RetryCount
-        If ComModule.ModuleType = IModule.ModuleTypes.GP1 Then
+        If ComModule.ModuleType = ModuleType.GP1 Then
             If organaryRetry < 15 Then
                 ComModule.RetryCount = 15
             End If
@@ -145,7 +145,7 @@ Friend Class ClassVersionUp
                         If SendStart(CommRes, PhysicalID) <> 1 Then
                             MsgToUser = My.Resources.Res_ClassVersionUp.Res_SendStartError
                         Else
-                            If VerupModule.ModuleType = IModule.ModuleTypes.UI_FC AndAlso Send2321Erase(CommRes, PhysicalID) <> 1 Then
+                            If VerupModule.ModuleType = ModuleType.UI_FC AndAlso Send2321Erase(CommRes, PhysicalID) <> 1 Then
                                 MsgToUser = My.Resources.Res_ClassVersionUp.Res_Send2321EraseError
                             Else
                                 'タイミングチャートに沿って送信する
@@ -206,7 +206,7 @@ Friend Class ClassVersionUp
                                     .SendData(8) = CByte(Sum And &HFF)
                                     ' The completion command is marked SendOnly for every
                                     ' module type except GP1.
-                                    If VerupModule.ModuleType <> IModule.ModuleTypes.GP1 Then
+                                    If VerupModule.ModuleType <> ModuleType.GP1 Then
                                         .SendOnly = True
                                     End If
                                 End With

@@ -196,7 +196,7 @@ Friend Class DialogMaintenance
         CommOK = True
 
         With SelectedComModule
-            Dim com As Object = .OpenComm()
+            Dim com As Object = .OpenComm(Nothing)
 
             '2300_ANT
             If .GetAttributeSingle(com, SendData, 0, &H64, 1, &H6) = 1 Then
@@ -281,7 +281,7 @@ Friend Class DialogMaintenance
 
         With SelectedComModule
 
-            Dim com As Object = .OpenComm()
+            Dim com As Object = .OpenComm(Nothing)
 
             '2300_ANT
             SendData = New Byte() {CanMonInterval}
@@ -361,7 +361,7 @@ Friend Class DialogMaintenance
         CommOK = True
 
         With SelectedComModule
-            Dim com As Object = .OpenComm()
+            Dim com As Object = .OpenComm(Nothing)
 
             CommOK = (.SendTo2300_LanParameter(com) = 1)
 
@@ -411,7 +411,7 @@ Friend Class DialogMaintenance
         CommOK = True
 
         With SelectedComModule
-            Dim com As Object = .OpenComm()
+            Dim com As Object = .OpenComm(Nothing)
 
             ContCount = 1
             ' Runs one pass when not continuous. Otherwise it repeats until Stop sets fStop, and
@@ -529,7 +529,7 @@ Friend Class DialogMaintenance
     Private Sub Comm_SendAscii()
 
         With SelectedComModule
-            Dim com As Object = .OpenComm()
+            Dim com As Object = .OpenComm(Nothing)
 
             ContCount = 1
 

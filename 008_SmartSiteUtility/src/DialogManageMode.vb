@@ -112,7 +112,7 @@ Partial Friend Class DialogManageMode
             For Each u As ClassLoginUser In CurrentLoginUserList
                 ' Any user whose mode is not DeviceOperator counts; an empty list blocks login
                 ' mode.
-                If u.Mode <> ManageModeID.DeviceOperator Then
+                If u.Mode <> ClassLoginUser.EnumLoginMode.User Then
                     AdminExist = True
                     Exit For
                 End If

@@ -84,8 +84,8 @@ Public Class DialogUserAccount2
         With ComboMode
             ' Item order fixes the Mode values: index 0 is OPERATER and 1 is ADMINISTRATOR, so
             ' keep this order.
-            .Items.Add(ClassLoginUser.ModeString(ClassLoginUser.EnumLoginMode.OPERATER))
-            .Items.Add(ClassLoginUser.ModeString(ClassLoginUser.EnumLoginMode.ADMINISTRATOR))
+            .Items.Add(ClassLoginUser.ModeString(ClassLoginUser.EnumLoginMode.User))
+            .Items.Add(ClassLoginUser.ModeString(ClassLoginUser.EnumLoginMode.Admin))
         End With
         ' InitializeComponent() 呼び出しの後で初期化を追加します。
 

@@ -62,7 +62,7 @@ Class Form2354WriteConfigToCF
             '表示されるのは登録している２３５４すべて
             Dim CMs As ClassComModule() = SysMain.GetCurrentSystemManager.GetAllComModule()
             For Each CM As ClassComModule In CMs
-                If CM.ModuleType = eComModuleType.Registered2354 Then
+                If CM.ModuleType = MODULE_2354 Then
                     cbo2354.Items.Add("COM ID: " & CM.ComID.ToString & " (" & CM.ModuleComment & ")")
                     CMList.Add(CM)
                 End If
@@ -321,7 +321,7 @@ CONTROL_ENABLE:
             Exit Sub
         End If
 
-        Dim ctl As Class2354RecordSetting = CType(CMList.Item(cbo2354.SelectedIndex), Class2354).Get2354RecordSetting
+        Dim ctl As Class2354Record = CType(CMList.Item(cbo2354.SelectedIndex), Class2354).Get2354RecordSetting
 
         lblCapa.Text = capacity.ToString("#,##0") & My.Resources.Form2354WriteConfigToCF_Res.Res_Day
 

@@ -133,22 +133,22 @@ Friend Class FormComCheck
 		Msg = My.Resources.FormComCheck_Res.Res_ModuleListCheck1
 		Style = MsgBoxStyle.OkOnly
 
-		If ListCheckTotalResult <> ClassComModule.EnumModuleListCheckResult.None Then
+		If ListCheckTotalResult <> ClassComModule.EnumModuleListCheckResult.Clear Then
 			Style = Style Or _
 				MsgBoxStyle.Information
 
 			Msg = Msg & My.Resources.FormComCheck_Res.Res_ModuleListCheck2 & vbCrLf & vbCrLf & My.Resources.FormComCheck_Res.Res_ModuleListCheck3
 
-			If (ListCheckTotalResult And ClassComModule.EnumModuleListCheckResult.DeleteListError) Then
+			If (ListCheckTotalResult And ClassComModule.EnumModuleListCheckResult.NotFound) Then
 				Msg = Msg & vbCrLf & My.Resources.FormComCheck_Res.Res_ModuleListCheckError1
 			End If
-			If (ListCheckTotalResult And ClassComModule.EnumModuleListCheckResult.AddListFailed) Then
+			If (ListCheckTotalResult And ClassComModule.EnumModuleListCheckResult.Found) Then
 				Msg = Msg & vbCrLf & My.Resources.FormComCheck_Res.Res_ModuleListCheckError2
 			End If
-			If (ListCheckTotalResult And ClassComModule.EnumModuleListCheckResult.MatchCondition) Then
+			If (ListCheckTotalResult And ClassComModule.EnumModuleListCheckResult.Refresh) Then
 				Msg = Msg & vbCrLf & My.Resources.FormComCheck_Res.Res_ModuleListCheckError3
 			End If
-			If (ListCheckTotalResult And ClassComModule.EnumModuleListCheckResult.UpdateInfoFailed) Then
+			If (ListCheckTotalResult And ClassComModule.EnumModuleListCheckResult.CommError) Then
 				Msg = Msg & vbCrLf & My.Resources.FormComCheck_Res.Res_ModuleListCheckError4
 			End If
 		End If

@@ -178,15 +178,15 @@ Friend Class FormCommStat
 		Dim RecvdBm As Integer
 
 		' A reply that is Nothing or shorter than 6 bytes counts as a failed round.
-		If CommStatus = GCommStatus.CommSuccess Then
+		If CommStatus = Brilavel.SmartSite.MainObject.CommDriver.COMM_OK Then
 			RecvArgs = Args
 
 			If RecvArgs Is Nothing Then
                 AppMsgBox("何でnothingなんだ???", MsgBoxStyle.OkOnly)
-				CommStatus = GCommStatus.CommFail
+				CommStatus = Brilavel.SmartSite.MainObject.CommDriver.COMM_ERROR
 			ElseIf RecvArgs.RecvSize < 6 Then
 				' :FRH @DBM<CR><LF>で6バイト、電界強度は「dBm」を返すから、短すぎ
-				CommStatus = GCommStatus.CommFail
+				CommStatus = Brilavel.SmartSite.MainObject.CommDriver.COMM_ERROR
 			Else
 				Try
 					' The last five bytes are dropped and the rest is converted to Integer
@@ -194,13 +194,13 @@ Friend Class FormCommStat
 					' the round is then counted as a failure.
 					RecvdBm = System.Text.Encoding.GetEncoding("shift_jis").GetString(RecvArgs.RecvData, 0, RecvArgs.RecvSize - 5)
 				Catch ex As Exception
-					CommStatus = GCommStatus.CommFail
+					CommStatus = Brilavel.SmartSite.MainObject.CommDriver.COMM_ERROR
 				End Try
 			End If
 
 		End If
 
-		If CommStatus = GCommStatus.CommSuccess Then
+		If CommStatus = Brilavel.SmartSite.MainObject.CommDriver.COMM_OK Then
 
 			If RecvdBm < Min_dBm Then Min_dBm = RecvdBm
 			If RecvdBm > Max_dBm Then Max_dBm = RecvdBm

@@ -194,7 +194,7 @@ Friend Class FormDemandOption
     ''' 23:30, 48 rows), and the end list holds 1800 to 86400 s (00:30 to 24:00).
     ''' </summary>
     Private Sub InitDemandExtend()
-        Dim dt As New Data.DataTable
+        Dim dt As New System.Data.DataTable
         dt.Columns.Add("Seconds", GetType(Integer))
         dt.Columns.Add("TimeString", GetType(String))
         Dim ValueSec As Integer = 0
@@ -211,7 +211,7 @@ Friend Class FormDemandOption
             .DisplayMember = dt.Columns(1).ColumnName
             .DataSource = dt
         End With
-        dt = New Data.DataTable
+        dt = New System.Data.DataTable
         dt.Columns.Add("Seconds", GetType(Integer))
         dt.Columns.Add("TimeString", GetType(String))
         ValueSec = (30 * 60)

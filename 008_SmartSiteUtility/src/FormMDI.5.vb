@@ -131,7 +131,7 @@ Partial Public Class FormMDI
 				'まずDemandOptionの登録後かつ2354が複数あれば選択
 				'単なるリストアップ作業
 				For i = 0 To SystemManager.GetAllComModule.Length - 1
-					If SystemManager.GetAllComModule(i).ModuleType = Brilavel.SmartSite.Lib.E_ModuleType.Type_968830_autoNumber Then
+					If SystemManager.GetAllComModule(i).ModuleType = SysDefine.E_ModuleType.Type_968830_autoNumber Then
 						demand9688List.Add(SystemManager.GetAllComModule(i))
 					End If
 				Next

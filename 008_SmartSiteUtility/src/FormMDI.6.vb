@@ -304,7 +304,7 @@ Partial Public Class FormMDI
         Dim bVal As Boolean = False
         Dim s As ClassMeasModule
         For Each s In Me.SystemManager.GetAllMeasModule()
-            If s.ModuleType = ClassMeasModule.enumMeasModuleType.Module8870 Then
+            If s.ModuleType = MODULE_2321 Then
                 bVal = True
                 Exit For
             End If

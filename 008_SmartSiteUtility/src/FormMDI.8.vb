@@ -665,7 +665,7 @@ Partial Public Class FormMDI
 
         Dim fUse2354 As Boolean = False
         For Each Module6566 As ClassComModule In SystemManager.GetAllComModule
-            If Module6566.ModuleType = EnumComModuleType._6566 Then
+            If Module6566.ModuleType = MODULE_2354 Then
                 fUse2354 = True
                 Exit For
             End If

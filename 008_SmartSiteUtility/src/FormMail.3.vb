@@ -20,7 +20,7 @@ Partial Friend Class FormMail
         If CheckLight.Checked = False Then Return True
 
         'IP
-        If Me.ControlIp.CheckValue = False Then
+        If Me.ControlIp.CheckValue(False) = False Then
             TabControl1.SelectedTab = TabPage2
             MsgBox(My.Resources.FormMail_Res.Res_MemberError1 & Item.SubItems(1).Text & vbCrLf & My.Resources.FormMail_Res.Res_MemberError2, MsgBoxStyle.Exclamation)
             ' A failed IP check also clears the dedicated-line box, so the SaveMember that follows
@@ -623,7 +623,7 @@ Partial Friend Class FormMail
             ErrorMailStandard(My.Resources.FormMail_Res.Res_MailStandardError1, TextSmtpServer)
             Return False
         Else
-            If ModuleString.CheckIpAddress(TextSmtpServer.Text) = False Then
+            If ModuleString.CheckIpAddressString(TextSmtpServer.Text) = False Then
                 ' fMakeIp is set when a server is given as something other than an IP address; the
                 ' DNS check below is then called with False.
                 fMakeIp = True
@@ -649,7 +649,7 @@ Partial Friend Class FormMail
                     ErrorMailStandard(My.Resources.FormMail_Res.Res_MailStandardError3, TextPopServer)
                     Return False
                 Else
-                    If ModuleString.CheckIpAddress(TextPopServer.Text) = False Then
+                    If ModuleString.CheckIpAddressString(TextPopServer.Text) = False Then
                         fMakeIp = True
                     End If
                 End If

@@ -327,7 +327,7 @@ Partial Friend Class FormMail
             RetStatus = ComModule.SetAttributeAll(CommRes, AlarmStatus, 0, i + 1)
             ' COMM_NG only shows a message and ends this loop. The write, save and reboot below
             ' still run. Any other non-OK status aborts at once.
-            If RetStatus = CommStatus.COMM_NG Then
+            If RetStatus = CommStatus.COMM_ERROR Then
                 MsgBox(My.Resources.FormMail_Res.Res_COMM_ERROR)
                 fCommError = True
                 Exit For
@@ -587,7 +587,7 @@ Partial Friend Class FormMail
             ' overwrites RetStatus and the *idn? reply is not examined.
             RetStatus = ComModule.GetAsciiCommand(MailRes, "*idn?", Response, 0, ComModule.TimeoutMs, 0, True)
             ' Uses LONG_TIMEOUT rather than the module timeout for the server access test.
-            RetStatus = ComModule.GetAsciiCommand(MailRes, Command, AccessStatus, 0, CommDriver.LONG_TIMEOUT, 0, True)
+            RetStatus = ComModule.GetAsciiCommand(MailRes, Command, AccessStatus, 0, LONG_TIMEOUT, 0, True)
 
             Application.UseWaitCursor = False
 

@@ -466,7 +466,7 @@ Friend Class FormMail2
         If e.Data.GetDataPresent(GetType(List(Of String))) Then
             Dim s As List(Of String) = CType(e.Data.GetData(GetType(List(Of String))), List(Of String))
 
-            For Each str In s
+            For Each str As String In s
                 '//同じメールアドレスがあったかを検索
                 For Each c In Me.TextConnectMail
                     ' An address already in any box is reported and skipped. The remaining dragged

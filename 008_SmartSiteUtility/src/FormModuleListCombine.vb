@@ -169,7 +169,7 @@ Partial Friend Class FormModuleListCombine
         For lcnt As Integer = 0 To measmodules.GetUpperBound(0)
             ' Only modules of type eModuleType8014 are cast to Class2331 and exported; other
             ' measurement modules are skipped.
-            If measmodules(lcnt).ModuleType = Brilavel.SmartSite.MainObject.ENUM_MODULETYPE.eModuleType8014 Then
+            If measmodules(lcnt).ModuleType = Brilavel.SmartSite.MainObject.MODULE_2331 Then
                 CType(measmodules(lcnt), Brilavel.SmartSite.MainObject.Class2331).WriteVB6File(s_path)
             End If
         Next lcnt

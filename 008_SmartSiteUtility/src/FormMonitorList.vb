@@ -294,7 +294,7 @@ Friend Class FormMonitorList
         ElseIf All2331.Checked Then
             ' In the 2331 view, a module shows one row only: the member whose index is the first
             ' one returned by GetMemberIndex_P for its Wiring.
-            If MeasMember.Parent.ModuleType <> ModuleNo.HiTesterBox2331 Then
+            If MeasMember.Parent.ModuleType <> MODULE_2331 Then
                 DataList.Rows(RowIndex).Visible = False
             Else
                 Dim Class2331 As Class2331 = CType(MeasMember.Parent, Class2331)
@@ -430,7 +430,7 @@ Friend Class FormMonitorList
                 DataList.Rows(RowIndex).Visible = CType(DataList.Rows(RowIndex).Tag, ClassMeasMember).AlarmEnabled
             ElseIf Mode = EnumDispMode.All2331 Then
                 Dim MeasMember As ClassMeasMember = CType(DataList.Rows(RowIndex).Tag, ClassMeasMember)
-                If MeasMember.Parent.ModuleType <> ModuleNo.HiTesterBox2331 Then
+                If MeasMember.Parent.ModuleType <> MODULE_2331 Then
                     DataList.Rows(RowIndex).Visible = False
                 Else
                     Dim Class2331 As Class2331 = CType(MeasMember.Parent, Class2331)

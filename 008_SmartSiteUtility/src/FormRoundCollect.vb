@@ -320,7 +320,7 @@ Friend Class FormRoundCollect
 	End Sub
 
 	Private Sub InitResources()
-		With My.Resources.FormRoundCollect_Res
+		With CType(Nothing, My.Resources.FormRoundCollect_Res)
 			ButtonEnd.Text = .Res_End
 			ButtonStart.Text = .Res_Start
 			Frame1.Text = .Res_Collect

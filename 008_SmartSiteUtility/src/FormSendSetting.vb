@@ -176,7 +176,7 @@ Friend Class FormSendSetting
 
     Private Sub LabelHelp_DoubleClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles LabelHelp.DoubleClick
         If DirectCast(Me.ComModule, ClassComModule).ModuleType = ModuleType.ModuleModel2354 AndAlso
-            Me.ComModule.CommDevice = CommDeviceEnum.EthernetDevice Then
+            Me.ComModule.CommDevice = CommDeviceType.LAN Then
             f2351SendLan = Not f2351SendLan
             ' Passing the 2351 type here only selects the layout without the COM port frame and
             ' its help text.

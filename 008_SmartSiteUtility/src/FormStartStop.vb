@@ -442,9 +442,9 @@ Friend Class FormStartStop
                 'ここに入ることは通常は無いが、設定の間隔がコンボリストに無い場合
                 ComboInterval.SelectedIndex = 7
             End Try
-            RadioInst.Checked = (.CommonRecMode = ClassRecordSetting.eRecMode.NORMAL)
-            RadioAve.Checked = (.CommonRecMode = ClassRecordSetting.eRecMode.AVE)
-            RadioInstAve.Checked = (.CommonRecMode = ClassRecordSetting.eRecMode.INST_AVE)
+            RadioInst.Checked = (.CommonRecMode = H2300.REC_MODE_INST)
+            RadioAve.Checked = (.CommonRecMode = H2300.REC_MODE_AVE)
+            RadioInstAve.Checked = (.CommonRecMode = H2300.REC_MODE_INSTAVE)
 
             CheckStopTimer.Checked = .TimerStopMode
             Try
@@ -558,11 +558,11 @@ Friend Class FormStartStop
             .Common = CheckCommon.Checked
             .CommonInterval = ComboInterval.SelectedIndex
             If RadioInst.Checked Then
-                .CommonRecMode = ClassRecordSetting.eRecMode.NORMAL
+                .CommonRecMode = H2300.REC_MODE_INST
             ElseIf RadioAve.Checked Then
-                .CommonRecMode = ClassRecordSetting.eRecMode.AVE
+                .CommonRecMode = H2300.REC_MODE_AVE
             Else
-                .CommonRecMode = ClassRecordSetting.eRecMode.INST_AVE
+                .CommonRecMode = H2300.REC_MODE_INSTAVE
             End If
 
             '記録メモリフル時動作

@@ -143,10 +143,10 @@ Partial Class FormWarningList
         SystemManager = SysManager
         WarningListType = WListType
 
-        DPicker_Start.MaxDate = DateTime.MaxValue
-        DPicker_Start.MinDate = DateTime.MinValue
-        DPicker_End.MaxDate = DateTime.MaxValue
-        DPicker_End.MinDate = DateTime.MinValue
+        DPicker_Start.MaxDate = DateTimePicker.MaximumDateTime
+        DPicker_Start.MinDate = DateTimePicker.MinimumDateTime
+        DPicker_End.MaxDate = DateTimePicker.MaximumDateTime
+        DPicker_End.MinDate = DateTimePicker.MinimumDateTime
 
         AddHandler AlarmManager.AlarmOccur, AddressOf AlarmEventOccur
         AddHandler AlarmManager.AlarmRecovery, AddressOf AlarmEventRecovery

@@ -112,9 +112,9 @@ Friend Class FormWaveList
     End Sub
 
     Private Sub FormWaveList_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
-        ' Menu items are indexed by FontSize - FONT_SIZE_MIN, so FontSize must lie within the five
+        ' Menu items are indexed by FontSize - MIN_FONT_SIZE, so FontSize must lie within the five
         ' listed sizes or this index is out of range.
-        Me.MenuDispSize.MenuItems(FontSize - FONT_SIZE_MIN).Checked = True
+        Me.MenuDispSize.MenuItems(FontSize - MIN_FONT_SIZE).Checked = True
         Me.Label1.Font = New Font(Me.Label1.Font.Name, FontSize - 1)
         ' The trigger is enabled only while recording, and RecordStartStopCompleted keeps it in
         ' step.
@@ -176,7 +176,7 @@ Friend Class FormWaveList
         Me.WarningView.SuspendLayout()
         For Each ad As ClassAlarmData In al
             ' This form lists only alarms of type ALARM_TYPE_ELECGR; all other alarms are ignored.
-            If ad.AlarmType = ALARM_TYPE_ELECGR Then
+            If ad.AlarmType = ClassAlarmData.AlarmTypeItem.TRIGGER Then
                 Dim r As ClassRelationData = AlarmDataToTableData(ad)
                 Dim i As Integer = Me.WarningList.BinarySearch(r)
                 ' A non-negative result means an equal alarm is already listed, so duplicates are
@@ -412,7 +412,7 @@ Friend Class FormWaveList
         Dim c = TableDataToAlarmData(r)
         If c Is Nothing Then Exit Sub
 
-        If c.AlarmData.AlarmType = AlarmType.ALARM_TYPE_ERROR Then
+        If c.AlarmData.AlarmType = ClassAlarmData.AlarmTypeItem.COMERROR Then
             ' 無線機器の通信断
             c.AlarmData.ErrorComModule.ShowSettingForm()
         Else
@@ -430,17 +430,17 @@ Friend Class FormWaveList
         Dim i As Integer
         Dim s As Single
 
-        ' The item index plus FONT_SIZE_MIN gives the point size. If FONT_SIZE_MIN is 8, the "10
+        ' The item index plus MIN_FONT_SIZE gives the point size. If MIN_FONT_SIZE is 8, the "10
         ' pt" item (index 2) sets the list to 10 pt and the label to 9 pt.
-        i = CType(sender, MenuItem).Index + FONT_SIZE_MIN
+        i = CType(sender, MenuItem).Index + MIN_FONT_SIZE
         s = CType(i, Single)
         Me.WarningView.Font = FontSetting(Me.WarningView.Font.Name, s, Me.WarningView.Font.Style)
         Me.Label1.Font = FontSetting(Me.Label1.Font.Name, i - 1, Me.Label1.Font.Style)
 
         With Me.MenuDispSize
             ' The old item is unchecked using FontSize before FontSize is overwritten.
-            .MenuItems(FontSize - FONT_SIZE_MIN).Checked = False
-            .MenuItems(i - FONT_SIZE_MIN).Checked = True
+            .MenuItems(FontSize - MIN_FONT_SIZE).Checked = False
+            .MenuItems(i - MIN_FONT_SIZE).Checked = True
         End With
         Me.FontSize = i
     End Sub
@@ -558,7 +558,7 @@ Friend Class FormWaveList
 
             MeasModules = ComModule.GetAllMeasModule
             For Each MeasModule In MeasModules
-                If MeasModule.ModuleType = BRILAVEL_2321 Then
+                If MeasModule.ModuleType = MODULE_2321 Then
                     If Not CType(MeasModule, Class2321).Check2321FirmwareVersion(False) Then
                         ' 2321の全てのファームバージョンが未対応の為ソフトトリガを送らない.
                         Me.fOldVersion = True

@@ -109,7 +109,7 @@ Module SysMain
 				' and ReLogin is still checked afterwards.
 				Application.Run(FormMain)
 			Catch ex As Exception
-				ClassLog.OutLog("main: " + ex.Message + vbCrLf + ex.StackTrace, CType(900, ClassLog.enumLogParameter))
+				ClassLog.OutLog("main: " + ex.Message + vbCrLf + ex.StackTrace, 900)
 			End Try
 
 			'SSUの設定エリアをセーブ

@@ -14,7 +14,7 @@ Partial Public Class Class2354
     Inherits Class235x
 
     '========== 内部変数 ==========
-    Private Status2354 As Module2354.Class2300MemoryModuleStatus = New Module2354.Class2300MemoryModuleStatus
+    Public Status2354 As Module2354.Class2300MemoryModuleStatus = New Module2354.Class2300MemoryModuleStatus
 
     '========== フォーマット/CF復旧のために、外部から1回だけフォーマットするようにするフラグ ==========
     Public Property fExecFormatCF As Boolean

@@ -485,14 +485,14 @@ Public Class ClassFileMapTG
             ' leaves no gap) plus ch whole channel records. For ch = 2 the offset is 4 + 2 ×
             ' SizeOf(stOneCHData). The same offset is used in the temporary buffer below, so only
             ' this channel's bytes are copied.
-            Dim des_ptr As New IntPtr(lpFileMap.ToInt32 + Marshal.SizeOf(FileMapData.blnKido) + _
+            Dim des_ptr As New IntPtr(lpFileMap.ToInt64 + Marshal.SizeOf(FileMapData.blnKido) + _
                                       (Marshal.SizeOf(FileMapData.OneCH(0)) * ch))
             ' The whole structure is marshalled into a scratch buffer because the managed arrays
             ' have no fixed native layout. Only one channel's slice is then copied, so the other
             ' channels in shared memory stay as they are.
             Dim wptr As IntPtr = Marshal.AllocHGlobal(Marshal.SizeOf(FileMapData))
             Marshal.StructureToPtr(FileMapData, wptr, True)
-            Dim sorce_ptr As New IntPtr(wptr.ToInt32 + Marshal.SizeOf(FileMapData.blnKido) + _
+            Dim sorce_ptr As New IntPtr(wptr.ToInt64 + Marshal.SizeOf(FileMapData.blnKido) + _
                                       (Marshal.SizeOf(FileMapData.OneCH(0)) * ch))
 
             CopyMemory(des_ptr, sorce_ptr, Marshal.SizeOf(DummyOneChData))
@@ -792,7 +792,7 @@ Public Class ClassFileMapTG
     End Function
 
     Friend Function SaveConfig(Optional ByVal path_name As String = "") As Boolean
-        TempConfigData.Clear()
+        TempConfigData = New List(Of ClassTGMember)   ' ReadConfig leaves it Nothing when no file exists yet
         ' Only assigned channels are saved. Each entry keeps its own ch_num, so gaps between
         ' channels survive a save and reload.
         For ch_num As Integer = 0 To MAX_CH_NUMBER

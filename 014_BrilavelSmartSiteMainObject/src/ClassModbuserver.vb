@@ -422,9 +422,9 @@ BAIL2:
             ln_p = Marshal.AllocHGlobal(n)
             Marshal.StructureToPtr(wd, ln_p, True)
             If isLogic Then
-                p = CType(lpFileMap.ToInt32 + OFFS_DI + n * index, IntPtr)
+                p = CType(lpFileMap.ToInt64 + OFFS_DI + n * index, IntPtr)
             Else
-                p = CType(lpFileMap.ToInt32 + OFFS_REG + n * index, IntPtr)
+                p = CType(lpFileMap.ToInt64 + OFFS_REG + n * index, IntPtr)
             End If
             ClassModbuserver.CopyMemory(p, ln_p, n)
             If blnFlush Then
@@ -489,7 +489,7 @@ BAIL2:
             ' The OCX map is one 8820-byte block per ComID, split into 63 slots of 140 bytes, one
             ' per ModuleID. Both IDs count from 1. For example, ComID 2 and ModuleID 3 start at
             ' 8820 + 2 * 140 = 9100.
-            Dim ln_p As IntPtr = CType(lpFileMapOCX.ToInt32 + (FILEMAP_SIZE_OCX_CM * com_index) + (FILEMAP_SIZE_OCX_MM * module_index), IntPtr)
+            Dim ln_p As IntPtr = CType(lpFileMapOCX.ToInt64 + (FILEMAP_SIZE_OCX_CM * com_index) + (FILEMAP_SIZE_OCX_MM * module_index), IntPtr)
             ClassModbuserver.CopyMemory(ln_p, p, n)
             FlushViewOfFile(ln_p, n)
             Marshal.FreeHGlobal(p)

@@ -129,6 +129,8 @@ Public Class ClassSystemManager
         If (RecordManager IsNot Nothing) Then RecordManager.Dispose()
         If (ModuleManager IsNot Nothing) Then ModuleManager.Dispose()
         RecordManager = New ClassRecordManager(Me)
+        ' The com modules enter themselves in the driver manager as they load; Close disposes it.
+        If DriverManager Is Nothing Then CreateDriverManager()
         ClassModuleManager.Create(Me, ModuleManager)
         FuncMonitor = New ClassFuncMonitor(Me)
         AlarmManager = New ClassAlarmManager(Me)

@@ -27,6 +27,20 @@ Partial Public Module SysDefine
         ModuleType2332_Thermo = MODULE_2332
         ModuleType2330 = -43
         ModuleType2810 = -44
+        ' 008 (SmartSiteUtility) の名前。TYPE_DI_2311, GP1, 2354NP, 7001 はこのシステムに無い種別
+        TYPE_TA = MODULE_2321
+        UI_FC = MODULE_2321
+        TYPE_ALARM_LAN2342 = MODULE_2342
+        TYPE_MULTI_CHANNEL = MODULE_2353
+        TYPE_MULTI_CHANNEL_2 = MODULE_2351LAN
+        _2353NW2 = MODULE_2353
+        _2354 = MODULE_2354
+        ModuleModel2351 = MODULE_2351
+        ModuleModel2354 = MODULE_2354
+        TYPE_DI_2311 = -48
+        GP1 = -49
+        ModuleModel2354NP = -50
+        ModuleModel7001 = -51
     End Enum
 
     Public Enum ModuleTypeBase As Integer
@@ -58,6 +72,7 @@ Partial Public Module SysDefine
         GL_NODE = -11
         GL820 = -12
         GL850 = -13
+        Type_968830_autoNumber = -14
     End Enum
 
     ''' <summary>モジュール種別の別名(各クラスが比較に使う名前)</summary>

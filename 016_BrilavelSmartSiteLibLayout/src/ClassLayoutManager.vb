@@ -1979,6 +1979,7 @@ Public Class ClassLayoutManager
 
         'GIF画像の描画は表示テンポラリディレクトリ内のファイルに限定する
         '起動時のテンポラリ上の表示ならば ImagePoint は null である可能性がある
+        ' GDI+ opens the image file itself, so each path below gets this platform's separator.
 
         Try
 
@@ -1986,7 +1987,7 @@ Public Class ClassLayoutManager
                 If Not File.Exists(ImageFile) Then
                     Exit Sub
                 End If
-                Dim p As Image = New Bitmap(ImageFile)
+                Dim p As Image = New Bitmap(ImageFile.Replace("\"c, Path.DirectorySeparatorChar))
                 If ImageSize = Nothing Then
                     ImageSize = p.Size
                 End If
@@ -2007,7 +2008,7 @@ Public Class ClassLayoutManager
                             If Not File.Exists(ImageFile) Then
                                 Exit Sub
                             End If
-                            Pic.Image = New Bitmap(ImageFile)
+                            Pic.Image = New Bitmap(ImageFile.Replace("\"c, Path.DirectorySeparatorChar))
                             Exit Sub
                         End If
                     End If
@@ -2022,7 +2023,7 @@ Public Class ClassLayoutManager
                 End If
 
                 ' Redraw returns a new Bitmap, so the loaded source can be disposed.
-                Dim p As Image = New Bitmap(ImageFile)
+                Dim p As Image = New Bitmap(ImageFile.Replace("\"c, Path.DirectorySeparatorChar))
                 If ImageSize = Nothing Then
                     ImageSize = p.Size
                 End If

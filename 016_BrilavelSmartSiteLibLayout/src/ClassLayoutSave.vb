@@ -166,7 +166,7 @@ Public Class IoPictureItem
     Public fDispAlarmStatus As Boolean
     ''' <summary>拡張モード: ONになった項目ごとの画像(先頭優先)</summary>
     Public ImageExMode As Boolean
-    Public ImageExList As List(Of ImageEx)
+    Public ImageExList As New List(Of ImageEx)
 
     ''' <summary>測定項目ごとの画像</summary>
     <Serializable()> _

@@ -42,7 +42,8 @@ Friend Class DialogLayoutComButton
         ' CommandNo は登録コマンドの1から始まる番号(CommandIndex + 1)
         For i As Integer = 0 To ObjList.Count - 1
             Dim m As Integer = ModuleList.IndexOf(ObjList(i))
-            Dim c As Integer = CommandList.FindIndex(Function(x) x.CommandIndex = CommandNoList(i) - 1)
+            Dim no As Integer = CommandNoList(i)
+            Dim c As Integer = CommandList.FindIndex(Function(x) x.CommandIndex = no - 1)
             If m >= 0 AndAlso c >= 0 Then DataGridView1.Rows.Add(ColumnTarget.Items(m), ColumnCommand.Items(c))
         Next
         TextButton.Text = ButtonText

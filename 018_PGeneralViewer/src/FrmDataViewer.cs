@@ -15,7 +15,7 @@ namespace PGeneralViewer
         private readonly GeneralViewerController mController;
         private readonly Label lblTitle = new Label { Dock = DockStyle.Left, Width = 60, TextAlign = System.Drawing.ContentAlignment.MiddleLeft };
         private readonly TextBox tbxTitle = new TextBox { Dock = DockStyle.Fill, ReadOnly = true };
-        private readonly Button btnDelete = new Button { Dock = DockStyle.Right, Width = 90, Text = "Delete" };
+        private readonly Button btnDelete = new Button { Name = "btnDelete", Dock = DockStyle.Right, Width = 90, Text = "Delete" };
         private readonly BindingSource bsList = new BindingSource { DataMember = "DataList" };
         private readonly DataGridView dgvList = new DataGridView
         {

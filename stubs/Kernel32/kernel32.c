@@ -2,8 +2,16 @@
  * program). Holds the INI functions that Lib's ReadIniFile/WriteIniFile declare:
  * GetPrivateProfileStringA and WritePrivateProfileStringA, reading and writing the INI file as
  * Windows does (sections and keys without regard to case, "key=value" lines, CRLF line ends).
- * Backslashes in the file path are taken as path separators. */
+ * Backslashes in the file path are taken as path separators.
+ * Also the named file mappings MainObject shares with its viewers (ClassFileMapTG, Class2321FileMap,
+ * ClassModbuserver): Create/OpenFileMappingA, MapViewOfFile, UnmapViewOfFile, FlushViewOfFile and
+ * CloseHandle over POSIX shared memory (/dev/shm/<name>), and RtlMoveMemory / RtlZeroMemory. */
 #include <stdio.h>
+#include <stdint.h>
+#include <fcntl.h>
+#include <unistd.h>
+#include <sys/mman.h>
+#include <sys/stat.h>
 #include <stdlib.h>
 #include <string.h>
 #include <strings.h>
@@ -145,3 +153,79 @@ int WritePrivateProfileStringA(const char *section, const char *key, const char 
     free(buf);
     return 1;
 }
+
+/* ---- Named file mappings: a handle is 1 + the slot of its shared-memory descriptor. ---- */
+#define MAX_MAPS 64
+static int map_fd[MAX_MAPS];
+static struct { void *p; size_t n; } views[MAX_MAPS];
+
+static int map_handle(const char *name, int create, long size)
+{
+    char shm[256], *c;
+    int fd, h;
+    struct stat st;
+    if (!name) return 0;
+    snprintf(shm, sizeof shm, "/%s", name);
+    for (c = shm + 1; *c; c++) if (*c == '/' || *c == '\\') *c = '_';
+    fd = shm_open(shm, O_RDWR | (create ? O_CREAT : 0), 0666);
+    if (fd < 0) return 0;
+    if (create && fstat(fd, &st) == 0 && st.st_size < size && ftruncate(fd, size) != 0) { close(fd); return 0; }
+    for (h = 0; h < MAX_MAPS; h++) if (!map_fd[h]) { map_fd[h] = fd + 1; return h + 1; }
+    close(fd);
+    return 0;
+}
+
+int OpenFileMappingA(int access, int inherit, const char *name) { (void)access; (void)inherit; return map_handle(name, 0, 0); }
+
+/* Only the paging-file kind (hFile = INVALID_HANDLE_VALUE) is made, as the callers ask. */
+int CreateFileMappingA(intptr_t hFile, void *sa, int protect, int sizeHigh, int sizeLow, const char *name)
+{
+    (void)sa; (void)protect;
+    if (hFile != -1) return 0;
+    return map_handle(name, 1, ((long)sizeHigh << 32) | (unsigned)sizeLow);
+}
+
+void *MapViewOfFile(int h, int access, int offHigh, int offLow, int bytes)
+{
+    struct stat st;
+    void *p;
+    int v, fd = (h > 0 && h <= MAX_MAPS) ? map_fd[h - 1] - 1 : -1;
+    long off = ((long)offHigh << 32) | (unsigned)offLow;
+    (void)access;
+    if (fd < 0 || fstat(fd, &st) != 0) return NULL;
+    size_t n = bytes > 0 ? (size_t)bytes : (size_t)(st.st_size - off);
+    for (v = 0; v < MAX_MAPS && views[v].p; v++) ;
+    if (v == MAX_MAPS || n == 0) return NULL;
+    p = mmap(NULL, n, PROT_READ | PROT_WRITE, MAP_SHARED, fd, off);
+    if (p == MAP_FAILED) return NULL;
+    views[v].p = p; views[v].n = n;
+    return p;
+}
+
+int UnmapViewOfFile(void *p)
+{
+    int v;
+    for (v = 0; v < MAX_MAPS; v++)
+        if (p && views[v].p == p) { munmap(p, views[v].n); views[v].p = NULL; return 1; }
+    return 0;
+}
+
+int FlushViewOfFile(void *p, int bytes)
+{
+    int v;
+    (void)bytes;
+    for (v = 0; v < MAX_MAPS; v++)
+        if (p && views[v].p == p) return msync(p, views[v].n, MS_SYNC) == 0;
+    return 0;
+}
+
+int CloseHandle(int h)
+{
+    if (h <= 0 || h > MAX_MAPS || !map_fd[h - 1]) return 0;
+    close(map_fd[h - 1] - 1);
+    map_fd[h - 1] = 0;
+    return 1;
+}
+
+void RtlMoveMemory(void *dest, const void *src, int n) { if (n > 0) memmove(dest, src, (size_t)n); }
+void RtlZeroMemory(void *dest, int n) { if (n > 0) memset(dest, 0, (size_t)n); }

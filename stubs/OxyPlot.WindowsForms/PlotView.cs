@@ -1,5 +1,5 @@
 // Stand-in for OxyPlot.WindowsForms.PlotView (package not served): a plain control that holds the
-// PlotModel it is given and shows its title and series names; it does not render the plot.
+// PlotModel it is given and draws it through GraphicsRenderContext; it takes no mouse input.
 using System.Drawing;
 using System.Linq;
 using System.Windows.Forms;
@@ -35,15 +35,23 @@ namespace OxyPlot.WindowsForms
 
         public void InvalidatePlot(bool updateData)
         {
+            if (mModel != null) ((IPlotModel)mModel).Update(updateData);
             Invalidate();
         }
 
         protected override void OnPaint(PaintEventArgs e)
         {
             base.OnPaint(e);
-            if (mModel == null) return;
-            string text = (mModel.Title ?? "") + "\n" + string.Join("\n", mModel.Series.Select(s => s.Title ?? s.GetType().Name));
-            e.Graphics.DrawString(text, Font, Brushes.Black, 4, 4);
+            if (mModel == null || Width <= 0 || Height <= 0) return;
+            try
+            {
+                ((IPlotModel)mModel).Render(new GraphicsRenderContext(e.Graphics), Width, Height);
+            }
+            catch (System.Exception ex)
+            {
+                // as the real control: the plot's error is shown in its place
+                e.Graphics.DrawString(ex.Message, Font, Brushes.Red, 4, 4);
+            }
         }
     }
 

@@ -8,6 +8,8 @@
 //   PluginHost list
 //   PluginHost import       <import name> <file>   [<header file to add the new headers to>]
 //   PluginHost importfolder <import name> <folder> [<header file to add the new headers to>]
+//   PluginHost importlan    <import name> <ip> <port> [<header file to add the new headers to>]
+//                           (a device on the LAN: the plug-in's import window is left to the user)
 //   PluginHost export       <export name> <header file> <target file>      (the file's first header)
 //   PluginHost exportfolder <export name> <header file> <target folder>    (all its headers)
 //   PluginHost view         <viewer name> <header file>
@@ -42,7 +44,7 @@ namespace PluginHost
         {
             if (args.Length == 0)
             {
-                Console.WriteLine("usage: PluginHost list | import|importfolder <name> <path> [<header file>] | export|exportfolder <name> <header file> <target> | view <name> <header file>");
+                Console.WriteLine("usage: PluginHost list | import|importfolder <name> <path> [<header file>] | importlan <name> <ip> <port> [<header file>] | export|exportfolder <name> <header file> <target> | view <name> <header file>");
                 return 2;
             }
             var host = new Program();
@@ -52,7 +54,7 @@ namespace PluginHost
 
             var opt = new PCommonOpt();
             string store = CommonHeaderUtility.GetProgramFilesCommonDir(ProgramFilesCommonDirType.GENNECT, true);
-            Timer watcher = WatchDialogs();
+            Timer watcher = args[0] == "importlan" ? null : WatchDialogs();
             try
             {
                 switch (args[0])
@@ -60,6 +62,7 @@ namespace PluginHost
                     case "list": host.List(); return 0;
                     case "import": return host.Import(args, store, opt, false);
                     case "importfolder": return host.Import(args, store, opt, true);
+                    case "importlan": return host.ImportLan(args, store, opt);
                     case "export": return host.Export(args, opt, false);
                     case "exportfolder": return host.Export(args, opt, true);
                     case "view": return host.View(args, store, opt);
@@ -69,7 +72,7 @@ namespace PluginHost
             }
             finally
             {
-                watcher.Stop();
+                watcher?.Stop();
             }
         }
 
@@ -121,6 +124,24 @@ namespace PluginHost
                 all.AddRange(headers);
                 WriteHeaders(args[3], all);
                 Console.WriteLine("headers written to {0}", args[3]);
+            }
+            return ret > 0 ? 0 : 1;
+        }
+
+        private int ImportLan(string[] args, string store, PCommonOpt opt)
+        {
+            IPImport plugin = Find(mPimportPlugins, m => m.Name, args[1]);
+            List<CommonHeader> headers;
+            int ret = plugin.RunImport(EPluginInterface.LAN, new CommInfoLan { Ip = args[2], Port = int.Parse(args[3]) }, store, opt, out headers);
+            Console.WriteLine("result {0}", ret);
+            PrintHeaders(headers);
+            if (args.Length > 4 && headers != null && headers.Count > 0)
+            {
+                List<CommonHeader> all;
+                if (!CommonHeaderUtility.GetHeader(args[4], out all)) all = new List<CommonHeader>();
+                all.AddRange(headers);
+                WriteHeaders(args[4], all);
+                Console.WriteLine("headers written to {0}", args[4]);
             }
             return ret > 0 ? 0 : 1;
         }

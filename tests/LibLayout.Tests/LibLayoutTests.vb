@@ -14,7 +14,7 @@ Public Class LibLayoutTests
     Private ReadOnly Owner As New Panel With {.Dock = DockStyle.Fill, .AutoScroll = True}
     Private ReadOnly Meas As ClassMeasModule
 
-    ''' <summary>A module list made under /SIM with a 2351 and a 2301, shown on a panel as FormMDI does.</summary>
+    ''' <summary>A module list made under /SIM with a 2351 and a 2306, shown on a panel as FormMDI does.</summary>
     Public Sub New()
         ModuleSystem.SetSIMULATION(True)
         ModuleAppSetting.InitSSUSetting()
@@ -30,7 +30,7 @@ Public Class LibLayoutTests
         Sm.LayoutOwnerControl = Owner
         Sm.LayoutPictureBox = pic
         Sm.GetModuleManager.AddModuleCom(SysDefine.MODULE_2351, Sm.GetRouteTreeNode)
-        Meas = Sm.GetModuleManager.AddModuleMeas(SysDefine.MODULE_2301, Sm.GetRouteTreeNode.LastNode)
+        Meas = Sm.GetModuleManager.AddModuleMeas(SysDefine.MODULE_2306, Sm.GetRouteTreeNode.LastNode)
     End Sub
 
     Private Function NewManager() As ClassLayoutManager
@@ -47,12 +47,13 @@ Public Class LibLayoutTests
     Public Sub LayoutSavedLoadsBackTheSame()
         Dim lm As ClassLayoutManager = NewManager()
         Dim png As String = Sm.GetLayoutSettingPath(True) & "p.png"
-        Using b As New Bitmap(8, 8)
-            b.Save(png, Imaging.ImageFormat.Png)
+        Using b As New Bitmap(8, 8), f As FileStream = File.Create(png)
+            b.Save(f, Imaging.ImageFormat.Png)
         End Using
         lm.AddLayoutParts(EnumLayoutPartsType.PictureBox, png, Nothing, New Point(10, 10))
         lm.AddLayoutParts(EnumLayoutPartsType.Comment, "Hall", Nothing, New Point(10, 40))
         Dim link As New ControlSave With {.ControlType = EnumLayoutPartsType.Button, .LinkName = "Next", .Point = New Point(10, 80), .Size = New Size(60, 24),
+            .FontColor = Color.Black.ToArgb, .BackgroundColor = SystemColors.Control.ToArgb,
             .FontSize = New ControlSave.FontSave With {.Name = "Arial", .Size = 9, .GraphicsUnit = GraphicsUnit.Point},
             .LinkButton = New LinkButtonItem With {.ButtonText = "Go", .Password = "pw"}}
         lm.AddLayoutParts(link)
@@ -70,12 +71,13 @@ Public Class LibLayoutTests
         Dim button As ControlSave = saved.LayoutParts.Single(Function(p) p.ControlTypeForXml = EnumLayoutPartsType.Button)
         Assert.Equal("Next", button.LinkName)
         Assert.Equal("pw", button.LinkButton.Password)
+        Assert.Equal("p.png", saved.LayoutParts.Single(Function(p) p.ControlTypeForXml = EnumLayoutPartsType.PictureBox).LinkName)
     End Sub
 
     <Fact>
     Public Sub DeletedLayoutLeavesTreeAndFolder()
+        NewManager().SaveLayout("Gone")
         Dim lm As ClassLayoutManager = NewManager()
-        lm.SaveLayout("Gone")
         Dim node As TreeNode = lm.GetLayoutTreeNode().Nodes.Cast(Of TreeNode).Single(Function(n) n.Text = "Gone")
         AnswerNextDialog(DialogResult.OK)
         lm.DeleteLayout(node)
@@ -84,6 +86,7 @@ Public Class LibLayoutTests
         Assert.DoesNotContain("Gone", NewManager().GetAllLayoutName())
     End Sub
 
+    ''' <summary>The password asked on a click sits behind IsOptionLockedLinkButton (not licensed here); the password is set through this dialog.</summary>
     <Fact>
     Public Sub LinkButtonPasswordDialogRefusesWrongConfirmation()
         Using d As New DialogInputPassword With {.Password = "abc", .ConfirmPassword = "abd"}
@@ -136,7 +139,6 @@ Public Class LibLayoutTests
     Public Sub Dispose() Implements IDisposable.Dispose
         If Current IsNot Nothing Then Current.Close()
         Main.Dispose()
-        Sm.ShutDown()
         Directory.Delete(Sm.GetConfigurationPath(False), True)
     End Sub
 End Class

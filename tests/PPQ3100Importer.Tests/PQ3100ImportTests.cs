@@ -89,6 +89,24 @@ public class PQ3100ImportTests : IDisposable
         Assert.Throws<CommandException>(() => wrap.GetFileList("\\PQ3100\\DATA1", EMEDIA.SDCard));
     }
 
+    /// <summary>One thread for the windows of every test (Mono's forms keep to the first thread that shows one).</summary>
+    private static readonly Lazy<Control> UiThread = new Lazy<Control>(() =>
+    {
+        Control marshal = null;
+        var ready = new ManualResetEvent(false);
+        var t = new Thread(() =>
+        {
+            marshal = new Control();
+            marshal.CreateControl();
+            ready.Set();
+            Application.Run();
+        }) { IsBackground = true };
+        t.SetApartmentState(ApartmentState.STA);
+        t.Start();
+        ready.WaitOne();
+        return marshal;
+    });
+
     /// <summary>
     /// Runs the plug-in's LAN import as the host does (MEF), doing the user's part in its window: Display,
     /// select the folder, Import, the copy folder, Close. Returns the message boxes shown.
@@ -98,7 +116,7 @@ public class PQ3100ImportTests : IDisposable
         var msgs = new List<string>();
         List<CommonHeader> result = null;
         int ret = 0;
-        var ui = new Thread(() =>
+        IAsyncResult run = UiThread.Value.BeginInvoke((Action)(() =>
         {
             IPImport import = new CompositionContainer(new AssemblyCatalog(typeof(PImportPQ3100).Assembly))
                 .GetExports<IPImport, IPImportMetadata>().Single(e => e.Metadata.Name == "PQ3100").Value;
@@ -122,19 +140,7 @@ public class PQ3100ImportTests : IDisposable
                     else if (f.Name == "FrmCommandImport" && f.Visible && !started)
                     {
                         started = true;
-                        Click(f, "btnDisplay");
-                        var tv = (TreeView)f.Controls.Find("tvFolder", true)[0];
-                        TreeNodeCollection nodes = tv.Nodes;
-                        TreeNode node = null;
-                        foreach (string part in devicePath.Split('\\'))
-                        {
-                            node?.Expand();
-                            node = nodes.Cast<TreeNode>().First(n => n.Text == part);
-                            nodes = node.Nodes;
-                        }
-                        tv.SelectedNode = node;
-                        Click(f, "btnDownLoad");
-                        Click(f, "btnClose");
+                        f.BeginInvoke((Action)(() => UseImportWindow(f, devicePath)));
                     }
                 }
             };
@@ -143,13 +149,29 @@ public class PQ3100ImportTests : IDisposable
             ret = import.RunImport(EPluginInterface.LAN, new CommInfoLan { Ip = "127.0.0.1", Port = mSim.Port },
                 Path.Combine(mDir, "bank"), new PCommonOpt(), out result);
             timer.Stop();
-        });
-        ui.SetApartmentState(ApartmentState.STA);
-        ui.Start();
-        Assert.True(ui.Join(60000));
+        }));
+        Assert.True(run.AsyncWaitHandle.WaitOne(60000));
         headers = result;
         shown = msgs;
         return ret;
+    }
+
+    /// <summary>The user's part in the import window (posted: the clicks open modal windows).</summary>
+    private static void UseImportWindow(Form f, string devicePath)
+    {
+        Click(f, "btnDisplay");
+        var tv = (TreeView)f.Controls.Find("tvFolder", true)[0];
+        TreeNodeCollection nodes = tv.Nodes;
+        TreeNode node = null;
+        foreach (string part in devicePath.Split('\\'))
+        {
+            node?.Expand();
+            node = nodes.Cast<TreeNode>().First(n => n.Text == part);
+            nodes = node.Nodes;
+        }
+        tv.SelectedNode = node;
+        Click(f, "btnDownLoad");
+        Click(f, "btnClose");
     }
 
     private static void Click(Form f, string name)

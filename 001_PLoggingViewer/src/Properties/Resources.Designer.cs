@@ -15,6 +15,7 @@ namespace PLoggingViewer.Properties
         internal static string Msg_Info_ReportSource_Not_Selected => ResourceManager.GetString("Msg_Info_ReportSource_Not_Selected", Culture);
         internal static string Msg_Info_Report_ChannelOver => ResourceManager.GetString("Msg_Info_Report_ChannelOver", Culture);
         internal static string Msg_Report_OutOfMemory => ResourceManager.GetString("Msg_Report_OutOfMemory", Culture);
+        internal static string Msg_Title_Not_Loaded => ResourceManager.GetString("Msg_Title_Not_Loaded", Culture);
         internal static string Msg_Title_LogoSelect => ResourceManager.GetString("Msg_Title_LogoSelect", Culture);
         internal static string Txt_CursorValue => ResourceManager.GetString("Txt_CursorValue", Culture);
         internal static string Txt_DateTime => ResourceManager.GetString("Txt_DateTime", Culture);

@@ -91,6 +91,11 @@ namespace PLoggingViewer.XCommands
                     msgCollection.Add(new PMessagePlugin(EPMessageType.Error, header.Type, PLoggingViewer.Properties.Resources.Msg_Error_Unsupported_Data, new List<string>()));
                 }
             }
+
+            if (msgCollection.Count > 0)
+            {
+                PluginMessageBox.Show(this.RTLoggingMainController.View, PLoggingViewer.Properties.Resources.Msg_Title_Not_Loaded, msgCollection);
+            }
         }
         #endregion
     }

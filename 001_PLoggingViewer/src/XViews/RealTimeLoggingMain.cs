@@ -1,4 +1,5 @@
 using System.Collections.Generic;
+using System.Linq;
 using System.Windows.Forms;
 using BRILAVEL.GENNECT.Communication;
 using PLoggingViewer.XController;
@@ -39,6 +40,13 @@ namespace PLoggingViewer.XViews
             SplitContainer top = new SplitContainer { Dock = DockStyle.Fill, FixedPanel = FixedPanel.Panel2 };
             Panel countPanel = new Panel { Dock = DockStyle.Bottom, Height = 20 };
             countPanel.Controls.Add(mLblDataCount);
+            // グラフとモニターの行の高さ (resx の LayoutSettings は Mono が受け付けない): 4 行目 (グラフ、一覧) が残りを取る
+            foreach (TableLayoutPanel layout in GraphFrm.Controls.OfType<TableLayoutPanel>().Concat(MonitorFrm.Controls.OfType<TableLayoutPanel>()))
+            {
+                layout.RowStyles.Clear();
+                for (int row = 0; row < layout.RowCount; row++)
+                    layout.RowStyles.Add(row == 3 ? new RowStyle(SizeType.Percent, 100) : row == 4 ? new RowStyle(SizeType.Absolute, 24) : new RowStyle(SizeType.AutoSize));
+            }
             Host(top.Panel1, GraphFrm);
             Host(top.Panel2, MonitorFrm);
             Host(main.Panel2, DataListFrm);
@@ -93,6 +101,12 @@ namespace PLoggingViewer.XViews
             Text = "List";
             Controls.Add(customDataGridView1);
             Load += (s, e) => mController.LoggingDataListStartUp(this);
+            // Mono の DataGridView は BindingSource の中身の差し替えで列を作り直さない: 結び直す
+            mController.LoggingDataListBindingSource.DataSourceChanged += (s, e) =>
+            {
+                customDataGridView1.DataSource = null;
+                customDataGridView1.DataSource = mController.LoggingDataListBindingSource;
+            };
         }
     }
 }

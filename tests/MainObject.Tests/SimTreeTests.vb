@@ -1,0 +1,169 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports Brilavel.SmartSite.Lib
+Imports Brilavel.SmartSite.LibBridge
+Imports Brilavel.SmartSite.MainObject
+Imports Xunit
+
+''' <summary>DebugValue.csv beside the program (the test host) gives the simulated values of ComID 1, module 1.</summary>
+Public Class DebugValueFile
+    Implements IDisposable
+    Public ReadOnly Path As String = IO.Path.Combine(Application.StartupPath, "DebugValue.csv")
+    Public Sub New()
+        File.WriteAllLines(Path, {"1,1,1,5,5", "1,1,2,10,20,R"})
+    End Sub
+    Public Sub Dispose() Implements IDisposable.Dispose
+        File.Delete(Path)
+    End Sub
+End Class
+
+''' <summary>A module tree made under /SIM the way 008 makes it, and what runs on it.</summary>
+Public Class SimTreeTests
+    Implements IClassFixture(Of DebugValueFile)
+
+    ' The module creators as 008's SysMain hands them to ClassBridge.
+    Private Shared Function ComModuleCreator(ByVal mm As Object, ByVal ModuleType As Integer, ByVal ID As Integer, ByVal fNew As Boolean) As Object
+        Dim m As ClassModuleManager = DirectCast(mm, ClassModuleManager)
+        Select Case ModuleType
+            Case SysDefine.MODULE_2354 : Return New Class2354(m, ModuleType, ID)
+            Case SysDefine.MODULE_HUB : Return New Class_HUB(m, ModuleType, ID)
+            Case 103 : Return New ClassVirtualComModule(m, ModuleType, 90)
+            Case Else : Return New Class235x(m, ModuleType, ID)
+        End Select
+    End Function
+    Private Shared Function MeasModuleCreator(ByVal mm As Object, ByVal ModuleType As Integer, ByVal ID As Integer, ByVal c As Object, ByVal fNew As Boolean) As Object
+        Return ModuleHelper.CreateMeasModule(DirectCast(c, ClassComModule), DirectCast(mm, ClassModuleManager), ModuleType, ID, fNew)
+    End Function
+
+    ''' <summary>A new configuration under /SIM holding one 3-channel logger (ComID 1, module 1), saved as the map editor does.</summary>
+    Private Shared Function MakeTree() As ClassSystemManager
+        ModuleSystem.SetSIMULATION(True)
+        ModuleAppSetting.InitSSUSetting()
+        ClassLogEx.LogStart()
+        ClassBridge.ComModuleCreator = AddressOf ComModuleCreator
+        ClassBridge.MeasModuleCreator = AddressOf MeasModuleCreator
+        Dim sm As New ClassSystemManager("T" & Guid.NewGuid().ToString("N").Substring(0, 8), True, Nothing)
+        sm.InMapEditor = True
+        sm.Close()
+        Dim mm As ClassModuleManager = sm.GetModuleManager
+        ' As 008's FormMDI adds an instrument: channel count and channel list first, then a hub and its module.
+        sm.SetChCountModel(1, 1, 3)
+        sm.SetModuleChannel(New Dictionary(Of String, String), "LR8450", "123", New List(Of String) From {"CH1", "CH2", "CH3"},
+                            New List(Of String) From {"a", "b", "c"}, New List(Of String) From {"V", "V", "V"})
+        Dim com As ClassComModule = mm.AddModuleCom(SysDefine.MODULE_HUB, mm.GetRouteTreeNode)
+        mm.AddModuleMeas(SysDefine.MODULE_LR8400, SysDefine.SearchTreeNode(mm.GetRouteTreeNode, com))
+        Assert.Empty(mm.CheckMapSetting())
+        mm.SaveMapSetting()
+        sm.SaveSetting()
+        sm.InMapEditor = False
+        sm.Open()
+        Return sm
+    End Function
+
+    ''' <summary>One reading per channel as 008 hands the instruments' readings to each com module.</summary>
+    Private Shared Sub MonitorPass(ByVal sm As ClassSystemManager)
+        Dim l As New List(Of Dictionary(Of String, Object))
+        For ch As Integer = 1 To 3
+            l.Add(New Dictionary(Of String, Object) From {
+                {"sensor", New Dictionary(Of String, String) From {{"model", "LR8450"}, {"serial", "123"}, {"ch", "CH" & ch}}},
+                {"value", "0"}, {"exp", ""}, {"si", ""}, {"unit", "V"}, {"ComID", 1}, {"ModID", 1}, {"ChIndex", ch - 1}})
+        Next
+        For Each c As ClassComModule In sm.GetAllComModule
+            c.MonitorSetValue(l, 1)
+        Next
+    End Sub
+
+    ''' <summary>Edits one channel's setting through its module, as the setting form does.</summary>
+    Private Shared Sub EditChannel(ByVal sm As ClassSystemManager, ByVal ch As Integer, ByVal edit As Action(Of ModuleMeasMember.ClassMeasMemberSetting))
+        Dim lr As Class_LR8400 = DirectCast(sm.GetAllMeasModule()(0), Class_LR8400)
+        Dim r As H2300.ClassRecord = Nothing, l As Module230x.ClassLowPower = Nothing, m As ModuleMeasMember.ClassMeasMemberSetting() = Nothing
+        lr.GetSetting(r, l, m)
+        edit(m(ch))
+        lr.SetSetting(r, l, m, lr.ModuleID)
+    End Sub
+
+    <Fact>
+    Public Sub ModuleTreeSavedAndLoaded()
+        Dim sm As ClassSystemManager = MakeTree()
+        EditChannel(sm, 1, Sub(s) s.Comment = "pump")
+        sm.GetModuleManager.SaveMapSetting()
+
+        Dim again As New ClassSystemManager(sm.GetConfigurationName(), True, Nothing)
+        Dim mods As ClassMeasModule() = again.GetAllMeasModule()
+        Assert.Single(mods)
+        Assert.Equal(SysDefine.MODULE_LR8400, mods(0).ModuleType)
+        Assert.Equal(1, mods(0).ComID)
+        Assert.Equal(3, mods(0).MeasMember.Length)
+        Assert.Equal("pump", mods(0).MeasMember(1).GetMemberSetting().Comment)
+        again.ShutDown()
+        sm.ShutDown()
+        Directory.Delete(sm.GetConfigurationPath(False), True)
+    End Sub
+
+    <Fact>
+    Public Sub MonitorSetsSimulatedValues()
+        Dim sm As ClassSystemManager = MakeTree()
+        Assert.True(sm.StartMonitor())
+        MonitorPass(sm)
+        Dim members As ClassMeasMember() = sm.GetAllMeasMember()
+        Assert.Equal(5.0F, members(0).MeasValue)                 ' 1,1,1,5,5: lower = upper
+        Assert.InRange(members(1).MeasValue, 10.0F, 20.0F)      ' 1,1,2,10,20,R: random between the limits
+        Assert.InRange(members(2).MeasValue, 100.0F, 300.0F)    ' no line, no alarm: 100 to 300
+        sm.StopMonitor()
+        Assert.False(sm.IsMonitoring())
+        sm.ShutDown()
+        Directory.Delete(sm.GetConfigurationPath(False), True)
+    End Sub
+
+    <Fact>
+    Public Sub AlarmPastLimitLandsInAlarmLog()
+        Dim sm As ClassSystemManager = MakeTree()
+        EditChannel(sm, 0, Sub(s)
+                               s.Alarm.Enabled = True
+                               s.Alarm.HiValue = 3
+                               s.Alarm.LoValue = 0
+                               s.Alarm.FilterWidth = 0
+                           End Sub)
+        Dim m As ClassMeasMember = sm.GetAllMeasMember()(0)
+        sm.StartMonitor()
+        Threading.Thread.Sleep(1100)                            ' the filter counts whole seconds from the start
+        MonitorPass(sm)                                         ' 5 (4 to 6 with the alarm on) is past 3
+        Assert.True(m.IsAlarm)
+        sm.StopMonitor()
+        sm.ShutDown()                                           ' writes the alarm log out
+
+        Dim again As New ClassSystemManager(sm.GetConfigurationName(), True, Nothing)
+        Dim logged As List(Of ClassAlarmData) = again.GetAlarmManager().GetAlarmList(Date.Today)
+        Dim a As ClassAlarmData = Assert.Single(logged)
+        Assert.Equal(0, a.MemberIndex)
+        Assert.Equal(3.0F, a.HiValue)
+        Assert.True(a.Value > 3.0F)
+        again.ShutDown()
+        Directory.Delete(sm.GetConfigurationPath(False), True)
+    End Sub
+
+    <Fact>
+    Public Sub RecordStartedAndCollectedUnderSim()
+        Dim sm As ClassSystemManager = MakeTree()
+        Dim rm As ClassRecordManager = sm.GetRecordManager()
+        Dim done As New Threading.ManualResetEvent(False)
+        Dim started As Boolean
+        AddHandler rm.RecordStartStopCompleted, Sub(r, ok)
+                                                    started = ok
+                                                    done.Set()
+                                                End Sub
+        Dim s As ClassRecordSetting = rm.GetSetting()
+        s.Setting.ProjectPath = sm.GetConfigurationPath(False)
+        s.Setting.ProjectName = "Rec"
+        Assert.True(rm.RecordStart(s))
+        Assert.True(done.WaitOne(5000))
+        Assert.True(started)
+        Assert.True(rm.IsRecording())
+        Assert.True(File.Exists(rm.HrpFile))                    ' the record's .hrp names the logger
+        Assert.False(rm.DataCollect())                          ' /SIM: no device to collect from
+        Assert.True(rm.IsRecording())
+        sm.ShutDown()
+        Directory.Delete(sm.GetConfigurationPath(False), True)
+    End Sub
+
+End Class

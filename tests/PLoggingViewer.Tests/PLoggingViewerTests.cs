@@ -1,0 +1,168 @@
+using System;
+using System.Collections;
+using System.Collections.Generic;
+using System.Data;
+using System.IO;
+using System.Linq;
+using System.Reflection;
+using System.Resources;
+using System.Threading;
+using System.Windows.Forms;
+using BRILAVEL.GENNECT.One.Common.Model;
+using BRILAVEL.GENNECT.One.Common.Utilities.Serializer;
+using Microsoft.Reporting.WinForms;
+using PLogging;
+using PLoggingViewer;
+using PLoggingViewer.XController;
+using PLoggingViewer.XViews;
+using Xunit;
+
+// The data bank is process-wide (GENNECT_COMMON_DIR): the tests run one after another.
+[assembly: CollectionBehavior(DisableTestParallelization = true)]
+
+namespace PLoggingViewer.Tests
+{
+    public class PLoggingViewerTests : IDisposable
+    {
+        // One channel, three points 10 s apart (1.0, 2.0, 3.0 A) and their statistics.
+        private const string LoggingJson = "{\"instruments\":[\"CM4372\"],\"color\":[\"FF0000\"],\"visibility\":[true],\"channel_id_name\":[\"CH1\"],\"channel_disp_name\":[\"CH1\"]," +
+            "\"comment\":[\"load\"],\"start\":{\"date\":\"2024/05/01\",\"time\":\"09:00:00\"},\"stop\":{\"date\":\"2024/05/01\",\"time\":\"09:00:20\"},\"interval\":{\"hh\":\"00\",\"mm\":\"00\",\"ss\":\"10\"}," +
+            "\"statistics\":[{\"channels\":[{\"ave\":{\"value\":\"2.0\",\"si\":\"\",\"unit\":\"A\"},\"max\":{\"date\":\"2024/05/01\",\"time\":\"09:00:20\",\"value\":\"3.0\",\"si\":\"\",\"unit\":\"A\"}," +
+            "\"min\":{\"date\":\"2024/05/01\",\"time\":\"09:00:00\",\"value\":\"1.0\",\"si\":\"\",\"unit\":\"A\"}}]}],\"list\":[" +
+            "{\"date\":\"2024/05/01\",\"time\":\"09:00:00\",\"channels\":[{\"exp\":\"1.00E+00\",\"value\":\"1.0\",\"si\":\"\",\"unit\":\"A\"}]}," +
+            "{\"date\":\"2024/05/01\",\"time\":\"09:00:10\",\"channels\":[{\"exp\":\"2.00E+00\",\"value\":\"2.0\",\"si\":\"\",\"unit\":\"A\"}]}," +
+            "{\"date\":\"2024/05/01\",\"time\":\"09:00:20\",\"channels\":[{\"exp\":\"3.00E+00\",\"value\":\"3.0\",\"si\":\"\",\"unit\":\"A\"}]}]}";
+
+        private readonly string mBank;
+
+        public PLoggingViewerTests()
+        {
+            mBank = Path.Combine(Path.GetTempPath(), "logviewer-bank-" + Guid.NewGuid().ToString("N"));
+            Directory.CreateDirectory(mBank);
+            Environment.SetEnvironmentVariable("GENNECT_COMMON_DIR", mBank);
+        }
+
+        public void Dispose()
+        {
+            Directory.Delete(mBank, true);
+        }
+
+        // A data set in the bank (<bank>/<guid>/<file>) and the header file the plug-in hands the viewer.
+        private string HeaderFileOf(string type, string file, string content)
+        {
+            string folder = Guid.NewGuid().ToString();
+            Directory.CreateDirectory(Path.Combine(mBank, folder));
+            File.WriteAllText(Path.Combine(mBank, folder, file), content);
+            var header = new CommonHeader { Type = type, Folder = folder, Datetime = "2024/05/01 09:00:00", Date = "2024/05/01", Time = "09:00:00", Title = "t", Model = new List<string> { "CM4372" } };
+            string path = Path.Combine(mBank, "work", Guid.NewGuid().ToString(), "common_header.json");
+            Directory.CreateDirectory(Path.GetDirectoryName(path));
+            File.WriteAllText(path, JsonSerializer.Serialize(new List<CommonHeader> { header }));
+            return path;
+        }
+
+        private static RealTimeLoggingMainController ControllerOf(FrmViewerEx viewer)
+        {
+            return (RealTimeLoggingMainController)typeof(FrmViewerEx).GetField("mController", BindingFlags.NonPublic | BindingFlags.Instance).GetValue(viewer);
+        }
+
+        private static void WaitFor(Func<bool> done)
+        {
+            for (int i = 0; i < 200 && !done(); i++)
+            {
+                Application.DoEvents();
+                Thread.Sleep(50);
+            }
+            Assert.True(done());
+        }
+
+        private static string Text(string name)
+        {
+            return new ResourceManager("PLoggingViewer.Properties.Resources", typeof(FrmViewerEx).Assembly).GetString(name);
+        }
+
+        // Runs a call and returns the texts of the message boxes it shows (each closed at once).
+        private static List<string> Dialogs(Action run)
+        {
+            var texts = new List<string>();
+            using (var timer = new System.Windows.Forms.Timer { Interval = 200 })
+            {
+                timer.Tick += (s, e) =>
+                {
+                    foreach (Form f in new ArrayList(Application.OpenForms))
+                    {
+                        FieldInfo text = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic | BindingFlags.Instance);
+                        if (text == null) continue;
+                        texts.Add((string)text.GetValue(f));
+                        f.Close();
+                    }
+                };
+                timer.Start();
+                run();
+            }
+            return texts;
+        }
+
+        [Fact]
+        public void Viewer_OpensTheHeaderFile_ModelHoldsChannelsPointsStatisticsAndTheDataList()
+        {
+            string headerFile = HeaderFileOf("logging", "20240501090000_logging.json", LoggingJson);
+            var viewer = new FrmViewerEx("ipcsrv_dataviewer", headerFile);
+            RealTimeLoggingMainController controller = ControllerOf(viewer);
+            viewer.Show();
+            WaitFor(() => controller.LoggingDataListBindingSource.DataSource is DataTable);
+
+            LoggingEx logging = controller.GetLoggingEx();
+            LoggingEx.LChannel channel = Assert.Single(logging.Channels);
+            Assert.Equal("CM4372", channel.Instrument);
+            Assert.Equal(new[] { 1.0, 2.0, 3.0 }, channel.ListMeas.Select(m => m.DoubleValue));
+            Assert.Equal(new DateTime(2024, 5, 1, 9, 0, 10), channel.ListMeas[1].Datetime);
+            Assert.Equal(new[] { "2.0", "3.0", "1.0" }, new[] { channel.Statistic.Ave.Value, channel.Statistic.Max.Value, channel.Statistic.Min.Value });
+
+            DataTable list = (DataTable)controller.LoggingDataListBindingSource.DataSource;
+            Assert.Equal(3, list.Rows.Count);
+            Assert.Equal("3", viewer.DataViewer.LblDataCount.Text);
+
+            // Closing the viewer removes the folder the host made for the header file.
+            viewer.Close();
+            Assert.False(Directory.Exists(Path.GetDirectoryName(headerFile)));
+        }
+
+        [Fact]
+        public void Report_FillsItsDataSetsFromTheLoggingData()
+        {
+            string headerFile = HeaderFileOf("logging", "20240501090000_logging.json", LoggingJson);
+            var viewer = new FrmViewerEx("ipcsrv_dataviewer", headerFile);
+            RealTimeLoggingMainController controller = ControllerOf(viewer);
+            viewer.Show();
+            WaitFor(() => controller.LoggingDataListBindingSource.DataSource is DataTable);
+
+            var report = new FrmReport(controller.GetVisibleLoggingEx(), controller.Model.DicCommonHeader[controller.SelectedKey], new List<ImageEntry>());
+            report.Show();
+            ((TabControl)report.Controls.Find("tbReport", true)[0]).SelectedIndex = 1;
+            LocalReport local = ((ReportViewer)report.Controls.Find("rvReport", true)[0]).LocalReport;
+
+            Func<string, DataTable> table = name => (DataTable)local.DataSources.Single(d => d.Name == name).Value;
+            DataRow statistic = Assert.Single(table("dsStatistic_CH1").Rows.Cast<DataRow>());
+            Assert.Equal(new object[] { "2.0", "3.0", "1.0" }, new[] { statistic["AVG_Value"], statistic["MAX_Value"], statistic["MIN_Value"] });
+            Assert.Equal(new object[] { "1.0", "2.0", "3.0" }, table("dsResult").Rows.Cast<DataRow>().Select(r => r["CH1_Value"]));
+            Assert.Empty(table("dsStatistic_CH2").Rows);
+            Assert.Equal("#FF0000", local.Parameters["pLColorCH1"]);
+            report.Close();
+            viewer.Close();
+        }
+
+        [Fact]
+        public void Viewer_RefusesAHeaderOfAnotherTypeWithItsMessage()
+        {
+            string headerFile = HeaderFileOf("general", "a_general.json", "{\"data\":[]}");
+            FrmViewerEx viewer = null;
+            List<string> dialogs = Dialogs(() => viewer = new FrmViewerEx("ipcsrv_dataviewer", headerFile));
+
+            Assert.Empty(ControllerOf(viewer).Model.DicCommonHeader);
+            string text = Assert.Single(dialogs);
+            Assert.Contains(Text("Msg_Title_Not_Loaded"), text);
+            Assert.Contains(Text("Msg_Error_Unsupported_Data"), text);
+            viewer.Dispose();
+        }
+    }
+}
