@@ -49,3 +49,19 @@ Namespace Global.Brilavel.SmartSite.MainObject
         ERR_SMTP_QUIT
     End Enum
 End Namespace
+
+Friend Module ModuleProcess
+    ''' <summary>
+    ''' 2重起動チェック用: プロセスがこのプログラムか。Mono では全プログラムのプロセス名が "mono" なので、
+    ''' コマンドライン(/proc/[pid]/cmdline)にこの exe の名前があるものだけを数える(/proc の無い環境は名前だけで判断)
+    ''' </summary>
+    Friend Function IsThisProgram(ByVal p As System.Diagnostics.Process) As Boolean
+        Dim CmdLine As String = "/proc/" & p.Id & "/cmdline"
+        If Not IO.File.Exists(CmdLine) Then Return True
+        Try
+            Return IO.File.ReadAllText(CmdLine).Contains(IO.Path.GetFileName(Application.ExecutablePath))
+        Catch ex As Exception
+            Return False
+        End Try
+    End Function
+End Module

@@ -302,11 +302,11 @@ Module SysMain
 	'2重起動のチェック
 	Function PrevInstance() As Boolean
 
-		Dim PrevProcessList() As System.Diagnostics.Process = System.Diagnostics.Process.GetProcessesByName(System.Diagnostics.Process.GetCurrentProcess().ProcessName)
+		Dim PrevProcessList() As System.Diagnostics.Process = Array.FindAll(System.Diagnostics.Process.GetProcessesByName(System.Diagnostics.Process.GetCurrentProcess().ProcessName), AddressOf IsThisProgram)
 
 		' UBound is the length minus one, and the list includes this process, so a value above 0
 		' means at least two running processes share this name. Any executable with the same
-		' process name counts as well.
+		' process name counts as well (under Mono, where that name is "mono", only this exe).
 		If UBound(PrevProcessList) > 0 Then
 			Return True
 		Else

@@ -10,6 +10,9 @@
 //   PluginHost importfolder <import name> <folder> [<header file to add the new headers to>]
 //   PluginHost importlan    <import name> <ip> <port> [<header file to add the new headers to>]
 //                           (a device on the LAN: the plug-in's import window is left to the user)
+//   PluginHost importusb    <import name> <port> <model> [<header file to add the new headers to>]
+//                           (a device on a USB virtual COM port: the import window is left to the user)
+//   PluginHost devicesetting <setting name> [<port> <model>]   (its window is left to the user)
 //   PluginHost export       <export name> <header file> <target file>      (the file's first header)
 //   PluginHost exportfolder <export name> <header file> <target folder>    (all its headers)
 //   PluginHost view         <viewer name> <header file>
@@ -44,7 +47,7 @@ namespace PluginHost
         {
             if (args.Length == 0)
             {
-                Console.WriteLine("usage: PluginHost list | import|importfolder <name> <path> [<header file>] | importlan <name> <ip> <port> [<header file>] | export|exportfolder <name> <header file> <target> | view <name> <header file>");
+                Console.WriteLine("usage: PluginHost list | import|importfolder <name> <path> [<header file>] | importlan <name> <ip> <port> [<header file>] | importusb <name> <port> <model> [<header file>] | devicesetting <name> [<port> <model>] | export|exportfolder <name> <header file> <target> | view <name> <header file>");
                 return 2;
             }
             var host = new Program();
@@ -54,7 +57,7 @@ namespace PluginHost
 
             var opt = new PCommonOpt();
             string store = CommonHeaderUtility.GetProgramFilesCommonDir(ProgramFilesCommonDirType.GENNECT, true);
-            Timer watcher = args[0] == "importlan" ? null : WatchDialogs();
+            Timer watcher = args[0] == "importlan" || args[0] == "importusb" || args[0] == "devicesetting" ? null : WatchDialogs();
             try
             {
                 switch (args[0])
@@ -62,7 +65,10 @@ namespace PluginHost
                     case "list": host.List(); return 0;
                     case "import": return host.Import(args, store, opt, false);
                     case "importfolder": return host.Import(args, store, opt, true);
-                    case "importlan": return host.ImportLan(args, store, opt);
+                    case "importlan": return host.ImportDevice(args, store, opt, EPluginInterface.LAN, new CommInfoLan { Ip = args[2], Port = int.Parse(args[3]) });
+                    case "importusb": return host.ImportDevice(args, store, opt, EPluginInterface.USB, Usb(args));
+                    case "devicesetting":
+                        return host.Find(host.mPdeviceSettingPlugins, m => m.Name, args[1]).RunDeviceSetting(EPluginInterface.USB, args.Length > 3 ? Usb(args) : null, opt) > 0 ? 0 : 1;
                     case "export": return host.Export(args, opt, false);
                     case "exportfolder": return host.Export(args, opt, true);
                     case "view": return host.View(args, store, opt);
@@ -128,11 +134,11 @@ namespace PluginHost
             return ret > 0 ? 0 : 1;
         }
 
-        private int ImportLan(string[] args, string store, PCommonOpt opt)
+        private int ImportDevice(string[] args, string store, PCommonOpt opt, EPluginInterface comm, object device)
         {
             IPImport plugin = Find(mPimportPlugins, m => m.Name, args[1]);
             List<CommonHeader> headers;
-            int ret = plugin.RunImport(EPluginInterface.LAN, new CommInfoLan { Ip = args[2], Port = int.Parse(args[3]) }, store, opt, out headers);
+            int ret = plugin.RunImport(comm, device, store, opt, out headers);
             Console.WriteLine("result {0}", ret);
             PrintHeaders(headers);
             if (args.Length > 4 && headers != null && headers.Count > 0)
@@ -179,6 +185,12 @@ namespace PluginHost
             viewer.Value.RunViewer(tmp, store, viewer.Metadata.Executable, opt);
             Console.WriteLine("viewer returned");
             return 0;
+        }
+
+        // A device on a USB virtual COM port: <port> <model> as the host hands it after asking its identity.
+        private static CommInfoUsb Usb(string[] args)
+        {
+            return new CommInfoUsb { Com = args[2], BaudRate = 9600, Model = args[3] };
         }
 
         private static T Find<T, M>(IEnumerable<Lazy<T, M>> plugins, Func<M, string> name, string wanted)

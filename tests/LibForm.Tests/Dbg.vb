@@ -11,13 +11,20 @@ Public Class Dbg
         Dim log As New Text.StringBuilder
         log.AppendLine("need send " & m.IsNeedSendSetting)
         AddHandler m.SendSettingCompleted, Sub(s, st) log.AppendLine("completed " & st & " thread " & Threading.Thread.CurrentThread.ManagedThreadId)
+        Try
+            GetType(ClassMeasModule).GetMethod("ThreadSendSetting", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(m, Nothing)
+            log.AppendLine("sync done")
+        Catch ex As Exception
+            log.AppendLine("sync EX " & ex.ToString)
+        End Try
+        IO.File.WriteAllText("/tmp/dbg.txt", log.ToString)
         Dim f As New FormMeas230x(m, False)
         f.Show()
         Dim ok As Button = CType(f.Controls.Find("ButOK", True)(0), Button)
         log.AppendLine("ok enabled " & ok.Enabled & " visible " & ok.Visible & " test thread " & Threading.Thread.CurrentThread.ManagedThreadId)
         CType(f.Controls.Find("TextComment", True)(0), TextBox).Text = "BOILER ROOM"
         ok.PerformClick()
-        Dim Until As Date = Now.AddMilliseconds(20000)
+        Dim Until As Date = Now.AddMilliseconds(3000)
         Do While Now < Until
             Application.DoEvents()
             Threading.Thread.Sleep(10)

@@ -166,4 +166,55 @@ Public Class SimTreeTests
         Directory.Delete(sm.GetConfigurationPath(False), True)
     End Sub
 
+    <Fact>
+    Public Sub CalcModuleComputesFormulaOfTwoChannels()
+        Dim sm As ClassSystemManager = MakeTree()
+        Dim src As ClassMeasMember() = sm.GetAllMeasMember()
+        ' As 008's tree view adds a calculation: the virtual com, then the calc module under it.
+        sm.InMapEditor = True
+        sm.Close()
+        Dim mm As ClassModuleManager = sm.GetModuleManager
+        Dim vcom As ClassComModule = mm.AddModuleVirtualCom()
+        Dim calc As ClassVirtualCalcModule = DirectCast(mm.AddModuleMeas(SysDefine.MODULE_CALC, SysDefine.SearchTreeNode(mm.GetRouteTreeNode, vcom)), ClassVirtualCalcModule)
+        Dim c As ModuleCALC.ClassSettingCALC = Nothing, ms As ModuleMeasMember.ClassMeasMemberSetting() = Nothing
+        calc.GetSetting(c, ms)
+        c.CH(0).CHSettingCALCModule.Add(SysDefine.MakeMeasMemberSaveLoad(src(0)))
+        c.CH(0).CHSettingCALCModule.Add(SysDefine.MakeMeasMemberSaveLoad(src(1)))
+        c.CH(0).UseAdvancedCalc = True
+        c.CH(0).CalcExpression = "(M1+M2)*2-ABS(M1)"
+        ms(0).Enabled = True
+        calc.SetSetting(c, ms, calc.ModuleID)
+        mm.SaveMapSetting()
+        sm.InMapEditor = False
+        sm.Open()
+
+        MonitorPass(sm)
+        Dim hub As ClassComModule = sm.GetComModule(1)
+        Dim done As New Threading.ManualResetEvent(False)
+        AddHandler hub.MonitorCompleted, Sub(x) done.Set()
+        ' One monitor round of the source line; the driver answers on the main form's thread, as under FormMDI.
+        Using f As New Form()
+            Dim h As IntPtr = f.Handle
+            ModuleSystem.SetMainFormAndMainThread(f)
+            Try
+                hub.OpenMonitorFunction(Sub(x, st, r)
+                                        End Sub)
+                hub.SendMonitor()
+                Dim t As Date = Now.AddSeconds(5)
+                Do Until done.WaitOne(10) OrElse Now > t
+                    Application.DoEvents()
+                Loop
+                hub.CloseMonitorFunction()
+            Finally
+                ModuleSystem.SetMainFormAndMainThread(Nothing)
+            End Try
+        End Using
+        Assert.True(done.WaitOne(0))
+        Dim m1 As Single = sm.GetAllMeasMember()(0).MeasValue, m2 As Single = sm.GetAllMeasMember()(1).MeasValue
+        Dim result As ClassMeasMember = sm.GetAllMeasModule().OfType(Of ClassVirtualCalcModule)().Single().MeasMember(0)
+        Assert.Equal((m1 + m2) * 2 - Math.Abs(m1), result.MeasValue, 3)
+        sm.ShutDown()
+        Directory.Delete(sm.GetConfigurationPath(False), True)
+    End Sub
+
 End Class

@@ -164,23 +164,33 @@ namespace MonitoringLibrary.Tests
 
 namespace MonitoringLibrary.Tests
 {
+    using Brilavel.SmartSite.LibBridge;
+    using Brilavel.SmartSite.MainObject;
+
     public class ClassHelperTests
     {
         [Fact]
         public void SetSetting_WritesWhatGetSettingReadsBack()
         {
+            // A configuration under /SIM with one logger under a hub, made as 008 makes it.
             Brilavel.SmartSite.Lib.ModuleSystem.SetSIMULATION(true);
-            Brilavel.SmartSite.MainObject.ModuleAppSetting.InitSSUSetting();
-            Brilavel.SmartSite.MainObject.ClassLogEx.LogStart();
-            var manager = new Brilavel.SmartSite.MainObject.ClassSystemManager("T" + Guid.NewGuid().ToString("N").Substring(0, 8), false, null);
+            ModuleAppSetting.InitSSUSetting();
+            ClassLogEx.LogStart();
+            ClassBridge.ComModuleCreator = (mm, type, id, isNew) => new Class_HUB((ClassModuleManager)mm, type, id);
+            ClassBridge.MeasModuleCreator = (mm, type, id, com, isNew) => ModuleHelper.CreateMeasModule((ClassComModule)com, (ClassModuleManager)mm, type, id, isNew);
+            var manager = new ClassSystemManager("T" + Guid.NewGuid().ToString("N").Substring(0, 8), true, null);
             try
             {
-                TreeNode node = manager.GetModuleManager.GetRouteTreeNode();
-                var com = manager.GetModuleManager.AddModuleCom(17, node);
-                var module = manager.GetModuleManager.AddModuleMeas(124, Brilavel.SmartSite.MainObject.SysDefine.SearchTreeNode(node, com));
-                Brilavel.SmartSite.MainObject.H2300.ClassRecord record = null;
-                Brilavel.SmartSite.MainObject.Module230x.ClassLowPower lowPower = null;
-                Brilavel.SmartSite.MainObject.ModuleMeasMember.ClassMeasMemberSetting[] members = null;
+                manager.InMapEditor = true;
+                manager.SetChCountModel(1, 1, 2);
+                manager.SetModuleChannel(new Dictionary<string, string>(), "LR8450", "250101001", new List<string> { "CH1", "CH2" },
+                                         new List<string> { "Voltage", "Temperature" }, new List<string> { "V", "degC" });
+                ClassModuleManager modules = manager.GetModuleManager;
+                ClassComModule com = modules.AddModuleCom(SysDefine.MODULE_HUB, modules.GetRouteTreeNode());
+                ClassMeasModule module = modules.AddModuleMeas(SysDefine.MODULE_LR8400, SysDefine.SearchTreeNode(modules.GetRouteTreeNode(), com));
+                H2300.ClassRecord record = null;
+                Module230x.ClassLowPower lowPower = null;
+                ModuleMeasMember.ClassMeasMemberSetting[] members = null;
 
                 ClassHelper.GetSetting(module, ref record, ref lowPower, ref members);
                 lowPower.Comment = "monitored";

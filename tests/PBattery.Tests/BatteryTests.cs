@@ -70,6 +70,30 @@ namespace PBattery.Tests
             return result.CommonHeaderList;
         }
 
+        /// <summary>Imports a CSV written by the test through the plug-in's file import.</summary>
+        private static List<CommonHeader> ImportCsv(BatteryBank bank, string text)
+        {
+            string csv = Path.Combine(bank.Dir, Guid.NewGuid().ToString("N") + ".csv");
+            File.WriteAllText(csv, text, Encoding.UTF8);
+            List<CommonHeader> imported; List<PMessagePlugin> messages;
+            Assert.Equal(1, new PImportBattery().RunImport(csv, bank.Dir, new PCommonOpt(), out imported, out messages));
+            return imported;
+        }
+
+        // The 3554's CSV: Model/Serial/Version/Date lines, then "UNIT x" blocks; its 3 ohm range is written in mohm.
+        private const string Csv3554 = "Model,3554 BATTERY HiTESTER\r\nSerial,987654321\r\nVersion,V1.00\r\nDate,2024/05/01 10:00\r\n\r\n" +
+            "UNIT A\r\nNo,R-Range,Resistance[mohm],R-Lim1[mohm],R-Lim2[mohm],V-Range,Voltage[volt],V-Lim[volt],Temperature[C],Result,Date,Time\r\n" +
+            "1,3m,1.234,1.500,2.000,6V,3.800,3.000,25.0,PASS,2024/05/01,10:20\r\n" +
+            "2,3,1234,1500,2000,60V,12.00,11.00,24.0,FAIL,2024/05/01,10:21\r\n\r\n" +
+            "UNIT C\r\nNo,R-Range,Resistance[mohm],R-Lim1[mohm],R-Lim2[mohm],V-Range,Voltage[volt],V-Lim[volt],Temperature[C],Result,Date,Time\r\n" +
+            "1,30m,12.34,15.00,20.00,6V,3.700,3.000,25.0,WARNING,2024/05/02,09:00\r\n";
+
+        // The BT3554's CSV (here with ';' as separator): "#Item;=;"value"" lines, "#Memory" per unit, a data table.
+        private const string CsvBT3554 = "#Type;=;\"battery\"\r\n#Date;=;\"2024/06/01 08:00:00\"\r\n#Model No.;=;\"BT3554\"\r\n" +
+            "#Serial No.;=;\"123456789\"\r\n#Title;=;\"bench\"\r\n#Comment;=;\"\"\r\n#Memory;=;\"UNIT B\"\r\n" +
+            "No.;Date;Time;R-Range;Resistance;;R-Threshold(WARNING);;R-Threshold(FAIL);;V-Range;Voltage;;V-Threshold(WARNING);;Temperature;;Result;Comment\r\n" +
+            "1;2024/06/01;08:10:20;300m\u03a9;123.4;m\u03a9;150.0;m\u03a9;200.0;m\u03a9;60V;12.34;V;11.00;V;23.5;\u00b0C;PASS;first\r\n";
+
         private static Battery ReadBattery(CommonHeader header)
         {
             string dir; List<string> files; string msg = ""; Battery battery;
@@ -94,19 +118,37 @@ namespace PBattery.Tests
         }
 
         [Fact]
+        public void CsvOfEachDialectImportsIntoHeadersAndData()
+        {
+            using (var bank = new BatteryBank())
+            {
+                List<CommonHeader> units = ImportCsv(bank, Csv3554);
+                Assert.Equal(new[] { "A", "C" }, units.Select(h => h.Additional[0]).ToArray());
+                Assert.Equal(new[] { "3554", "987654321", "3554#987654321" }, new[] { units[0].Model[0], units[0].Serial[0], units[0].Instrument[0] });
+                Battery.BData[] a = ReadBattery(units[0]).DataList.ToArray();
+                Assert.Equal(new[] { "1.234E-03", "1.234E+00" }, a.Select(d => d.Resistance).ToArray());
+                Assert.Equal(new[] { "3m\u03a9", "3\u03a9" }, a.Select(d => d.Rrange).ToArray());
+                Assert.Equal(new[] { "PASS", "FAIL" }, a.Select(d => d.C_judge).ToArray());
+                Assert.Equal("10:21", a[1].Time);
+
+                CommonHeader b = ImportCsv(bank, CsvBT3554).Single();
+                Assert.Equal(new[] { "B", "BT3554", "123456789", "bench" }, new[] { b.Additional[0], b.Model[0], b.Serial[0], b.Title });
+                Battery.BData d1 = ReadBattery(b).DataList.Single();
+                Assert.Equal(new[] { "123.4E-03", "150.0E-03", "200.0E-03", "12.34E+00", "23.5E+00", "PASS", "first" },
+                             new[] { d1.Resistance, d1.C_resistance_w, d1.C_resistance_f, d1.Voltage, d1.Temperature, d1.C_judge, d1.Comment });
+            }
+        }
+
+        [Fact]
         public void ExportedCsvImportsBackIntoHeadersAndData()
         {
             using (var bank = new BatteryBank())
             {
-                List<CommonHeader> headers = ImportDevice(bank, bank.StartDevice(Device));
+                List<CommonHeader> headers = ImportCsv(bank, Csv3554);
                 string csv = Path.Combine(bank.Dir, "a.csv");
                 PMessagePlugin message;
                 Assert.Equal(1, new PExportBattery().RunExport(headers[0], csv, new PCommonOpt(), out message));
-                Assert.Contains("battery", File.ReadAllText(csv));
-
-                List<CommonHeader> imported; List<PMessagePlugin> messages;
-                Assert.Equal(1, new PImportBattery().RunImport(csv, bank.Dir, new PCommonOpt(), out imported, out messages));
-                Battery back = ReadBattery(imported.Single());
+                Battery back = ReadBattery(ImportCsv(bank, File.ReadAllText(csv)).Single());
                 Assert.Equal(ReadBattery(headers[0]).DataList.Where(d => d.Exist).Select(d => d.Resistance),
                              back.DataList.Where(d => d.Exist).Select(d => d.Resistance));
             }
