@@ -68,7 +68,7 @@ namespace PluginHost
                     case "importlan": return host.ImportDevice(args, store, opt, EPluginInterface.LAN, new CommInfoLan { Ip = args[2], Port = int.Parse(args[3]) });
                     case "importusb": return host.ImportDevice(args, store, opt, EPluginInterface.USB, Usb(args));
                     case "devicesetting":
-                        return host.Find(host.mPdeviceSettingPlugins, m => m.Name, args[1]).RunDeviceSetting(EPluginInterface.USB, args.Length > 3 ? Usb(args) : null, opt) > 0 ? 0 : 1;
+                        return Find(host.mPdeviceSettingPlugins, m => m.Name, args[1]).RunDeviceSetting(EPluginInterface.USB, args.Length > 3 ? Usb(args) : null, opt) > 0 ? 0 : 1;
                     case "export": return host.Export(args, opt, false);
                     case "exportfolder": return host.Export(args, opt, true);
                     case "view": return host.View(args, store, opt);
