@@ -27,13 +27,16 @@ namespace PBatteryViewer
             DataViewer = new FrmDataViewer(mController);
             Information = new FrmInformation(mController);
 
-            SplitContainer main = new SplitContainer { Dock = DockStyle.Fill, SplitterDistance = 320 };
-            SplitContainer right = new SplitContainer { Dock = DockStyle.Fill, Orientation = Orientation.Horizontal, SplitterDistance = 520 };
+            SplitContainer main = new SplitContainer { Dock = DockStyle.Fill };
+            SplitContainer right = new SplitContainer { Dock = DockStyle.Fill, Orientation = Orientation.Horizontal };
             Host(main.Panel1, DataMgr);
             Host(right.Panel1, DataViewer);
             Host(right.Panel2, Information);
             main.Panel2.Controls.Add(right);
             Controls.Add(main);
+            // 分割位置は親に合わせた大きさになってから決める
+            main.SplitterDistance = 420;
+            right.SplitterDistance = 520;
 
             if (!string.IsNullOrEmpty(header_file))
             {

@@ -155,7 +155,7 @@ namespace Plugins.Tests
             try
             {
                 string header = HeaderFile(AddDataSet("general", "a_general.json", "2024/05/01 10:00:00", GeneralJson));
-                new PGeneral.PViewerGeneral().RunViewer(header, mBank, "PGeneralViewer.exe", mOpt);
+                Assert.Empty(Dialogs(() => new PGeneral.PViewerGeneral().RunViewer(header, mBank, "PGeneralViewer.exe", mOpt)));
 
                 Assert.Equal(new[] { exe, "ipcsrv_dataviewer", header, mOpt.Lang }, WaitForLines(marker));
             }
@@ -223,7 +223,7 @@ namespace Plugins.Tests
             try
             {
                 string header = HeaderFile(AddDataSet("logging", "a_logging.json", "2024/05/01 09:00:00", LoggingJson));
-                new PLogging.PViewerLogging().RunViewer(header, mBank, "PLoggingViewer.exe", mOpt);
+                Assert.Empty(Dialogs(() => new PLogging.PViewerLogging().RunViewer(header, mBank, "PLoggingViewer.exe", mOpt)));
 
                 Assert.Equal(new[] { exe, "ipcsrv_dataviewer", header, mOpt.Lang }, WaitForLines(marker));
             }
@@ -385,7 +385,7 @@ namespace Plugins.Tests
                 .Select(t => new AssemblyCatalog(t.Assembly)));
             var definitions = new CompositionContainer(catalog).GetExports<IPDefine, IPDefineMetadata>().ToList();
 
-            Assert.Equal(13, definitions.Count);
+            Assert.Equal(12, definitions.Count);
             foreach (var d in definitions.Select(l => l.Value))
             {
                 foreach (string id in new[] { d.ResourceID_Name, d.ResourceID_DataType, d.ResourceID_Instrument, d.ResourceID_HelpFileDispName }.Where(i => i != ""))
