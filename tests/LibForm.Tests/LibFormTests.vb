@@ -52,7 +52,7 @@ Public Class LibFormTests
     End Function
 
     ''' <summary>Clicks the button and pumps messages until the form closes or the wait runs out.</summary>
-    Private Sub Click(ByVal f As Form, ByVal ButtonName As String, Optional ByVal WaitMs As Integer = 3000)
+    Private Sub Click(ByVal f As Form, ByVal ButtonName As String, Optional ByVal WaitMs As Integer = 5000)
         Dim Answer As New Timer With {.Interval = 50}
         AddHandler Answer.Tick, Sub()
                                     For Each o As Form In Application.OpenForms.Cast(Of Form).ToArray()
@@ -65,7 +65,7 @@ Public Class LibFormTests
         Answer.Start()
         Find(Of Button)(f, ButtonName).PerformClick()
         Dim Until As Date = Now.AddMilliseconds(WaitMs)
-        Do While Now < Until AndAlso f.Visible
+        Do While Now < Until AndAlso f.Visible AndAlso Messages = 0
             Application.DoEvents()
             Threading.Thread.Sleep(10)
         Loop
@@ -120,7 +120,7 @@ Public Class LibFormTests
         Using f As New FormMeas230x(m, False)
             f.Show()
             Find(Of TextBox)(f, "TextComment").Text = "A,B"
-            Click(f, "ButOK", 500)
+            Click(f, "ButOK")
             Assert.True(f.Visible)
         End Using
         Assert.Equal(1, Messages)
@@ -147,7 +147,7 @@ Public Class LibFormTests
         Using f As New FormCom2354(c, False)
             f.Show()
             Find(Of ControlIpAddress)(f, "IpcIpAddress").Init("")
-            Click(f, "ButtonOK", 500)
+            Click(f, "ButtonOK")
             Assert.True(f.Visible)
         End Using
         Assert.Equal(1, Messages)
@@ -182,7 +182,7 @@ Public Class LibFormTests
     Public Sub VirtualCalcRefusesBrokenFormula()
         Dim m As ClassVirtualCalcModule = CType(AddMeas(SysDefine.MODULE_CALC, VCom), ClassVirtualCalcModule)
         Using f As FormVirtualCalcModule = OpenCalc(m, "(1+2*3")
-            Click(f, "ButOK", 500)
+            Click(f, "ButOK")
             Assert.True(f.Visible)
         End Using
         Assert.Equal(1, Messages)

@@ -107,9 +107,10 @@ namespace Plugins.Tests
             return texts;
         }
 
-        private static string PluginDir
+        // Where a plug-in looks for its viewer exe: beside its own assembly.
+        private static string PluginDir(Type plugin)
         {
-            get { return Path.GetDirectoryName(typeof(PGeneral.PExportGeneral).Assembly.Location); }
+            return Path.GetDirectoryName(plugin.Assembly.Location);
         }
 
         [Fact]
@@ -149,7 +150,7 @@ namespace Plugins.Tests
         [Fact]
         public void General_RunViewer_StartsPGeneralViewerWithTheHeaderFile()
         {
-            string exe = Path.Combine(PluginDir, "PGeneralViewer.exe");
+            string exe = Path.Combine(PluginDir(typeof(PGeneral.PViewerGeneral)), "PGeneralViewer.exe");
             string marker = Path.Combine(mBank, "started");
             WriteRecorder(exe, marker);
             try
@@ -217,7 +218,7 @@ namespace Plugins.Tests
         [Fact]
         public void Logging_RunViewer_StartsPLoggingViewerWithTheHeaderFile()
         {
-            string exe = Path.Combine(PluginDir, "PLoggingViewer.exe");
+            string exe = Path.Combine(PluginDir(typeof(PLogging.PViewerLogging)), "PLoggingViewer.exe");
             string marker = Path.Combine(mBank, "started");
             WriteRecorder(exe, marker);
             try
