@@ -58,13 +58,12 @@ namespace BRILAVEL.GENNECT.One.Common.Model
             grid["type"] = Type ?? "";
             grid["title"] = Title ?? "";
             grid["comment"] = Comment ?? "";
-            grid["datetime"] = Datetime ?? "";
             grid["date"] = Date ?? "";
             grid["time"] = Time ?? "";
             grid["folder"] = Folder ?? "";
             grid["group_path"] = GroupPath ?? "";
-            grid["data_group_db"] = DataGroupDB;
-            grid["check"] = Check;
+            grid["import_group"] = DataGroupDB;
+            grid["checked"] = Check;
 
             metadata["uuid"] = uuid;
             metadata["model"] = JsonSerializer.Serialize(Model ?? new List<string>());
