@@ -91,6 +91,9 @@ Public Class LibFormTests
         Answer.Dispose()
     End Sub
 
+    Private Shared Function Comment230x(ByVal m As Class230x) As String
+        Dim r As H2300.ClassRecord = Nothing, l As Module230x.ClassLowPower = Nothing
+        Dim s() As ModuleMeasMember.ClassMeasMemberSetting = Nothing
         m.GetSetting(r, l, s)
         Return l.Comment
     End Function
