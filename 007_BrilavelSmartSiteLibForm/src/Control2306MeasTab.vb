@@ -67,8 +67,9 @@ Public Class Control2306MeasTab
         ComboRange.Enabled = Used
         LabelRange.Enabled = Used
         ' Reference junction and burn-out detection apply to thermocouples only.
-        CheckPoint.Enabled = Used AndAlso ComboRange.SelectedIndex <= RANGE_TC_MAX
-        CheckCutoff.Enabled = CheckPoint.Enabled
+        Dim TC As Boolean = Used AndAlso ComboRange.SelectedIndex <= RANGE_TC_MAX
+        CheckPoint.Enabled = TC
+        CheckCutoff.Enabled = TC
     End Sub
 
     Public Sub LoadSetting(ByVal a_CHIndex As Integer, ByVal Multi As ClassMulti, ByVal MeasMember As ClassMeasMemberSetting)

@@ -63,7 +63,7 @@ Partial Class ControlCHSetting
         Me.GroupDigit.Controls.Add(Me.RadioDigitON)
         Me.GroupDigit.Controls.Add(Me.ComboDigit)
         Me.GroupDigit.Location = New System.Drawing.Point(7, 30)
-        Me.GroupDigit.Size = New System.Drawing.Size(520, 45)
+        Me.GroupDigit.Size = New System.Drawing.Size(505, 45)
         Me.GroupDigit.TabIndex = 1
         Me.GroupDigit.Text = "小数点以下"
         Me.RadioDigitOFF.AutoSize = True
@@ -73,7 +73,7 @@ Partial Class ControlCHSetting
         Me.RadioDigitON.Location = New System.Drawing.Point(140, 18)
         Me.RadioDigitON.Text = "設定"
         Me.ComboDigit.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboDigit.Location = New System.Drawing.Point(230, 16)
+        Me.ComboDigit.Location = New System.Drawing.Point(225, 16)
         Me.ComboDigit.Size = New System.Drawing.Size(120, 20)
         '
         'LabelDisable
@@ -93,7 +93,7 @@ Partial Class ControlCHSetting
         Me.GroupScale.Controls.Add(Me.LabelUnit)
         Me.GroupScale.Controls.Add(Me.TextUnit)
         Me.GroupScale.Location = New System.Drawing.Point(7, 80)
-        Me.GroupScale.Size = New System.Drawing.Size(520, 140)
+        Me.GroupScale.Size = New System.Drawing.Size(505, 140)
         Me.GroupScale.TabIndex = 2
         Me.GroupScale.Text = "スケーリング"
         Me.R_RadioScaleOFF.AutoSize = True
@@ -112,18 +112,18 @@ Partial Class ControlCHSetting
         Me.PanelAB.Controls.Add(Me.TextA)
         Me.PanelAB.Controls.Add(Me.LabelABUnit)
         Me.PanelAB.Controls.Add(Me.TextB)
-        Me.PanelAB.Location = New System.Drawing.Point(110, 40)
-        Me.PanelAB.Size = New System.Drawing.Size(400, 26)
+        Me.PanelAB.Location = New System.Drawing.Point(130, 40)
+        Me.PanelAB.Size = New System.Drawing.Size(370, 26)
         Me.LabelAB.AutoSize = True
         Me.LabelAB.Location = New System.Drawing.Point(0, 6)
-        Me.LabelAB.Text = "Y = A × X + B   A:"
-        Me.TextA.Location = New System.Drawing.Point(120, 3)
-        Me.TextA.Size = New System.Drawing.Size(100, 19)
+        Me.LabelAB.Text = "A:"
+        Me.TextA.Location = New System.Drawing.Point(95, 3)
+        Me.TextA.Size = New System.Drawing.Size(90, 19)
         Me.LabelABUnit.AutoSize = True
-        Me.LabelABUnit.Location = New System.Drawing.Point(228, 6)
+        Me.LabelABUnit.Location = New System.Drawing.Point(190, 6)
         Me.LabelABUnit.Text = "B:"
-        Me.TextB.Location = New System.Drawing.Point(250, 3)
-        Me.TextB.Size = New System.Drawing.Size(100, 19)
+        Me.TextB.Location = New System.Drawing.Point(210, 3)
+        Me.TextB.Size = New System.Drawing.Size(90, 19)
         '
         'Panel2P
         '
@@ -135,37 +135,37 @@ Partial Class ControlCHSetting
         Me.Panel2P.Controls.Add(Me.TextDispLo)
         Me.Panel2P.Controls.Add(Me.LabelTilde2)
         Me.Panel2P.Controls.Add(Me.TextDispHi)
-        Me.Panel2P.Location = New System.Drawing.Point(110, 70)
-        Me.Panel2P.Size = New System.Drawing.Size(400, 50)
+        Me.Panel2P.Location = New System.Drawing.Point(130, 70)
+        Me.Panel2P.Size = New System.Drawing.Size(370, 50)
         Me.LabelMeas.AutoSize = True
         Me.LabelMeas.Location = New System.Drawing.Point(0, 6)
         Me.LabelMeas.Text = "測定値"
-        Me.TextMeasLo.Location = New System.Drawing.Point(80, 3)
-        Me.TextMeasLo.Size = New System.Drawing.Size(100, 19)
+        Me.TextMeasLo.Location = New System.Drawing.Point(95, 3)
+        Me.TextMeasLo.Size = New System.Drawing.Size(90, 19)
         Me.LabelTilde1.AutoSize = True
-        Me.LabelTilde1.Location = New System.Drawing.Point(186, 6)
+        Me.LabelTilde1.Location = New System.Drawing.Point(190, 6)
         Me.LabelTilde1.Text = "～"
         Me.TextMeasHi.Location = New System.Drawing.Point(210, 3)
-        Me.TextMeasHi.Size = New System.Drawing.Size(100, 19)
+        Me.TextMeasHi.Size = New System.Drawing.Size(90, 19)
         Me.LabelShow.AutoSize = True
         Me.LabelShow.Location = New System.Drawing.Point(0, 30)
         Me.LabelShow.Text = "表示値"
-        Me.TextDispLo.Location = New System.Drawing.Point(80, 27)
-        Me.TextDispLo.Size = New System.Drawing.Size(100, 19)
+        Me.TextDispLo.Location = New System.Drawing.Point(95, 27)
+        Me.TextDispLo.Size = New System.Drawing.Size(90, 19)
         Me.LabelTilde2.AutoSize = True
-        Me.LabelTilde2.Location = New System.Drawing.Point(186, 30)
+        Me.LabelTilde2.Location = New System.Drawing.Point(190, 30)
         Me.LabelTilde2.Text = "～"
         Me.TextDispHi.Location = New System.Drawing.Point(210, 27)
-        Me.TextDispHi.Size = New System.Drawing.Size(100, 19)
+        Me.TextDispHi.Size = New System.Drawing.Size(90, 19)
         '
         'LabelUnit / TextUnit
         '
         Me.LabelUnit.AutoSize = True
-        Me.LabelUnit.Location = New System.Drawing.Point(110, 20)
+        Me.LabelUnit.Location = New System.Drawing.Point(130, 20)
         Me.LabelUnit.Text = "単位"
-        Me.TextUnit.Location = New System.Drawing.Point(210, 16)
+        Me.TextUnit.Location = New System.Drawing.Point(225, 16)
         Me.TextUnit.MaxLength = 8
-        Me.TextUnit.Size = New System.Drawing.Size(100, 19)
+        Me.TextUnit.Size = New System.Drawing.Size(90, 19)
         '
         'ControlCHSetting
         '

@@ -13,6 +13,8 @@ Public Class ControlCHSetting
 
     Private Member As ClassMeasMemberSetting
     Private ListItem As ListViewItem
+    ' Enabled of a control also reads False while a parent is disabled, so this is kept apart.
+    Private ScaleUsable As Boolean
 
     Public Sub New(ByVal a_Member As ClassMeasMemberSetting)
         ModuleFormTool.AutoScaleModeSetting(Me)
@@ -55,7 +57,8 @@ Public Class ControlCHSetting
             ' DgtNum -1 (no rounding) and values over 5 have no entry; the combo is left empty.
             If .Disp.DgtNum >= 0 AndAlso .Disp.DgtNum < ComboDigit.Items.Count Then ComboDigit.SelectedIndex = .Disp.DgtNum
             GroupDigit.Enabled = Not .IsLogic
-            GroupScale.Enabled = .ScaleEnabled AndAlso Not .IsLogic
+            ScaleUsable = .ScaleEnabled AndAlso Not .IsLogic
+            GroupScale.Enabled = ScaleUsable
 
             Select Case .Disp.ScaleMode
                 Case SCALE_MODE_AB
@@ -135,7 +138,7 @@ Public Class ControlCHSetting
             Else
                 .Disp.DgtNum = .Disp.DefDgtNum
             End If
-            If R_RadioScaleOFF.Checked OrElse GroupScale.Enabled = False Then
+            If R_RadioScaleOFF.Checked OrElse ScaleUsable = False Then
                 If .Disp.ScaleMode <> SCALE_MODE_OFF Then .ClearScale()
                 .Disp.UnitWithoutExp = .Disp.DefUnitWithoutExp
                 .Disp.DgtExpIndex = .Disp.DefDgtExpIndex

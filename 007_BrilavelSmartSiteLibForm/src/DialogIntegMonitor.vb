@@ -37,8 +37,6 @@ Public Class DialogIntegMonitor
         For i As Integer = 0 To MaxCount - 1
             t(i).Text = ClassMeasMemberSetting.ToAlarmString(MaxInteg(i), ModuleValue.ToExpIndex(0))
         Next
-        LabelMax2.Visible = (MaxCount > 1)
-        TextMax2.Visible = (MaxCount > 1)
         DateResetTime.Value = New Date(2000, 1, 1, IntegResetTime.Hour, IntegResetTime.Minute, IntegResetTime.Second)
         CheckRecUse.Checked = RecUseMoniMode
         ' An unknown mode leaves the combo empty, so OK asks for a choice.
@@ -49,7 +47,7 @@ Public Class DialogIntegMonitor
         ComboMode.Items.AddRange(New String() {DialogIntegMonitor_Res.Res_1sReset, DialogIntegMonitor_Res.Res_IntervalReset, _
                                                DialogIntegMonitor_Res.Res_Reset, DialogIntegMonitor_Res.Res_DayReset, _
                                                DialogIntegMonitor_Res.Res_MonthReset, DialogIntegMonitor_Res.Res_ManualReset})
-        GroupReset.Text = DialogIntegMonitor_Res.Res_Reset
+        GroupReset.Text = DialogIntegMonitor_Res.Res_Title
         LabelMax1.Text = DialogIntegMonitor_Res.Res_CH1MaxIntg
         LabelMax2.Text = DialogIntegMonitor_Res.Res_CH2MaxIntg
         CheckRecUse.Text = DialogIntegMonitor_Res.Res_MonitorDispIntgReset
@@ -64,10 +62,12 @@ Public Class DialogIntegMonitor
     End Property
 
     Private Sub ComboMode_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboMode.SelectedIndexChanged
-        LabelMax1.Visible = (Mode = MODE_MAX_INTEG)
-        TextMax1.Visible = LabelMax1.Visible
-        LabelMax2.Visible = LabelMax1.Visible AndAlso MaxCount > 1
-        TextMax2.Visible = LabelMax2.Visible
+        ' Visible of a control reads False until its form is shown, so the flags are kept locally.
+        Dim MaxVisible As Boolean = (Mode = MODE_MAX_INTEG)
+        LabelMax1.Visible = MaxVisible
+        TextMax1.Visible = MaxVisible
+        LabelMax2.Visible = MaxVisible AndAlso MaxCount > 1
+        TextMax2.Visible = MaxVisible AndAlso MaxCount > 1
         DateResetTime.Visible = (Mode = MODE_RESET_TIME)
     End Sub
 
