@@ -46,7 +46,8 @@ Class Form2354WriteConfigToCF
         FileSizeList.Clear()
         SetFileSizeList.Clear()
 
-        MyBase.Dispose()
+        ' Mono raises Disposed again from a nested Dispose (.NET returns at once), so it is called only once.
+        If Not IsDisposed Then MyBase.Dispose()
     End Sub
 #End Region
 

@@ -83,6 +83,8 @@ Partial Class FormAllModuleList
         ' DispModule runs once, on Load, so this removes only the first tab, the communication
         ' module page, and leaves the measuring instrument list as the only tab.
         TabControl1.TabPages.Remove(TabControl1.TabPages(0)) '操作としてタブを排除
+        ' Mono leaves the page that moves into the selected place hidden; selecting it again shows it.
+        TabControl1.SelectedIndex = -1 : TabControl1.SelectedIndex = 0
 
 
         Dim ModuleList As List(Of ClassMeasModule) = New List(Of ClassMeasModule)(

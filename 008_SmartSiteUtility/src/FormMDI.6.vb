@@ -342,10 +342,10 @@ Partial Public Class FormMDI
             prevFormSize = Me.Size
             prevFormLocation = Me.Location
             ' フルスクリーンの際、リストが表示されていれば隠す
+            isListVisible = FormMainView.ModuleListVisible
             If FormMainView.ModuleListVisible Then
                 ActionShowList()
             End If
-            isListVisible = FormMainView.ModuleListVisible
 
             ' Setting Maximized on a form that is already maximized does nothing, so the form
             ' drops to Normal first. After the border is removed, maximizing again makes the

@@ -29,6 +29,9 @@ Public Class FormModbusOption
         NumREG.SetBounds(180, 42, 100, 20)
         NumDI.Maximum = 65535
         NumREG.Maximum = 65535
+        ' 現在の先頭アドレスから始める
+        NumDI.Value = Server.GetDIStartAddress
+        NumREG.Value = Server.GetRegStartAddress
         ButtonSave.Text = My.Resources.FormModbusOption_Res.Res_Save
         ButtonSave.SetBounds(110, 82, 80, 25)
         ButtonStop.Text = My.Resources.FormModbusOption_Res.Res_Stop

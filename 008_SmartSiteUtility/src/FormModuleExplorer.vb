@@ -9,8 +9,6 @@ Imports Brilavel.SmartSite.MainObject
 Public Class FormModuleExplorer
     Inherits System.Windows.Forms.Form
 
-    Private Const Res_Title As String = "モジュールエクスプローラ"
-
     Shared Instance As FormModuleExplorer
     Private WithEvents TreeModule As New TreeView
 
@@ -52,7 +50,7 @@ Public Class FormModuleExplorer
 
     Private Sub New(ByVal SysM As ClassSystemManager)
         ModuleFormTool.AutoScaleModeSetting(Me)
-        Me.Text = Res_Title
+        Me.Text = My.Resources.Res_FormModuleExplorer.Res_Title
         Me.FormBorderStyle = Windows.Forms.FormBorderStyle.SizableToolWindow
         Me.StartPosition = FormStartPosition.Manual
         Me.ShowInTaskbar = False

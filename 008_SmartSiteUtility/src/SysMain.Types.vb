@@ -1,5 +1,8 @@
 Imports Brilavel.SmartSite.MainObject
 
+' The tests (tests/SmartSiteUtility.Tests) start the program's parts as SysMain does.
+<Assembly: Runtime.CompilerServices.InternalsVisibleTo("SmartSiteUtility.Tests")>
+
 ''' <summary>
 ''' Module type numbers under the names SysMain's creators use (the MODULE_ constants of SysDefine).
 ''' 2300 to 2304 stand for the five 230x types MODULE_2301 to MODULE_2305.

@@ -5,6 +5,8 @@
  * InitStructLowpower(l, ModuleType) fills a new 230x low-power block (Module230x.Class2300LowPower,
  * marshalled in field order) with the module's defaults: its comment, no alarm limits, scaling
  * A=1 B=0 and channel comments CH1/CH2 (DLLDeclare.InitStruct, called when a 230x module is made).
+ * ftosi(Value, Meas, Unit, FullKeta) writes a value as FullKeta significant digits with an SI prefix
+ * (p n u m - k M G T) in Unit, as the monitor windows show a channel in automatic digits (DgtNum < 0).
  * The other HiLib entries named in DLLDeclare.vb are declared there but not called.
  */
 #include <stdint.h>
@@ -47,4 +49,22 @@ void InitStructLowpower(lowpower_t *l, uint8_t ModuleType)
         l->Scale[ch].A = 1.0f;
         snprintf(l->ChComment[ch], sizeof l->ChComment[ch], "CH%d", ch + 1);
     }
+}
+
+void ftosi(float Value, char *Meas, char *Unit, int32_t FullKeta)
+{
+    static const char *prefix[] = {"p", "n", "u", "m", "", "k", "M", "G", "T"};
+    double m = Value, a, lim;
+    int e = 0, digits = 1, dec;
+    if (FullKeta < 1) FullKeta = 1;
+    /* Scale by thousands into [1, 1000) within the prefixes p..T. */
+    while (m != 0.0 && (m >= 1000.0 || m <= -1000.0) && e < 4) { m /= 1000.0; e++; }
+    while (m != 0.0 && m > -1.0 && m < 1.0 && e > -4) { m *= 1000.0; e--; }
+    for (a = m < 0 ? -m : m; a >= 10.0; a /= 10.0) digits++;
+    dec = FullKeta > digits ? FullKeta - digits : 0;
+    /* Rounding may carry into the next thousand (999.996 -> 1000.0): step up one prefix. */
+    for (lim = 0.5, a = 0; a < dec; a++) lim /= 10.0;
+    if (e < 4 && (m >= 1000.0 - lim || m <= -1000.0 + lim)) { m /= 1000.0; e++; dec = FullKeta - 1; }
+    sprintf(Meas, "%.*f", dec, m);
+    strcpy(Unit, prefix[e + 4]);
 }

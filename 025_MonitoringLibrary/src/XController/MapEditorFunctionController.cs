@@ -70,6 +70,11 @@ namespace MonitoringLibrary.XController
                 rt.SaveInstrumentsChannels(SystemManager);
             }
             rt.UpdateInstrumentsChannels();
+            if (SystemManager != null)
+            {
+                // モジュールの作り直しの結果を保存する(閉じた後の Open で読み直される)
+                SystemManager.SaveSetting();
+            }
             return true;
         }
     }
