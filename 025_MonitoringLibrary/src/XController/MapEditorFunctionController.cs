@@ -73,6 +73,7 @@ namespace MonitoringLibrary.XController
             if (SystemManager != null)
             {
                 // モジュールの作り直しの結果を保存する(閉じた後の Open で読み直される)
+                SystemManager.GetModuleManager.SaveMapSetting();
                 SystemManager.SaveSetting();
             }
             return true;
