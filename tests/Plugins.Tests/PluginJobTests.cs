@@ -26,7 +26,7 @@ namespace Plugins.Tests
         private const string GeneralJson = "{\"data\":[{\"date\":\"2024/05/01\",\"time\":\"10:00:00\",\"comment\":\"c1\",\"results\":[{\"Model\":\"CM4372\",\"instrument\":\"clamp\"," +
             "\"rf_strength\":\"3\",\"battery_level\":\"2\",\"bg_color\":\"0\",\"segment\":\"4\",\"values\":[{\"value\":\"12.34\",\"si\":\"m\",\"unit\":\"A\",\"function\":\"4\",\"mode\":\"0\",\"status1\":\"\",\"status2\":\"\"}]}]}]}";
 
-        private const string LoggingJson = "{\"instruments\":[\"CM4372\"],\"color\":[\"#FF0000\"],\"visibility\":[true],\"channel_id_name\":[\"CH1\"],\"channel_disp_name\":[\"CH1\"]," +
+        private const string LoggingJson = "{\"instruments\":[\"CM4372\"],\"color\":[\"FF0000\"],\"visibility\":[true],\"channel_id_name\":[\"CH1\"],\"channel_disp_name\":[\"CH1\"]," +
             "\"comment\":[\"load\"],\"start\":{\"date\":\"2024/05/01\",\"time\":\"09:00:00\"},\"stop\":{\"date\":\"2024/05/01\",\"time\":\"09:00:10\"},\"interval\":{\"hh\":\"00\",\"mm\":\"00\",\"ss\":\"10\"}," +
             "\"statistics\":[{\"channels\":[{\"ave\":{\"value\":\"1.5\",\"si\":\"\",\"unit\":\"A\"},\"max\":{\"date\":\"2024/05/01\",\"time\":\"09:00:10\",\"value\":\"2.0\",\"si\":\"\",\"unit\":\"A\"}," +
             "\"min\":{\"date\":\"2024/05/01\",\"time\":\"09:00:00\",\"value\":\"1.0\",\"si\":\"\",\"unit\":\"A\"}}]}],\"list\":[{\"date\":\"2024/05/01\",\"time\":\"09:00:00\",\"channels\":[{\"exp\":\"1.00E+00\",\"value\":\"1.0\",\"si\":\"\",\"unit\":\"A\"}]}," +
