@@ -24,10 +24,6 @@ Public Class BinaryReaderBE
         Return BitConverter.ToInt16(ReadSwapped(2), 0)
     End Function
 
-    Public Overrides Function ReadUInt16() As UShort
-        Return BitConverter.ToUInt16(ReadSwapped(2), 0)
-    End Function
-
     Public Overrides Function ReadInt32() As Integer
         Return BitConverter.ToInt32(ReadSwapped(4), 0)
     End Function

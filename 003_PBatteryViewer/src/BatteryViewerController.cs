@@ -1,7 +1,6 @@
 using System;
 using System.Collections.Generic;
 using System.Drawing;
-using System.IO;
 using System.Linq;
 using BRILAVEL.GENNECT.One.Common.Model;
 using BRILAVEL.GENNECT.One.Common.Utilities;
@@ -38,7 +37,6 @@ namespace PBatteryViewer
         {
             mView = view as FrmBatteryViewer;
             mModel = model as BatteryViewerModel;
-            if (mView == null || mModel == null) { throw new InvalidCastException("FrmBatteryViewer and BatteryViewerModel are required."); }
         }
 
         /// <summary>
@@ -47,7 +45,7 @@ namespace PBatteryViewer
         public bool LoadHeaderFile(string header_file)
         {
             List<CommonHeader> headers;
-            if (!File.Exists(header_file) || !CommonHeaderUtility.GetHeader(header_file, out headers) || headers == null)
+            if (!CommonHeaderUtility.GetHeader(header_file, out headers))
             {
                 MessageHelper.ShowMsgError(string.Format("{0}: {1}", header_file, "header file not read"));
                 return false;
@@ -56,7 +54,7 @@ namespace PBatteryViewer
             {
                 string folder;
                 List<string> files;
-                if (!CommonHeaderUtility.GetDataFileList(CommonHeaderUtility.GetDataGroup(header.Type), header.Folder, out folder, out files) || files.Count == 0) { continue; }
+                if (!CommonHeaderUtility.GetDataFileList(CommonHeaderUtility.GetDataGroup(header.Type), header.Folder, out folder, out files)) { continue; }
                 string message = "";
                 Battery battery;
                 if (!BatteryIOHelper.GetBatteryContent(files[0], ref message, out battery)) { continue; }

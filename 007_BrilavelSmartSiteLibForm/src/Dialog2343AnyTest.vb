@@ -19,7 +19,6 @@ Public Class Dialog2343AnyTest
             .ReadOnly = True
             .ScrollBars = ScrollBars.Both
             .WordWrap = False
-            .Font = New Font(FontFamily.GenericMonospace, 9)
             .Location = New Point(12, 12)
             .Size = New Size(420, 300)
             .Anchor = AnchorStyles.Top Or AnchorStyles.Bottom Or AnchorStyles.Left Or AnchorStyles.Right

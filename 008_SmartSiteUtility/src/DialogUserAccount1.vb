@@ -15,7 +15,6 @@ Public Class DialogUserAccount1
     Private Const Res_Edit As String = "変更..."
     Private Const Res_Delete As String = "削除"
     Private Const Res_Cancel As String = "キャンセル"
-    Private Const Res_ErrorSameUser As String = "同じユーザー名が登録されています"
 
     Private WithEvents ListUser As New ListView
     Private WithEvents ButtonAdd As New Button
@@ -80,7 +79,7 @@ Public Class DialogUserAccount1
     End Function
 
     ''' <summary>
-    ''' DialogUserAccount2 で1件入力する。EditIndex = -1 は追加。同名ユーザーは登録しない
+    ''' DialogUserAccount2 で1件入力する。EditIndex = -1 は追加
     ''' </summary>
     Private Sub EditUser(ByVal EditIndex As Integer)
         Dim d As New DialogUserAccount2
@@ -90,13 +89,6 @@ Public Class DialogUserAccount1
             d.Mode = UserList(EditIndex).Mode
         End If
         If d.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
-            For i As Integer = 0 To UserList.Count - 1
-                If i <> EditIndex AndAlso UserList(i).User = d.User Then
-                    ModuleSystem.AppMsgBox(Res_ErrorSameUser, MsgBoxStyle.Exclamation)
-                    d.Dispose()
-                    Exit Sub
-                End If
-            Next
             Dim u As New ClassLoginUser
             u.User = d.User
             u.Password = d.Password

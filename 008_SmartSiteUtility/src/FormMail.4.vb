@@ -587,7 +587,7 @@ Partial Friend Class FormMail
             ' overwrites RetStatus and the *idn? reply is not examined.
             RetStatus = ComModule.GetAsciiCommand(MailRes, "*idn?", Response, 0, ComModule.TimeoutMs, 0, True)
             ' Uses LONG_TIMEOUT rather than the module timeout for the server access test.
-            RetStatus = ComModule.GetAsciiCommand(MailRes, Command, AccessStatus, 0, LONG_TIMEOUT, 0, True)
+            RetStatus = ComModule.GetAsciiCommand(MailRes, Command, AccessStatus, 0, CommDriver.LONG_TIMEOUT, 0, True)
 
             Application.UseWaitCursor = False
 

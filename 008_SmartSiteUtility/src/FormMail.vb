@@ -16,7 +16,6 @@ Partial Friend Class FormMail
     Private RadioAuth() As RadioButton
     Private DisableFormClose As Boolean
     Private ac() As Boolean                 '通信中に無効にしたコントロールの元のEnabled
-    Private Const LONG_TIMEOUT As Integer = 30000   'メールサーバーアクセステストの待ち時間(ms)
     Private RemovingItem As ListViewItem
     Private fWritingDisplay As Boolean
     Private DispItem As ListViewItem

@@ -25,7 +25,6 @@ Public Class Class2321
     Public SoftwareTriggerCH As Integer
 
     Public Enum COMM_STATUS As Integer
-        COMM_ERROR = CommDriver.COMM_ERROR
         COMM_OK = CommDriver.COMM_OK
     End Enum
 

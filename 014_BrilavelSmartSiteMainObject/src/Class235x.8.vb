@@ -39,9 +39,7 @@ Partial Public Class Class235x
 
     ''' <summary>通信関数の戻り値</summary>
     Public Enum ICOM As Integer
-        ERR = 0
         SUCCESS = 1
-        TIMEOUT = 2
     End Enum
 
     ''' <summary>モジュール種別のうち、波形を持つもの(2321)とアナログ監視(2342)</summary>

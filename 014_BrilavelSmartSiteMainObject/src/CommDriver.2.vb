@@ -1,10 +1,11 @@
 Partial Public Module CommDriver
 
+    ''' <summary>メールサーバーアクセステストなど時間のかかるコマンドの待ち時間(ms)</summary>
+    Public Const LONG_TIMEOUT As Integer = 30000
+
     ''' <summary>通信結果(COMM_* と同じ値)</summary>
     Public Enum CommDrvReturn As Integer
-        [Error] = COMM_ERROR
         Success = COMM_OK
-        Timeout = COMM_TIMEOUT
     End Enum
 
 End Module

@@ -2,11 +2,11 @@ Partial Public Module ModuleMeasMember
 
     ''' <summary>ClassMeasMemberSetting.StructDisp.ScaleMode の値</summary>
     Public Enum DispScaleMode As Integer
-        ZZMD_UNUSE = 0
-        ZZMD_CONST_SCL = 1
+        ZZMD_UNUSE = SCALE_MODE_OFF
+        ZZMD_CONST_SCL = SCALE_MODE_AB
     End Enum
     Public Enum enDispScaleMode As Integer
-        None = DispScaleMode.ZZMD_UNUSE
+        None = SCALE_MODE_OFF
     End Enum
 
 End Module

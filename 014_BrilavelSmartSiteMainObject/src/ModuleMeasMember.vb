@@ -99,8 +99,8 @@ Public Module ModuleMeasMember
       Public Structure StructDisp
           ''' <summary>ScaleMode の値(0:スケーリングなし)</summary>
           Public Enum ScaleModeEnum As Integer
-              SCALE_OFF = 0
-              SCALE_USER = 1
+              SCALE_OFF = SCALE_MODE_OFF
+              SCALE_USER = SCALE_MODE_AB
           End Enum
           Public DgtCustomized As Boolean
           Public UnitWithoutExp As String

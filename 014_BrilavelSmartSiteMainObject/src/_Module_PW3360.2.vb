@@ -22,7 +22,7 @@ Partial Public Module _Module_PW3360
 
     ''' <summary>Disp.ScaleMode(1:ユーザースケーリング)</summary>
     Public Enum mnScaleMode As Integer
-        ScaleModeCustom = 1
+        ScaleModeCustom = ModuleMeasMember.SCALE_MODE_AB
     End Enum
 
 End Module

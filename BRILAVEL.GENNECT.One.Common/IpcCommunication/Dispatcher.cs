@@ -21,7 +21,7 @@ namespace BRILAVEL.GENNECT.One.Common.IpcCommunication.Dispatchers
     /// </summary>
     public class Dispatcher
     {
-        public const int DefaultPort = 47800;
+        private const int DefaultPort = 47800;
         private const int Tries = 3;
 
         private readonly string mAppName;

@@ -3,7 +3,6 @@ using System.IO;
 using System.Linq;
 using System.Reflection;
 using System.Runtime.Serialization;
-using System.Runtime.Serialization.Json;
 using System.Text;
 
 namespace BRILAVEL.GENNECT.One.Common.Model
@@ -42,7 +41,7 @@ namespace BRILAVEL.GENNECT.One.Common.Model
             {
                 using (var ms = new MemoryStream(Encoding.UTF8.GetBytes(json)))
                 {
-                    return new DataContractJsonSerializer(type, new DataContractJsonSerializerSettings { UseSimpleDictionaryFormat = true }).ReadObject(ms);
+                    return Utilities.Serializer.JsonSerializer.Create(type).ReadObject(ms);
                 }
             }
             catch (SerializationException)

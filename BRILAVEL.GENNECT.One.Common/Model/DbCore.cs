@@ -13,7 +13,7 @@ namespace BRILAVEL.GENNECT.One.Common.Model
     // invariant strings; a condition matches a record when every field it names has that value.
 
     /// <summary>Tables of the data-bank database.</summary>
-    public enum DBTable { GRID, METADATA, COLUMN, ROW, SDATA, MDATA, t_battery_thresh_header, t_battery_thresh_table }
+    public enum DBTable { GRID, METADATA, t_battery_thresh_header, t_battery_thresh_table }
 
     /// <summary>Fields of the GRID table that callers name.</summary>
     public enum DBFieldGrid { UUID, TYPE, name, uuid }

@@ -15,7 +15,6 @@ namespace BRILAVEL.GENNECT.Communication
         public string Uuid { get; set; }
         public string Mac { get; set; }
         public string Instrument { get; set; }
-        public bool IsConnectionCheck { get; set; }
 
         public ConnectionLan(string ip, string port, string uuid, string mac, string instrument, bool isConnectionCheck)
         {
@@ -24,7 +23,6 @@ namespace BRILAVEL.GENNECT.Communication
             Uuid = uuid;
             Mac = mac;
             Instrument = instrument;
-            IsConnectionCheck = isConnectionCheck;
         }
 
         /// <summary>The port given, or the port the port definition names for the instrument.</summary>
@@ -40,7 +38,6 @@ namespace BRILAVEL.GENNECT.Communication
         private readonly HTcpClient mClient = new HTcpClient();
         private readonly Dictionary<string, string> mUnits = new Dictionary<string, string>();
 
-        public string Company { get; }
         public string Model { get; }
         public string Serial { get; }
         public string Version { get; }
@@ -50,7 +47,6 @@ namespace BRILAVEL.GENNECT.Communication
 
         public ProductBase(string company, string model, string serial, string version, ConnectionLan connection, Dictionary<string, object> commonConfiguration)
         {
-            Company = company;
             Model = model;
             Serial = serial;
             Version = version;

@@ -79,9 +79,8 @@ Public Class ValueTests
         bw.Flush()
         Assert.Equal(New Byte() {&H12, &H34, 7}, ms.ToArray())
 
-        Dim br As New BinaryReaderBE(New MemoryStream(New Byte() {&H12, &H34, &HFF, &HFE, 0, 0, 1, 0, &H3F, &H80, 0, 0}))
+        Dim br As New BinaryReaderBE(New MemoryStream(New Byte() {&H12, &H34, 0, 0, 1, 0, &H3F, &H80, 0, 0}))
         Assert.Equal(CShort(&H1234), br.ReadInt16())
-        Assert.Equal(CUShort(&HFFFE), br.ReadUInt16())
         Assert.Equal(256, br.ReadInt32())
         Assert.Equal(1.0F, br.ReadSingle())
     End Sub

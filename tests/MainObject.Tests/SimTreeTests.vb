@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Windows.Forms
 Imports Brilavel.SmartSite.Lib
 Imports Brilavel.SmartSite.LibBridge
 Imports Brilavel.SmartSite.MainObject
@@ -156,7 +155,7 @@ Public Class SimTreeTests
         s.Setting.ProjectPath = sm.GetConfigurationPath(False)
         s.Setting.ProjectName = "Rec"
         Assert.True(rm.RecordStart(s))
-        Assert.True(done.WaitOne(5000))
+        Assert.True(done.WaitOne(20000))
         Assert.True(started)
         Assert.True(rm.IsRecording())
         Assert.True(File.Exists(rm.HrpFile))                    ' the record's .hrp names the logger

@@ -1,7 +1,7 @@
 namespace PBatteryViewer.XComponents
 {
     /// <summary>
-    /// 025 の MonitoringLibrary.XComponents.DataGridViewWatermarkColumn (PBattery.dll に入っている) をこの名前で使う
+    /// 025 の MonitoringLibrary.XComponents.DataGridViewWatermarkColumn (GENNECTXHelper.dll に入っている) をこの名前で使う
     /// </summary>
     public class DataGridViewWatermarkColumn : MonitoringLibrary.XComponents.DataGridViewWatermarkColumn
     {

@@ -1,4 +1,4 @@
-// 018's XComponents: the shared OutlookGrid family of 003 (linked, namespace PBatteryViewer.XComponents) is
+// 018's XComponents: the shared OutlookGrid family of 003 (built in GENNECTXHelper, namespace PBatteryViewer.XComponents) is
 // imported for the whole part; the names the designer files write out in full stand here on the shared ones.
 global using PBatteryViewer.XComponents;
 

@@ -1,5 +1,5 @@
 // Typed data sets that FrmReport fills and the report General.rdlc shows (images A..J share their columns).
-// Their base classes are 001's (XReportSource/ReportTable.cs, linked).
+// Their base classes are 001's (XReportSource/ReportTable.cs, built in GENNECTXHelper).
 using System;
 using System.Data;
 using PLoggingViewer;

@@ -12,7 +12,7 @@ namespace BRILAVEL.GENNECT.One.Common.Utilities.Serializer
     /// </summary>
     public static class JsonSerializer
     {
-        private static DataContractJsonSerializer Create(Type type)
+        internal static DataContractJsonSerializer Create(Type type)
         {
             return new DataContractJsonSerializer(type, new DataContractJsonSerializerSettings
             {
