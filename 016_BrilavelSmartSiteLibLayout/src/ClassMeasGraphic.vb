@@ -17,7 +17,7 @@ Public Class ClassMeasGraphic
 
         data = SaveData
 
-        measGraphic.AutoSize = False
+        SetAutoSize(False)
 
         SetToolTip_MeasMember()
 

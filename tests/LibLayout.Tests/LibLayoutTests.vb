@@ -115,6 +115,16 @@ Public Class LibLayoutTests
         Next
     End Sub
 
+    <Fact>
+    Public Sub GraphicBarForMemberDraws()
+        Dim lm As ClassLayoutManager = NewManager()
+        Meas.SetMeasValue(New Single(Meas.MeasMember.Length - 1) {})
+        lm.AddLayoutParts(EnumLayoutPartsType.GraphicBar, New List(Of ClassMeasMember) From {Meas.MeasMember(0)}, Nothing, New Point(10, 10))
+        Dim bar As Control = Owner.Controls.Cast(Of Control).Single(Function(c) c.GetType().Name = "ControlGraphicBar")
+        Dim gauge As PictureBox = DirectCast(bar.Controls("PictureBox5"), PictureBox)
+        Assert.Equal(bar.Height, gauge.Image.Height)
+    End Sub
+
     Private Shared Sub CollectTexts(c As Control, texts As List(Of String))
         texts.Add(c.Text)
         For Each child As Control In c.Controls
