@@ -121,6 +121,34 @@ namespace PGeneralViewer.Tests
             Assert.Equal("second", Assert.Single(stored.DataList).Comment);
         }
 
+        // The viewer as a drop lands on it: DragEnter, then DragDrop of the files.
+        private class DropTarget : FrmViewer
+        {
+            public DropTarget(string headerFile) : base("ipcsrv_dataviewer", headerFile) { }
+
+            public DragDropEffects Drop(string file)
+            {
+                var e = new DragEventArgs(new DataObject(DataFormats.FileDrop, new[] { file }), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.None);
+                OnDragEnter(e);
+                OnDragDrop(e);
+                return e.Effect;
+            }
+        }
+
+        [Fact]
+        public void DroppingAnotherHeaderFile_AddsItsDataToTheList()
+        {
+            var viewer = new DropTarget(HeaderFileOf("general", "20240501100000_general.json", GeneralJson));
+            viewer.Show();
+
+            Assert.Equal(DragDropEffects.Copy, viewer.Drop(HeaderFileOf("general", "20240502100000_general.json", GeneralJson)));
+
+            Assert.Equal(2, viewer.Controller.Model.DicGenerals.Count);
+            Assert.Equal(viewer.Controller.Model.DicCommonHeader.Keys.OrderBy(k => k), viewer.DataMgr.DgvDataMgr.Rows.Cast<DataGridViewRow>()
+                .Select(r => r.Cells["Col_DB_Uuid"].Value as string).Where(k => k != null).OrderBy(k => k));
+            viewer.Close();
+        }
+
         [Fact]
         public void Report_FillsItsDataSetsFromTheGeneralData()
         {

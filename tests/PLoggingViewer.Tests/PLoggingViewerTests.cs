@@ -127,6 +127,38 @@ namespace PLoggingViewer.Tests
             Assert.False(Directory.Exists(Path.GetDirectoryName(headerFile)));
         }
 
+        // The viewer as a drop lands on it: DragEnter, then DragDrop of the files.
+        private class DropTarget : FrmViewerEx
+        {
+            public DropTarget(string headerFile) : base("ipcsrv_dataviewer", headerFile) { }
+
+            public DragDropEffects Drop(string file)
+            {
+                var e = new DragEventArgs(new DataObject(DataFormats.FileDrop, new[] { file }), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.None);
+                OnDragEnter(e);
+                OnDragDrop(e);
+                return e.Effect;
+            }
+        }
+
+        [Fact]
+        public void DroppingAnotherHeaderFile_AddsItsDataToTheListAndSelectsIt()
+        {
+            var viewer = new DropTarget(HeaderFileOf("logging", "20240501090000_logging.json", LoggingJson));
+            RealTimeLoggingMainController controller = ControllerOf(viewer);
+            viewer.Show();
+            WaitFor(() => controller.LoggingDataListBindingSource.DataSource is DataTable);
+            string first = controller.SelectedKey;
+
+            Assert.Equal(DragDropEffects.Copy, viewer.Drop(HeaderFileOf("logging", "20240501100000_logging.json", LoggingJson)));
+            WaitFor(() => viewer.Enabled);
+
+            Assert.Equal(2, controller.Model.DicCommonHeader.Count);
+            Assert.NotEqual(first, controller.SelectedKey);
+            Assert.Equal(new[] { first, controller.SelectedKey }.OrderBy(k => k), viewer.DataMgr.DgvDataMgr.Rows.Cast<DataGridViewRow>().Select(viewer.DataMgr.GetUuidKey).Where(k => k != "").OrderBy(k => k));
+            viewer.Close();
+        }
+
         [Fact]
         public void Report_FillsItsDataSetsFromTheLoggingData()
         {
