@@ -93,17 +93,30 @@ public class PQ3100ImportTests : IDisposable
     private static readonly Lazy<Control> UiThread = new Lazy<Control>(() =>
     {
         Control marshal = null;
+        Exception failed = null;
         var ready = new ManualResetEvent(false);
         var t = new Thread(() =>
         {
-            marshal = new Control();
-            marshal.CreateControl();
-            ready.Set();
+            try
+            {
+                marshal = new Control();
+                marshal.CreateControl();
+            }
+            catch (Exception e)
+            {
+                failed = e;
+                return;
+            }
+            finally
+            {
+                ready.Set();
+            }
             Application.Run();
         }) { IsBackground = true };
         t.SetApartmentState(ApartmentState.STA);
         t.Start();
         ready.WaitOne();
+        if (failed != null) throw failed;
         return marshal;
     });
 
