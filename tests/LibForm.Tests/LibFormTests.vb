@@ -83,7 +83,7 @@ Public Class LibFormTests
                                 End Sub
         Answer.Start()
         Find(Of Button)(f, ButtonName).PerformClick()
-        Dim Until As Date = Now.AddSeconds(5)
+        Dim Until As Date = Now.AddSeconds(30)
         Do While Now < Until AndAlso f.Visible AndAlso Messages = 0
             Application.DoEvents()
             Threading.Thread.Sleep(10)

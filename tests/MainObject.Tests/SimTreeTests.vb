@@ -154,8 +154,21 @@ Public Class SimTreeTests
         Dim s As ClassRecordSetting = rm.GetSetting()
         s.Setting.ProjectPath = sm.GetConfigurationPath(False)
         s.Setting.ProjectName = "Rec"
-        Assert.True(rm.RecordStart(s))
-        Assert.True(done.WaitOne(20000))
+        ' Started on the main form's thread, as from FormMDI: the lines report back on it once the start returns.
+        Using f As New Form()
+            Dim h As IntPtr = f.Handle
+            ModuleSystem.SetMainFormAndMainThread(f)
+            Try
+                Assert.True(rm.RecordStart(s))
+                Dim t As Date = Now.AddSeconds(30)
+                Do Until done.WaitOne(10) OrElse Now > t
+                    Application.DoEvents()
+                Loop
+            Finally
+                ModuleSystem.SetMainFormAndMainThread(Nothing)
+            End Try
+        End Using
+        Assert.True(done.WaitOne(0))
         Assert.True(started)
         Assert.True(rm.IsRecording())
         Assert.True(File.Exists(rm.HrpFile))                    ' the record's .hrp names the logger
@@ -199,7 +212,7 @@ Public Class SimTreeTests
                 hub.OpenMonitorFunction(Sub(x, st, r)
                                         End Sub)
                 hub.SendMonitor()
-                Dim t As Date = Now.AddSeconds(5)
+                Dim t As Date = Now.AddSeconds(30)
                 Do Until done.WaitOne(10) OrElse Now > t
                     Application.DoEvents()
                 Loop

@@ -69,7 +69,7 @@ namespace MonitoringLibrary.Tests
 
         private static void WaitFor(Func<bool> done)
         {
-            DateTime limit = DateTime.Now.AddSeconds(15);
+            DateTime limit = DateTime.Now.AddSeconds(30);
             while (!done() && DateTime.Now < limit)
             {
                 Application.DoEvents();

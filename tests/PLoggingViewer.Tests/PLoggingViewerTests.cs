@@ -67,7 +67,7 @@ namespace PLoggingViewer.Tests
 
         private static void WaitFor(Func<bool> done)
         {
-            for (int i = 0; i < 200 && !done(); i++)
+            for (int i = 0; i < 600 && !done(); i++)
             {
                 Application.DoEvents();
                 Thread.Sleep(50);

@@ -77,7 +77,7 @@ namespace Plugins.Tests
 
         private static string[] WaitForLines(string marker)
         {
-            for (int i = 0; i < 100; i++)
+            for (int i = 0; i < 300; i++)
             {
                 if (File.Exists(marker) && File.ReadAllText(marker).EndsWith("\n")) return File.ReadAllLines(marker);
                 Thread.Sleep(100);

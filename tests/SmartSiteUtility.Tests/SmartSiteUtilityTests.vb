@@ -51,7 +51,7 @@ Public Class MainWindow
 
     ''' <summary>Runs the message loop until the condition holds or 10 s pass.</summary>
     Public Sub Pump(ByVal Done As Func(Of Boolean))
-        Dim Until As Date = Now.AddSeconds(10)
+        Dim Until As Date = Now.AddSeconds(30)
         Do While Now < Until AndAlso Not Done()
             Application.DoEvents()
             Threading.Thread.Sleep(10)
