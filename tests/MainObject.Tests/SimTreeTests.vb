@@ -72,6 +72,27 @@ Public Class SimTreeTests
         Next
     End Sub
 
+    ''' <summary>Runs work with a main form set on this thread, as 008's FormMDI sets it for ExecMainThread.</summary>
+    Private Shared Sub OnMainForm(ByVal work As Action)
+        Using f As New Form()
+            Dim h As IntPtr = f.Handle
+            ModuleSystem.SetMainFormAndMainThread(f)
+            Try
+                work()
+            Finally
+                ModuleSystem.SetMainFormAndMainThread(Nothing)
+            End Try
+        End Using
+    End Sub
+
+    ''' <summary>Runs the message loop until done is set or 30 s pass.</summary>
+    Private Shared Sub Pump(ByVal done As Threading.WaitHandle)
+        Dim t As Date = Now.AddSeconds(30)
+        Do Until done.WaitOne(10) OrElse Now > t
+            Application.DoEvents()
+        Loop
+    End Sub
+
     ''' <summary>Edits one channel's setting through its module, as the setting form does.</summary>
     Private Shared Sub EditChannel(ByVal sm As ClassSystemManager, ByVal ch As Integer, ByVal edit As Action(Of ModuleMeasMember.ClassMeasMemberSetting))
         Dim lr As Class_LR8400 = DirectCast(sm.GetAllMeasModule()(0), Class_LR8400)
@@ -155,19 +176,10 @@ Public Class SimTreeTests
         s.Setting.ProjectPath = sm.GetConfigurationPath(False)
         s.Setting.ProjectName = "Rec"
         ' Started on the main form's thread, as from FormMDI: the lines report back on it once the start returns.
-        Using f As New Form()
-            Dim h As IntPtr = f.Handle
-            ModuleSystem.SetMainFormAndMainThread(f)
-            Try
-                Assert.True(rm.RecordStart(s))
-                Dim t As Date = Now.AddSeconds(30)
-                Do Until done.WaitOne(10) OrElse Now > t
-                    Application.DoEvents()
-                Loop
-            Finally
-                ModuleSystem.SetMainFormAndMainThread(Nothing)
-            End Try
-        End Using
+        OnMainForm(Sub()
+                       Assert.True(rm.RecordStart(s))
+                       Pump(done)
+                   End Sub)
         Assert.True(done.WaitOne(0))
         Assert.True(started)
         Assert.True(rm.IsRecording())
@@ -205,22 +217,13 @@ Public Class SimTreeTests
         Dim done As New Threading.ManualResetEvent(False)
         AddHandler hub.MonitorCompleted, Sub(x) done.Set()
         ' One monitor round of the source line; the driver answers on the main form's thread, as under FormMDI.
-        Using f As New Form()
-            Dim h As IntPtr = f.Handle
-            ModuleSystem.SetMainFormAndMainThread(f)
-            Try
-                hub.OpenMonitorFunction(Sub(x, st, r)
-                                        End Sub)
-                hub.SendMonitor()
-                Dim t As Date = Now.AddSeconds(30)
-                Do Until done.WaitOne(10) OrElse Now > t
-                    Application.DoEvents()
-                Loop
-                hub.CloseMonitorFunction()
-            Finally
-                ModuleSystem.SetMainFormAndMainThread(Nothing)
-            End Try
-        End Using
+        OnMainForm(Sub()
+                       hub.OpenMonitorFunction(Sub(x, st, r)
+                                               End Sub)
+                       hub.SendMonitor()
+                       Pump(done)
+                       hub.CloseMonitorFunction()
+                   End Sub)
         Assert.True(done.WaitOne(0))
         Dim m1 As Single = sm.GetAllMeasMember()(0).MeasValue, m2 As Single = sm.GetAllMeasMember()(1).MeasValue
         Dim result As ClassMeasMember = sm.GetAllMeasModule().OfType(Of ClassVirtualCalcModule)().Single().MeasMember(0)
