@@ -6,7 +6,7 @@ namespace GENNECTXFileBank.Parser
 {
     public class PQ3198Folder : Parser
     {
-        private DateTime fileTime = new DateTime(1970, 1, 1);
+        protected DateTime fileTime = new DateTime(1970, 1, 1);
 
         public PQ3198Folder(string file, string serial, string model): base(file, serial, model) { }
 
@@ -65,7 +65,7 @@ namespace GENNECTXFileBank.Parser
         /// 指定したディレクトリから最新の時刻を探す。
         /// </summary>
         /// <param name="dirInfo"></param>
-        private void searchFileTimeStamp(DirectoryInfo dirInfo)
+        protected virtual void searchFileTimeStamp(DirectoryInfo dirInfo)
         {
 
             foreach (FileInfo file in dirInfo.GetFiles())
