@@ -1,9 +1,6 @@
 using System;
-using System.IO;
 using System.Linq;
 using System.Reflection;
-using System.Runtime.Serialization;
-using System.Text;
 
 namespace BRILAVEL.GENNECT.One.Common.Model
 {
@@ -36,18 +33,7 @@ namespace BRILAVEL.GENNECT.One.Common.Model
         /// <summary>An object of the given DataContract type read from JSON; null when the JSON does not fit.</summary>
         public static object GetJsonObject(Type type, string json)
         {
-            if (type == null || string.IsNullOrEmpty(json)) return null;
-            try
-            {
-                using (var ms = new MemoryStream(Encoding.UTF8.GetBytes(json)))
-                {
-                    return Utilities.Serializer.JsonSerializer.Create(type).ReadObject(ms);
-                }
-            }
-            catch (SerializationException)
-            {
-                return null;
-            }
+            return type == null ? null : Utilities.Serializer.JsonSerializer.Deserialize(type, json);
         }
     }
 }

@@ -54,8 +54,6 @@ namespace BRILAVEL.GENNECT.One.Common.Model
 
     public class DbCore
     {
-        private DataSet mData;
-
         public DbFilter Filter { get; } = new DbFilter();
 
         /// <summary>The GRID table as last read (null until SetAllDt).</summary>
@@ -63,8 +61,7 @@ namespace BRILAVEL.GENNECT.One.Common.Model
 
         public void SetAllDt(string conn)
         {
-            mData = Load(conn);
-            DtGrid = mData.Tables[DBTable.GRID.ToString()];
+            DtGrid = Load(conn).Tables[DBTable.GRID.ToString()];
         }
 
         public void SetDt(DBTable table, string conn)

@@ -37,22 +37,24 @@ namespace BRILAVEL.GENNECT.One.Common.Utilities.Serializer
         /// <summary>JSON text to object; null (default) when the text is not valid JSON for T.</summary>
         public static T Deserialize<T>(string json, Encoding enc = null)
         {
-            if (string.IsNullOrEmpty(json)) return default(T);
-            enc = enc ?? Encoding.UTF8;
+            object obj = Deserialize(typeof(T), json, enc);
+            return obj is T ? (T)obj : default(T);
+        }
+
+        /// <summary>JSON text to an object of the type; null when the text is empty or not valid JSON for it.</summary>
+        internal static object Deserialize(Type type, string json, Encoding enc = null)
+        {
+            if (string.IsNullOrEmpty(json)) return null;
             try
             {
-                using (var ms = new MemoryStream(enc.GetBytes(json.TrimStart('\uFEFF'))))
+                using (var ms = new MemoryStream((enc ?? Encoding.UTF8).GetBytes(json.TrimStart('\uFEFF'))))
                 {
-                    return (T)Create(typeof(T)).ReadObject(ms);
+                    return Create(type).ReadObject(ms);
                 }
             }
             catch (SerializationException)
             {
-                return default(T);
-            }
-            catch (InvalidCastException)
-            {
-                return default(T);
+                return null;
             }
         }
 
