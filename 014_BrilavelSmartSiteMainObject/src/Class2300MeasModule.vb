@@ -102,6 +102,13 @@ Public MustInherit Class Class2300MeasModule
         End Get
     End Property
 
+    ''' <summary>Version with 900 and above folded down by 700, as the version checks compare it.</summary>
+    Protected Function VersionForCheck() As Integer
+        Dim v As Integer = Version
+        If v >= 900 Then v -= 700
+        Return v
+    End Function
+
     ''' <summary>
     ''' Settings are always sent for this module kind.
     ''' </summary>

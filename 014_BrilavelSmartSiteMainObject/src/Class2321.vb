@@ -219,12 +219,6 @@ ErrPart:
         End Get
     End Property
 
-    Private Function VersionForCheck() As Integer
-        Dim v As Integer = Version
-        If v >= 900 Then v -= 700
-        Return v
-    End Function
-
     Public Function Check2321FirmwareVersion(ByVal fMsg As Boolean) As Boolean
         If ModuleSystem.SIMULATION OrElse VersionForCheck() >= FIRMWARE_VERSION_SOFT_TRIGGER Then Return True
         If fMsg Then
@@ -252,27 +246,15 @@ ErrPart:
     End Function
 
     Public Shared Function GetMemberIndexArray(ByVal CHIndex As Integer) As Integer()
-        Dim a(MEMBER_COUNT_IN_CH - 1) As Integer
-        For i As Integer = 0 To a.GetUpperBound(0)
-            a(i) = CHIndex * MEMBER_COUNT_IN_CH + i
-        Next
-        Return a
+        Return Enumerable.Range(CHIndex * MEMBER_COUNT_IN_CH, MEMBER_COUNT_IN_CH).ToArray()
     End Function
 
     Public Shared Function GetMemberIndexArrayAnalog(ByVal CHIndex As Integer) As Integer()
-        Dim a(MEMBER_ANALOG_COUNT - 1) As Integer
-        For i As Integer = 0 To a.GetUpperBound(0)
-            a(i) = CHIndex * MEMBER_COUNT_IN_CH + i
-        Next
-        Return a
+        Return Enumerable.Range(CHIndex * MEMBER_COUNT_IN_CH, MEMBER_ANALOG_COUNT).ToArray()
     End Function
 
     Public Shared Function GetMemberIndexArrayLogic(ByVal CHIndex As Integer) As Integer()
-        Dim a(MEMBER_LOGIC_COUNT - 1) As Integer
-        For i As Integer = 0 To a.GetUpperBound(0)
-            a(i) = CHIndex * MEMBER_COUNT_IN_CH + MEMBER_ANALOG_COUNT + i
-        Next
-        Return a
+        Return Enumerable.Range(CHIndex * MEMBER_COUNT_IN_CH + MEMBER_ANALOG_COUNT, MEMBER_LOGIC_COUNT).ToArray()
     End Function
 
     Public Shared Function IsMemberIndexCf(ByVal MemberIndex As Integer) As Boolean
@@ -400,20 +382,14 @@ ErrPart:
         Return CType(Parent, Class235x).SendTo2300_SoftTrigger(CommRes, ModuleID, SoftwareTriggerCH)
     End Function
 
-    Private Sub RunStep(ByVal StepNo As Integer, ByVal Work As Func(Of Object, Integer))
+    ''' <summary>Work を別スレッドで通信して行い、その結果を Done でメインスレッドに返す</summary>
+    Private Sub RunStep(ByVal Work As Func(Of Object, Integer), ByVal Done As ModuleSystem.Delegate_ArgumentIsInteger)
         Dim t As New Threading.Thread(
             Sub()
                 Dim CommRes As Object = OpenComm(Nothing)
                 Dim st As Integer = Work(CommRes)
                 CloseComm(CommRes)
-                ModuleSystem.ExecMainThread(New ModuleSystem.Delegate_ArgumentIsInteger(
-                    Sub(s As Integer)
-                        Select Case StepNo
-                            Case 1 : RaiseEvent SendSoftTrigger_Step1Completed(Me, s)
-                            Case 2 : RaiseEvent SendSoftTrigger_Step2Completed(Me, s)
-                            Case Else : RaiseEvent SendSoftTrigger_Step3Completed(Me, s)
-                        End Select
-                    End Sub), st, False)
+                ModuleSystem.ExecMainThread(Done, st, False)
             End Sub)
         t.IsBackground = True
         t.Start()
@@ -421,24 +397,24 @@ ErrPart:
 
     ''' <summary>1:設定を送信する</summary>
     Public Sub SendSoftTrigger_Step1()
-        RunStep(1, Function(c) FuncSendSetting(c))
+        RunStep(Function(c) FuncSendSetting(c), Sub(s) RaiseEvent SendSoftTrigger_Step1Completed(Me, s))
     End Sub
 
     ''' <summary>2:ソフトトリガを送る</summary>
     Public Sub SendSoftTrigger_Step2()
-        RunStep(2, Function(c) SendSoftTrigger(c))
+        RunStep(Function(c) SendSoftTrigger(c), Sub(s) RaiseEvent SendSoftTrigger_Step2Completed(Me, s))
     End Sub
 
     ''' <summary>3:波形を収集する(fWaveClear で前の波形を消去してから)</summary>
     Public Sub SendSoftTrigger_Step3(ByVal fWaveClear As Boolean, ByVal fChangeSetting As Boolean)
-        RunStep(3, Function(c)
+        RunStep(Function(c)
                        Dim com As Class235x = CType(Parent, Class235x)
                        If fWaveClear Then
                            Dim r As Integer = com.SendTo2300_WaveClear(c, ModuleID, 0)
                            If r <> 1 Then Return r
                        End If
                        Return CInt(IIf(com.WaveCollection(Nothing, True), 1, 0))
-                   End Function)
+                   End Function, Sub(s) RaiseEvent SendSoftTrigger_Step3Completed(Me, s))
     End Sub
 #End Region
 
@@ -457,19 +433,11 @@ ErrPart:
     End Function
 
     Public Sub SendAreaData(ByVal Area As List(Of String), ByVal CH As List(Of Integer))
-        Dim t As New Threading.Thread(
-            Sub()
-                Dim CommRes As Object = OpenComm(Nothing)
-                Dim st As Integer = FuncSendSetting(CommRes)
-                CloseComm(CommRes)
-                Dim msg As String = CStr(IIf(st = 1, Res_Class2321.Res_SendAreaOK, CommDriver.GetCommStatusMessage(st)))
-                ModuleSystem.ExecMainThread(New ModuleSystem.Delegate_ArgumentIsInteger(
-                    Sub(s As Integer)
-                        RaiseEvent EventSendingData(Me, New ClassEventSendingDataArgs(msg, s, True))
-                    End Sub), st, False)
-            End Sub)
-        t.IsBackground = True
-        t.Start()
+        RunStep(Function(c) FuncSendSetting(c),
+                Sub(s)
+                    Dim msg As String = CStr(IIf(s = 1, Res_Class2321.Res_SendAreaOK, CommDriver.GetCommStatusMessage(s)))
+                    RaiseEvent EventSendingData(Me, New ClassEventSendingDataArgs(msg, s, True))
+                End Sub)
     End Sub
 
     Private Function GetWaveFolder() As String

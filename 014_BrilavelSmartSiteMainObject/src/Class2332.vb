@@ -127,12 +127,6 @@ Public Class Class2332
         End Get
     End Property
 
-    Private Function VersionForCheck() As Integer
-        Dim v As Integer = Version
-        If v >= 900 Then v -= 700
-        Return v
-    End Function
-
     ''' <summary>V2.3 以降(V9.0 未満)で軽量アラーム拡張</summary>
     Public ReadOnly Property AlarmExtendEnabled() As Boolean
         Get
@@ -159,7 +153,7 @@ Public Class Class2332
 
     Public Sub GetSetting(ByRef r As H2300.ClassRecord, ByRef p As Module2332.ClassPowerXch, ByRef m() As ModuleMeasMember.ClassMeasMemberSetting)
         r = Record.Clone
-        p = CType(ModuleSystem.CloneSerializableObject(PowerXch), Module2332.ClassPowerXch)
+        p = PowerXch.Clone()
         Dim ma(MeasMemberSetting.GetUpperBound(0)) As ModuleMeasMember.ClassMeasMemberSetting
         For i As Integer = 0 To ma.GetUpperBound(0)
             ma(i) = MeasMemberSetting(i).Clone
@@ -170,7 +164,7 @@ Public Class Class2332
     Public Sub SetSetting(ByVal r As H2300.ClassRecord, ByVal p As Module2332.ClassPowerXch, ByVal m() As ModuleMeasMember.ClassMeasMemberSetting, ByVal ModuleID As Integer)
         SetModuleID(ModuleID)
         Record = r.Clone()
-        PowerXch = CType(ModuleSystem.CloneSerializableObject(p), Module2332.ClassPowerXch)
+        PowerXch = p.Clone()
         ReDim MeasMemberSetting(m.GetUpperBound(0))
         For i As Integer = 0 To MeasMemberSetting.GetUpperBound(0)
             MeasMemberSetting(i) = m(i).Clone()

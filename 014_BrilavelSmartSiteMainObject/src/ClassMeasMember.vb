@@ -293,7 +293,7 @@ Public Class ClassMeasMember
 
     Public Shared Function IsMeasValueValid(ByVal v As Single) As Boolean
         ' Single.MaxValue (the initial value), infinities and NaN all fail this test.
-        Return (Math.Abs(v) < 1.0E+15F)
+        Return (Math.Abs(v) < INVALID_AND_INFINITE_VALUE)
     End Function
 
     ''' <summary>
