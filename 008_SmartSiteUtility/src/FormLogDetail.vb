@@ -32,12 +32,7 @@ Public Class FormLogDetail
             .Columns.Add("Result", My.Resources.Res_FormLogDetail.Res_Result)
             .Columns.Add("NGReason", My.Resources.Res_FormLogDetail.Res_NG)
             For Each l As ClassLogData In LogList
-                ' 種別は StrKindItem の範囲外なら番号のまま表示する
-                Dim Kind As String = l.KindForSave.ToString
-                If l.KindForSave >= 0 AndAlso l.KindForSave <= ModuleLogEx.StrKindItem.GetUpperBound(0) Then Kind = ModuleLogEx.StrKindItem(l.KindForSave)
-                .Rows.Add(l.Time.ToString("yyyy-MM-dd HH:mm:ss"), l.LoginUser, Kind, _
-                          IIf(l.ComID > 0, l.ComID, ""), IIf(l.ModuleID > 0, l.ModuleID, ""), _
-                          l.Content, l.ContentDetail, l.Result, l.NGReason)
+                .Rows.Add(l.strTime, l.strLogInUser, l.strKind, l.strComID, l.strModule, l.strContent, l.strContentDetail, l.strResult, l.strNG)
             Next
         End With
         Me.Controls.Add(LogView)
