@@ -22,11 +22,6 @@ namespace PBatteryViewer
         /// <summary>選択中データの表示用情報</summary>
         public BatteryProperty Property { get; private set; }
 
-        public BatteryViewerModel Model
-        {
-            get { return mModel; }
-        }
-
         public string SelectedKey
         {
             get { return mModel.SelectedKey; }

@@ -29,9 +29,9 @@ namespace PBatteryViewer
 
             SplitContainer main = new SplitContainer { Dock = DockStyle.Fill };
             SplitContainer right = new SplitContainer { Dock = DockStyle.Fill, Orientation = Orientation.Horizontal };
-            Host(main.Panel1, DataMgr);
-            Host(right.Panel1, DataViewer);
-            Host(right.Panel2, Information);
+            ControlHelper.HostInPanel(main.Panel1, DataMgr);
+            ControlHelper.HostInPanel(right.Panel1, DataViewer);
+            ControlHelper.HostInPanel(right.Panel2, Information);
             main.Panel2.Controls.Add(right);
             Controls.Add(main);
             // 分割位置は親に合わせた大きさになってから決める
@@ -42,16 +42,6 @@ namespace PBatteryViewer
             {
                 mController.LoadHeaderFile(header_file);
             }
-        }
-
-        /// <summary>DockContent をパネルの中に表示する (ドッキングはしない)</summary>
-        private static void Host(Control parent, DockContent content)
-        {
-            content.TopLevel = false;
-            content.FormBorderStyle = FormBorderStyle.None;
-            content.Dock = DockStyle.Fill;
-            parent.Controls.Add(content);
-            content.Show();
         }
 
         public void AddController(IController controller)

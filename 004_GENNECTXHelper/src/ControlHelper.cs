@@ -18,6 +18,16 @@ namespace GENNECTXHelper
         /// </summary>
         private const int WM_SETREDRAW = 0x0B;
 
+        /// <summary>フォーム (DockContent など) をパネルの中に表示する (ドッキングはしない)</summary>
+        public static void HostInPanel(Control parent, Form content)
+        {
+            content.TopLevel = false;
+            content.FormBorderStyle = FormBorderStyle.None;
+            content.Dock = DockStyle.Fill;
+            parent.Controls.Add(content);
+            content.Show();
+        }
+
         /// <summary>
         /// 指定の<see cref="Control"/>をダブルバッファリング化します。
         /// </summary>

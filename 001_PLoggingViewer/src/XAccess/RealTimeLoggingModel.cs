@@ -201,23 +201,24 @@ namespace PLoggingViewer.XAccess
 
         public string GetTypeString(string type)
         {
-            Dictionary<string, string> dic = GetTypeStringDictionary();
-            return type != null && dic.ContainsKey(type) ? dic[type] : type;
+            return type != null && mDicTypeString.ContainsKey(type) ? mDicTypeString[type] : type;
         }
 
         /// <summary>データ種別 → 表示名</summary>
+        private static readonly Dictionary<string, string> mDicTypeString = new Dictionary<string, string>
+        {
+            { "logging", Resources.Txt_Type_Logging },
+            { "picture_img", Resources.Txt_Type_Image_Picture },
+            { "memo_img", Resources.Txt_Type_Image_Memo },
+            { "waveform_img", Resources.Txt_Type_Image_Waveform },
+            { "general_img", Resources.Txt_Type_Image_General },
+            { "logging_img", Resources.Txt_Type_Image_Logging },
+            { "battery_img", Resources.Txt_Type_Image_Battery },
+        };
+
         public Dictionary<string, string> GetTypeStringDictionary()
         {
-            return new Dictionary<string, string>
-            {
-                { "logging", Resources.Txt_Type_Logging },
-                { "picture_img", Resources.Txt_Type_Image_Picture },
-                { "memo_img", Resources.Txt_Type_Image_Memo },
-                { "waveform_img", Resources.Txt_Type_Image_Waveform },
-                { "general_img", Resources.Txt_Type_Image_General },
-                { "logging_img", Resources.Txt_Type_Image_Logging },
-                { "battery_img", Resources.Txt_Type_Image_Battery },
-            };
+            return mDicTypeString;
         }
 
         #endregion

@@ -2,6 +2,7 @@ using System.Collections.Generic;
 using System.Linq;
 using System.Windows.Forms;
 using BRILAVEL.GENNECT.Communication;
+using GENNECTXHelper;
 using PLoggingViewer.XController;
 using WeifenLuo.WinFormsUI.Docking;
 
@@ -12,7 +13,6 @@ namespace PLoggingViewer.XViews
     /// </summary>
     public class RealTimeLoggingMain : DockContent
     {
-        private readonly RealTimeLoggingMainController mController;
         private readonly Label mLblDataCount = new Label { Dock = DockStyle.Fill, TextAlign = System.Drawing.ContentAlignment.MiddleLeft };
         private readonly BindingSource mBsLoggingEx = new BindingSource();
 
@@ -28,7 +28,6 @@ namespace PLoggingViewer.XViews
 
         public RealTimeLoggingMain(ProductList products, Dictionary<string, object> parameters, FrmViewerEx owner, RealTimeLoggingMainController controller)
         {
-            mController = controller;
             Text = "Logging";
             CloseButtonVisible = false;
 
@@ -47,9 +46,9 @@ namespace PLoggingViewer.XViews
                 for (int row = 0; row < layout.RowCount; row++)
                     layout.RowStyles.Add(row == 3 ? new RowStyle(SizeType.Percent, 100) : row == 4 ? new RowStyle(SizeType.Absolute, 24) : new RowStyle(SizeType.AutoSize));
             }
-            Host(top.Panel1, GraphFrm);
-            Host(top.Panel2, MonitorFrm);
-            Host(main.Panel2, DataListFrm);
+            ControlHelper.HostInPanel(top.Panel1, GraphFrm);
+            ControlHelper.HostInPanel(top.Panel2, MonitorFrm);
+            ControlHelper.HostInPanel(main.Panel2, DataListFrm);
             main.Panel1.Controls.Add(top);
             Controls.Add(main);
             Controls.Add(countPanel);
@@ -61,16 +60,6 @@ namespace PLoggingViewer.XViews
             };
 
             controller.PLoggingViewerMainStartUp(this);
-        }
-
-        /// <summary>DockContent をパネルの中に表示する (ドッキングはしない)</summary>
-        private static void Host(Control parent, DockContent content)
-        {
-            content.TopLevel = false;
-            content.FormBorderStyle = FormBorderStyle.None;
-            content.Dock = DockStyle.Fill;
-            parent.Controls.Add(content);
-            content.Show();
         }
     }
 

@@ -13,7 +13,6 @@ namespace PBatteryViewer.XComponents
     /// </summary>
     public class OutlookGrid : DataGridView
     {
-        private OutlookGridDataSourceColumnDefine mColumnDefine;
         private ArrayList mItems = new ArrayList();
 
         public IOutlookGridGroup GroupTemplate { get; set; }
@@ -26,9 +25,9 @@ namespace PBatteryViewer.XComponents
             RowTemplate = new OutlookGridRow();
         }
 
+        /// <summary>The columns come from the designer; the definition adds nothing to them here.</summary>
         public void InitDgvValid(OutlookGridDataSourceColumnDefine column_define)
         {
-            mColumnDefine = column_define;
         }
 
         /// <summary>Shows these items, one row each.</summary>
