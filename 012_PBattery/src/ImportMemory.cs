@@ -365,7 +365,7 @@ namespace PBattery
 
                     foreach (KeyValuePair<string, Battery> kvp_unit in _unit_dictionary)
                     {
-                        this.WriteBatteryContent(kvp_unit.Key, kvp_unit.Value);
+                        WriteBatteryContent(kvp_unit.Key, kvp_unit.Value);
                     }
 
                 }
@@ -511,7 +511,7 @@ namespace PBattery
         /// </summary>
         /// <param name="file_path"></param>
         /// <param name="battery"></param>
-        private void WriteBatteryContent(string file_path, Battery battery)
+        internal static void WriteBatteryContent(string file_path, Battery battery)
         {
             if (string.IsNullOrEmpty(file_path))
             {

@@ -2,11 +2,9 @@ using System;
 using System.Collections.Generic;
 using System.ComponentModel.Composition;
 using System.IO;
-using System.Text;
 using System.Windows.Forms;
 using BRILAVEL.GENNECT.One.Common.Model;
 using BRILAVEL.GENNECT.One.Common.Utilities;
-using BRILAVEL.GENNECT.One.Common.Utilities.Serializer;
 using PluginContract;
 
 namespace PBattery
@@ -63,13 +61,8 @@ namespace PBattery
                     CommonHeader header;
                     if (!importer.CommonHeaderDictionary.TryGetValue(unit.Key, out header)) { continue; }
                     header.Folder = Guid.NewGuid().ToString();
-                    string dir = Path.Combine(_data_store, header.Folder);
-                    Directory.CreateDirectory(dir);
                     string name = string.Format("{0}_battery_{1}.json", CommonUtility.GetSimpleDateTimeString(DateTime.Now), unit.Value.Memory);
-                    using (StreamWriter sw = new StreamWriter(Path.Combine(dir, name), false, Encoding.UTF8))
-                    {
-                        sw.Write(JsonSerializer.Serialize(unit.Value));
-                    }
+                    ImportMemory.WriteBatteryContent(Path.Combine(_data_store, header.Folder, name), unit.Value);
                     _common_header_list.Add(header);
                 }
             }

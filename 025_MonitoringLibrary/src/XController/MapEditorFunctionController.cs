@@ -47,7 +47,6 @@ namespace MonitoringLibrary.XController
         {
             mProductInfo = productInfo;
             ChannelRepository = repository;
-            IsEdited = true;
             ChannelSelectionReady?.Invoke(this, EventArgs.Empty);
         }
 

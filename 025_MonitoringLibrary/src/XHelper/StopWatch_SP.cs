@@ -1,4 +1,3 @@
-using System;
 using System.Diagnostics;
 
 namespace MonitoringLibrary.XHelper
@@ -9,11 +8,6 @@ namespace MonitoringLibrary.XHelper
     public class StopWatch_SP
     {
         private readonly Stopwatch mStopwatch = new Stopwatch();
-
-        public TimeSpan Elapsed
-        {
-            get { return mStopwatch.Elapsed; }
-        }
 
         public void Start_timer()
         {

@@ -95,7 +95,6 @@ namespace MonitoringLibrary.XViews
 
         private void Execute(ICommand command, Dictionary<string, object> parameter, Action<object> completion = null)
         {
-            mController.IsEdited = true;
             mController.MainController.Execute(command, parameter, completion);
         }
 
