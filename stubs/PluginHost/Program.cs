@@ -123,14 +123,7 @@ namespace PluginHost
             Console.WriteLine("result {0}", ret);
             PrintHeaders(headers);
             PrintMessages(messages);
-            if (args.Length > 3 && headers != null && headers.Count > 0)
-            {
-                List<CommonHeader> all;
-                if (!CommonHeaderUtility.GetHeader(args[3], out all)) all = new List<CommonHeader>();
-                all.AddRange(headers);
-                WriteHeaders(args[3], all);
-                Console.WriteLine("headers written to {0}", args[3]);
-            }
+            if (args.Length > 3) AppendHeaders(args[3], headers);
             return ret > 0 ? 0 : 1;
         }
 
@@ -141,14 +134,7 @@ namespace PluginHost
             int ret = plugin.RunImport(comm, device, store, opt, out headers);
             Console.WriteLine("result {0}", ret);
             PrintHeaders(headers);
-            if (args.Length > 4 && headers != null && headers.Count > 0)
-            {
-                List<CommonHeader> all;
-                if (!CommonHeaderUtility.GetHeader(args[4], out all)) all = new List<CommonHeader>();
-                all.AddRange(headers);
-                WriteHeaders(args[4], all);
-                Console.WriteLine("headers written to {0}", args[4]);
-            }
+            if (args.Length > 4) AppendHeaders(args[4], headers);
             return ret > 0 ? 0 : 1;
         }
 
@@ -210,6 +196,17 @@ namespace PluginHost
         {
             Directory.CreateDirectory(Path.GetDirectoryName(Path.GetFullPath(file)));
             File.WriteAllText(file, JsonSerializer.Serialize(headers));
+        }
+
+        /// <summary>Adds the new headers to those the file holds (if any).</summary>
+        private static void AppendHeaders(string file, List<CommonHeader> headers)
+        {
+            if (headers == null || headers.Count == 0) return;
+            List<CommonHeader> all;
+            if (!CommonHeaderUtility.GetHeader(file, out all)) all = new List<CommonHeader>();
+            all.AddRange(headers);
+            WriteHeaders(file, all);
+            Console.WriteLine("headers written to {0}", file);
         }
 
         private static void PrintHeaders(List<CommonHeader> headers)
