@@ -17,14 +17,7 @@ Public Class SimSystem
     Public ReadOnly VCom As ClassComModule
 
     Public Sub New()
-        ModuleSystem.SetSIMULATION(True)
-        ModuleAppSetting.InitSSUSetting()
-        ClassLogEx.LogStart()
-        ' The two creators 008's SysMain registers.
-        ClassBridge.ComModuleCreator = Function(m, t, id, f) If(t = SysDefine.MODULE_2354, CObj(New Class2354(CType(m, ClassModuleManager), t, id)),
-                                           If(t = SysDefine.MODULE_VCOM, New ClassVirtualComModule(CType(m, ClassModuleManager), t, SysDefine.MODULE_VCOM_COMID),
-                                              CObj(New Class235x(CType(m, ClassModuleManager), t, id))))
-        ClassBridge.MeasModuleCreator = Function(m, t, id, c, f) ModuleHelper.CreateMeasModule(CType(c, ClassComModule), CType(m, ClassModuleManager), t, id, f)
+        StartSim()
         System = New ClassSystemManager("LibFormTest" & Guid.NewGuid().ToString("N").Substring(0, 6), False, Nothing)
         Manager = System.GetModuleManager
         Com = Manager.AddModuleCom(SysDefine.MODULE_2351LAN, Manager.GetRouteTreeNode)

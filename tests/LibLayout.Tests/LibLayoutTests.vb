@@ -16,11 +16,7 @@ Public Class LibLayoutTests
 
     ''' <summary>A module list made under /SIM with a 2351 and a 2306, shown on a panel as FormMDI does.</summary>
     Public Sub New()
-        ModuleSystem.SetSIMULATION(True)
-        ModuleAppSetting.InitSSUSetting()
-        ClassLogEx.LogStart()
-        ClassBridge.ComModuleCreator = Function(mm, t, id, f) New Class235x(DirectCast(mm, ClassModuleManager), t, id)
-        ClassBridge.MeasModuleCreator = Function(mm, t, id, c, f) ModuleHelper.CreateMeasModule(DirectCast(c, ClassComModule), DirectCast(mm, ClassModuleManager), t, id, f)
+        StartSim()
         ClassBridge.MonitorWindowCreator = Function(o, s) New FormMonitor(Current, DirectCast(o, ClassMeasModule), s)
         Sm = New ClassSystemManager("T" & Guid.NewGuid().ToString("N").Substring(0, 8), False, Nothing)
         Dim pic As New PictureBox

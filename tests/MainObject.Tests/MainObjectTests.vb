@@ -15,9 +15,7 @@ Public Class MainObjectTests
 
     <Fact>
     Public Sub SystemManagerWritesAndReadsSystemXml()
-        ModuleSystem.SetSIMULATION(True)
-        ModuleAppSetting.InitSSUSetting()
-        ClassLogEx.LogStart()
+        StartSim()
         Dim name As String = "T" & Guid.NewGuid().ToString("N").Substring(0, 8)
         Dim sm As New ClassSystemManager(name, False, Nothing)
         Dim xml As String = IO.Path.Combine(sm.GetConfigurationPath(False), "System.xml")

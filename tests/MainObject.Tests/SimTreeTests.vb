@@ -20,27 +20,9 @@ End Class
 Public Class SimTreeTests
     Implements IClassFixture(Of DebugValueFile)
 
-    ' The module creators as 008's SysMain hands them to ClassBridge.
-    Private Shared Function ComModuleCreator(ByVal mm As Object, ByVal ModuleType As Integer, ByVal ID As Integer, ByVal fNew As Boolean) As Object
-        Dim m As ClassModuleManager = DirectCast(mm, ClassModuleManager)
-        Select Case ModuleType
-            Case SysDefine.MODULE_2354 : Return New Class2354(m, ModuleType, ID)
-            Case SysDefine.MODULE_HUB : Return New Class_HUB(m, ModuleType, ID)
-            Case 103 : Return New ClassVirtualComModule(m, ModuleType, 90)
-            Case Else : Return New Class235x(m, ModuleType, ID)
-        End Select
-    End Function
-    Private Shared Function MeasModuleCreator(ByVal mm As Object, ByVal ModuleType As Integer, ByVal ID As Integer, ByVal c As Object, ByVal fNew As Boolean) As Object
-        Return ModuleHelper.CreateMeasModule(DirectCast(c, ClassComModule), DirectCast(mm, ClassModuleManager), ModuleType, ID, fNew)
-    End Function
-
     ''' <summary>A new configuration under /SIM holding one 3-channel logger (ComID 1, module 1), saved as the map editor does.</summary>
     Private Shared Function MakeTree() As ClassSystemManager
-        ModuleSystem.SetSIMULATION(True)
-        ModuleAppSetting.InitSSUSetting()
-        ClassLogEx.LogStart()
-        ClassBridge.ComModuleCreator = AddressOf ComModuleCreator
-        ClassBridge.MeasModuleCreator = AddressOf MeasModuleCreator
+        StartSim()
         Dim sm As New ClassSystemManager("T" & Guid.NewGuid().ToString("N").Substring(0, 8), True, Nothing)
         sm.InMapEditor = True
         sm.Close()
