@@ -28,58 +28,21 @@ namespace PGeneralViewer.Tests
             "{\"date\":\"2024/05/01\",\"time\":\"10:05:00\",\"comment\":\"second\",\"results\":[{\"Model\":\"CM4372\",\"instrument\":\"clamp\",\"rf_strength\":\"3\",\"battery_level\":\"2\",\"bg_color\":\"0\",\"segment\":\"4\"," +
             "\"values\":[{\"value\":\"56.78\",\"si\":\"m\",\"unit\":\"A\",\"function\":\"4\",\"mode\":\"0\",\"status1\":\"\",\"status2\":\"\"}]}]}]}";
 
-        private readonly string mBank;
-
-        public PGeneralViewerTests()
-        {
-            mBank = Path.Combine(Path.GetTempPath(), "genviewer-bank-" + Guid.NewGuid().ToString("N"));
-            Directory.CreateDirectory(mBank);
-            Environment.SetEnvironmentVariable("GENNECT_COMMON_DIR", mBank);
-        }
+        private readonly ViewerBank mBank = new ViewerBank();
 
         public void Dispose()
         {
-            Directory.Delete(mBank, true);
+            mBank.Dispose();
         }
 
-        // A data set in the bank (<bank>/<guid>/<file>) and the header file the plug-in hands the viewer.
         private string HeaderFileOf(string type, string file, string content)
         {
-            string folder = Guid.NewGuid().ToString();
-            Directory.CreateDirectory(Path.Combine(mBank, folder));
-            File.WriteAllText(Path.Combine(mBank, folder, file), content);
-            var header = new CommonHeader { Type = type, Folder = folder, Datetime = "2024/05/01 10:00:00", Date = "2024/05/01", Time = "10:00:00", Title = "clamp", Model = new List<string> { "CM4372" } };
-            string path = Path.Combine(mBank, "work", Guid.NewGuid().ToString(), "common_header.json");
-            Directory.CreateDirectory(Path.GetDirectoryName(path));
-            File.WriteAllText(path, JsonSerializer.Serialize(new List<CommonHeader> { header }));
-            return path;
+            return mBank.HeaderFileOf(new CommonHeader { Type = type, Datetime = "2024/05/01 10:00:00", Date = "2024/05/01", Time = "10:00:00", Title = "clamp", Model = new List<string> { "CM4372" } }, file, content);
         }
 
         private static string Text(string name)
         {
             return new ResourceManager("PGeneralViewer.Properties.Resources", typeof(FrmViewer).Assembly).GetString(name);
-        }
-
-        // Runs a call and returns the texts of the message boxes it shows (each closed at once).
-        private static List<string> Dialogs(Action run)
-        {
-            var texts = new List<string>();
-            using (var timer = new Timer { Interval = 200 })
-            {
-                timer.Tick += (s, e) =>
-                {
-                    foreach (Form f in new ArrayList(Application.OpenForms))
-                    {
-                        FieldInfo text = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic | BindingFlags.Instance);
-                        if (text == null) continue;
-                        texts.Add((string)text.GetValue(f));
-                        f.Close();
-                    }
-                };
-                timer.Start();
-                run();
-            }
-            return texts;
         }
 
         [Fact]
@@ -177,7 +140,7 @@ namespace PGeneralViewer.Tests
         {
             string headerFile = HeaderFileOf("logging", "a_logging.json", "{}");
             var viewer = new FrmViewer("ipcsrv_dataviewer", headerFile);
-            List<string> dialogs = Dialogs(() => viewer.Show());
+            List<string> dialogs = ViewerBank.Dialogs(() => viewer.Show());
 
             Assert.Empty(viewer.Controller.Model.DicCommonHeader);
             string text = Assert.Single(dialogs);

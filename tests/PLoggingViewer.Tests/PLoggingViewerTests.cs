@@ -33,31 +33,16 @@ namespace PLoggingViewer.Tests
             "{\"date\":\"2024/05/01\",\"time\":\"09:00:10\",\"channels\":[{\"exp\":\"2.00E+00\",\"value\":\"2.0\",\"si\":\"\",\"unit\":\"A\"}]}," +
             "{\"date\":\"2024/05/01\",\"time\":\"09:00:20\",\"channels\":[{\"exp\":\"3.00E+00\",\"value\":\"3.0\",\"si\":\"\",\"unit\":\"A\"}]}]}";
 
-        private readonly string mBank;
-
-        public PLoggingViewerTests()
-        {
-            mBank = Path.Combine(Path.GetTempPath(), "logviewer-bank-" + Guid.NewGuid().ToString("N"));
-            Directory.CreateDirectory(mBank);
-            Environment.SetEnvironmentVariable("GENNECT_COMMON_DIR", mBank);
-        }
+        private readonly ViewerBank mBank = new ViewerBank();
 
         public void Dispose()
         {
-            Directory.Delete(mBank, true);
+            mBank.Dispose();
         }
 
-        // A data set in the bank (<bank>/<guid>/<file>) and the header file the plug-in hands the viewer.
         private string HeaderFileOf(string type, string file, string content)
         {
-            string folder = Guid.NewGuid().ToString();
-            Directory.CreateDirectory(Path.Combine(mBank, folder));
-            File.WriteAllText(Path.Combine(mBank, folder, file), content);
-            var header = new CommonHeader { Type = type, Folder = folder, Datetime = "2024/05/01 09:00:00", Date = "2024/05/01", Time = "09:00:00", Title = "t", Model = new List<string> { "CM4372" } };
-            string path = Path.Combine(mBank, "work", Guid.NewGuid().ToString(), "common_header.json");
-            Directory.CreateDirectory(Path.GetDirectoryName(path));
-            File.WriteAllText(path, JsonSerializer.Serialize(new List<CommonHeader> { header }));
-            return path;
+            return mBank.HeaderFileOf(new CommonHeader { Type = type, Datetime = "2024/05/01 09:00:00", Date = "2024/05/01", Time = "09:00:00", Title = "t", Model = new List<string> { "CM4372" } }, file, content);
         }
 
         private static RealTimeLoggingMainController ControllerOf(FrmViewerEx viewer)
@@ -78,28 +63,6 @@ namespace PLoggingViewer.Tests
         private static string Text(string name)
         {
             return new ResourceManager("PLoggingViewer.Properties.Resources", typeof(FrmViewerEx).Assembly).GetString(name);
-        }
-
-        // Runs a call and returns the texts of the message boxes it shows (each closed at once).
-        private static List<string> Dialogs(Action run)
-        {
-            var texts = new List<string>();
-            using (var timer = new System.Windows.Forms.Timer { Interval = 200 })
-            {
-                timer.Tick += (s, e) =>
-                {
-                    foreach (Form f in new ArrayList(Application.OpenForms))
-                    {
-                        FieldInfo text = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic | BindingFlags.Instance);
-                        if (text == null) continue;
-                        texts.Add((string)text.GetValue(f));
-                        f.Close();
-                    }
-                };
-                timer.Start();
-                run();
-            }
-            return texts;
         }
 
         [Fact]
@@ -188,7 +151,7 @@ namespace PLoggingViewer.Tests
         {
             string headerFile = HeaderFileOf("general", "a_general.json", "{\"data\":[]}");
             FrmViewerEx viewer = null;
-            List<string> dialogs = Dialogs(() => viewer = new FrmViewerEx("ipcsrv_dataviewer", headerFile));
+            List<string> dialogs = ViewerBank.Dialogs(() => viewer = new FrmViewerEx("ipcsrv_dataviewer", headerFile));
 
             Assert.Empty(ControllerOf(viewer).Model.DicCommonHeader);
             string text = Assert.Single(dialogs);
