@@ -150,20 +150,8 @@ namespace Plugins.Tests
         [Fact]
         public void General_RunViewer_StartsPGeneralViewerWithTheHeaderFile()
         {
-            string exe = Path.Combine(PluginDir(typeof(PGeneral.PViewerGeneral)), "PGeneralViewer.exe");
-            string marker = Path.Combine(mBank, "started");
-            WriteRecorder(exe, marker);
-            try
-            {
-                string header = HeaderFile(AddDataSet("general", "a_general.json", "2024/05/01 10:00:00", GeneralJson));
-                Assert.Empty(Dialogs(() => new PGeneral.PViewerGeneral().RunViewer(header, mBank, "PGeneralViewer.exe", mOpt)));
-
-                Assert.Equal(new[] { exe, "ipcsrv_dataviewer", header, mOpt.Lang }, WaitForLines(marker));
-            }
-            finally
-            {
-                File.Delete(exe);
-            }
+            AssertViewerStartsItsExeWithTheHeaderFile(new PGeneral.PViewerGeneral(), "PGeneralViewer.exe",
+                AddDataSet("general", "a_general.json", "2024/05/01 10:00:00", GeneralJson));
         }
 
         [Fact]
@@ -218,20 +206,8 @@ namespace Plugins.Tests
         [Fact]
         public void Logging_RunViewer_StartsPLoggingViewerWithTheHeaderFile()
         {
-            string exe = Path.Combine(PluginDir(typeof(PLogging.PViewerLogging)), "PLoggingViewer.exe");
-            string marker = Path.Combine(mBank, "started");
-            WriteRecorder(exe, marker);
-            try
-            {
-                string header = HeaderFile(AddDataSet("logging", "a_logging.json", "2024/05/01 09:00:00", LoggingJson));
-                Assert.Empty(Dialogs(() => new PLogging.PViewerLogging().RunViewer(header, mBank, "PLoggingViewer.exe", mOpt)));
-
-                Assert.Equal(new[] { exe, "ipcsrv_dataviewer", header, mOpt.Lang }, WaitForLines(marker));
-            }
-            finally
-            {
-                File.Delete(exe);
-            }
+            AssertViewerStartsItsExeWithTheHeaderFile(new PLogging.PViewerLogging(), "PLoggingViewer.exe",
+                AddDataSet("logging", "a_logging.json", "2024/05/01 09:00:00", LoggingJson));
         }
 
         private static byte[] Png(int width, int height)
@@ -291,6 +267,25 @@ namespace Plugins.Tests
 
             Assert.Equal(new[] { "20240501100000_picture_img_0.jpg", "20240502113000_picture_img_1.jpg" },
                 Directory.GetFiles(mOut).Select(Path.GetFileName).OrderBy(n => n).ToArray());
+        }
+
+        // The viewer plug-in starts its viewer program (here a recorder in the plug-in's folder) with the header file.
+        private void AssertViewerStartsItsExeWithTheHeaderFile(IPViewer viewer, string exeName, CommonHeader data)
+        {
+            string exe = Path.Combine(PluginDir(viewer.GetType()), exeName);
+            string marker = Path.Combine(mBank, "started");
+            WriteRecorder(exe, marker);
+            try
+            {
+                string header = HeaderFile(data);
+                Assert.Empty(Dialogs(() => viewer.RunViewer(header, mBank, exeName, mOpt)));
+
+                Assert.Equal(new[] { exe, "ipcsrv_dataviewer", header, mOpt.Lang }, WaitForLines(marker));
+            }
+            finally
+            {
+                File.Delete(exe);
+            }
         }
 
         // Mono's shell execute opens no document here (it reports a failure even with xdg-open present),
