@@ -131,7 +131,10 @@ namespace PBatteryViewer
         public void AddTrend(int num)
         {
             if (mTrends.IsContainsKeyNumber(num)) { return; }
+            // each trend its own colour: the first of the plot's default colours no trend holds yet
+            IList<OxyPlot.OxyColor> colors = new OxyPlot.PlotModel().DefaultColors;
             BatteryTrend trend = new BatteryTrend { D_Num = num };
+            trend.Color = colors.Where(c => !mTrends.Trends.Any(t => t.Color == c)).DefaultIfEmpty(colors[mTrends.GetCount() % colors.Count]).First();
             mTrends.Add(trend);
             foreach (Battery battery in mModel.DicBatteries.Values)
             {

@@ -72,7 +72,7 @@ namespace PImage
         public int RunExport(List<CommonHeader> _list_common_header, string _target_folder, PCommonOpt _common_opt, out List<PMessagePlugin> _list_message)
         {
             int iRet = 0;
-            _list_message = null;
+            _list_message = new List<PMessagePlugin>();
 
             ImageExporter imgExport = new ImageExporter();
             if (!imgExport.Export(_target_folder, _list_common_header, ref _list_message

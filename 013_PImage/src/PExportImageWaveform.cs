@@ -50,7 +50,7 @@ namespace PImage
         public int RunExport(List<CommonHeader> _list_common_header, string _target_folder, PCommonOpt _common_opt, out List<PMessagePlugin> _list_message)
         {
             int ret = 0;
-            _list_message = null;
+            _list_message = new List<PMessagePlugin>();
 
             ImageExporter exporter = new ImageExporter();
             if (!exporter.Export(_target_folder, _list_common_header, ref _list_message,"waveform_img"))

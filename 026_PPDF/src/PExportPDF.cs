@@ -60,7 +60,7 @@ namespace PPDF
         public int RunExport(List<CommonHeader> _list_common_header, String _target_folder, PluginContract.PCommonOpt _common_opt, out List<PMessagePlugin> _list_message)
         {
             int result = 0;
-            _list_message = null;
+            _list_message = new List<PMessagePlugin>();
 
 
             PdfExporter exporter = new PdfExporter();

@@ -2,10 +2,10 @@
 # Stand-in for the BT3554 battery tester on its USB virtual COM port: a pseudo-terminal whose
 # slave is linked at the path given, answering the commands of 012 PBattery (ImportMemory,
 # DeleteMemory, SetClock, ImportThresh). Its memory, clock and threshold tables are a JSON state
-# file that it reads at start and writes back after each change:
+# file that it reads at start and writes back after each change (values as the device's codes, as 012 decodes them):
 #   {"serial": "...", "version": "V1.00", "clock": "",
 #    "memory": {"A": [{"date": "2024-05-01", "time": "10:20:30", "r_range": 0, "r": 1234,
-#                      "v_range": 0, "v": 3800, "t": 250, "unit_t": 0, "judge": 1}, ...], ...},
+#                      "v_range": 0, "v": 13800, "t": 700, "unit_t": 0, "judge": 1}, ...], ...},
 #    "thresholds": {"1": {"r_range": 0, "r_w": 1500, "r_f": 2000, "v_range": 0, "v_w": 3000}, ...}}
 # Text replies end with CRLF; binary replies are the record bytes followed by CRLF.
 # usage: bt3554_standin.py <link path> <state.json>

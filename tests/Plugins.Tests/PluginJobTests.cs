@@ -21,7 +21,7 @@ using Xunit;
 
 namespace Plugins.Tests
 {
-    public class PluginJobTests : IDisposable
+    public partial class PluginJobTests : IDisposable
     {
         private const string GeneralJson = "{\"data\":[{\"date\":\"2024/05/01\",\"time\":\"10:00:00\",\"comment\":\"c1\",\"results\":[{\"Model\":\"CM4372\",\"instrument\":\"clamp\"," +
             "\"rf_strength\":\"3\",\"battery_level\":\"2\",\"bg_color\":\"0\",\"segment\":\"4\",\"values\":[{\"value\":\"12.34\",\"si\":\"m\",\"unit\":\"A\",\"function\":\"4\",\"mode\":\"0\",\"status1\":\"\",\"status2\":\"\"}]}]}]}";
@@ -200,7 +200,7 @@ namespace Plugins.Tests
             Assert.False(File.Exists(target));
             Assert.Equal(EPMessageType.Alert, message.MessageType);
             Assert.Equal("ロガー", message.Title);
-            Assert.Equal("{0} は存在しません。", message.Message);
+            Assert.Equal("データ ファイルの作成に失敗しました。", message.Message);
         }
 
         [Fact]

@@ -59,7 +59,7 @@ namespace PLogging.Properties {
         }
         
         /// <summary>
-        ///   {0} は存在しません。を探します。
+        ///   データ ファイルの作成に失敗しました。を探します。
         /// </summary>
         internal static string Msg_Error_DataFileNotCreated {
             get {
