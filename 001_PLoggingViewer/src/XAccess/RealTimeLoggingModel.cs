@@ -173,19 +173,19 @@ namespace PLoggingViewer.XAccess
 
         public void CheckedOnlyOneChMeasDataVisible()
         {
-            foreach (UCOneCHMeasData channel in MonitorChannels()) channel.Visible = channel.IsGraphDisp;
+            foreach (UCOneCHMeasData channel in MonitorChannels()) channel.IsVisible = channel.IsGraphDisp;
         }
 
         public void AllOneChMeasDataVisible()
         {
-            foreach (UCOneCHMeasData channel in MonitorChannels()) channel.Visible = true;
+            foreach (UCOneCHMeasData channel in MonitorChannels()) channel.IsVisible = true;
         }
 
         public void FilterTextMeasDataVisible(string filterText)
         {
             foreach (UCOneCHMeasData channel in MonitorChannels())
             {
-                if (!(channel.ChItemName ?? "").Contains(filterText)) channel.Visible = false;
+                if (!(channel.ChItemName ?? "").Contains(filterText)) channel.IsVisible = false;
             }
         }
 

@@ -55,6 +55,7 @@ namespace PLoggingViewer.XViews
         /// <summary>種別でまとめて日時順に並べ、キーの行を選ぶ (そのデータが未読込なら読み込む)</summary>
         public void UpdateDgv(string str_key)
         {
+            string loadedKey = mLoadedKey;
             SubscriveOrDesubscribeSelectionEvent(false);
             dgvDataMgr.GroupTemplate.Column = dgvDataMgr.Columns["Col_DB_Type"];
             dgvDataMgr.Sort(new CommonHeaderComparer());
@@ -65,6 +66,8 @@ namespace PLoggingViewer.XViews
             }
             SubscriveOrDesubscribeSelectionEvent(true);
             DgvDataMgr_SelectionChanged(dgvDataMgr, EventArgs.Empty);
+            // 読み込みが始まらなかった (ドロップで何も加わらなかったなど): 操作できる状態に戻す
+            if (mLoadedKey == loadedKey) { lblIndicator.Visible = false; mController.View.Enabled = true; }
         }
 
         public string GetUuidKey(DataGridViewRow row)
