@@ -575,6 +575,7 @@ Partial Public Class FormMDI
 
             ' Handlers are attached before StartMonitor so nothing raised on start is missed.
             AddMonitorEventHandler()
+            If mMonitorBuffer IsNot Nothing Then mMonitorBuffer.StartWatchAlarm(If(mController.IntervalMs > 0, mController.GetInterval(), mMonitorBuffer.Interval), 8, 0)
             SystemManager.StartMonitor()
 
         Else
@@ -585,6 +586,7 @@ Partial Public Class FormMDI
             ' The button stays disabled while stopping; MonitorStopped enables it again.
             ToolBar1.Buttons("BUTTON_MON").Enabled = False
             SystemManager.StopMonitor()
+            If mMonitorBuffer IsNot Nothing Then mMonitorBuffer.StopWatchAlarm()
             mMainController.Execute(mMainController.CommandStopMonitor, New Dictionary(Of String, Object), Nothing)
             '20140930 モニタリング処理の中でエラー発生時に呼ばれる処理
             RemoveMonitorEventHandler()
@@ -612,6 +614,7 @@ Partial Public Class FormMDI
         'IPC Guid電文送受中継サービスの起動
         mDispatcher = New Dispatcher(GennectGlobalVariable.AppFriendlyName, GennectGlobalVariable.IpcGuidReceiver)
         mDispatcher.Start()
+        mMonitorBuffer = New ClassFuncMonitorBuffer(GennectGlobalVariable.DataRootDir, GennectGlobalVariable.AppFriendlyName, mDispatcher, mDispatcherId)
     End Sub
 
     Private Sub InitializeRTLoggingController(ByRef mainController As MonitoringLibrary.XController.MainViewController)
@@ -630,6 +633,7 @@ Partial Public Class FormMDI
 
     Private Sub QmeasCompletedInternal(ByVal _parameter As Dictionary(Of String, Object))
         Dim listM As List(Of Dictionary(Of String, Object)) = DirectCast(_parameter("QmeasCompletedEventArgs"), BRILAVEL.GENNECT.Communication.QmeasCompletedEventArgs).Qmeas
+        If mMonitorBuffer IsNot Nothing Then mMonitorBuffer.AddBuffer(DirectCast(_parameter("QmeasCompletedEventArgs"), BRILAVEL.GENNECT.Communication.QmeasCompletedEventArgs), mController.GetTimeResolution())
 
 
         'SystemManagerのmodel,serial,chは全部modID.chIndexは決まり
@@ -739,6 +743,7 @@ Partial Public Class FormMDI
 
     Private Sub AlarmOccured(ByVal sender As Brilavel.SmartSite.MainObject.ClassAlarmManager, _
                             ByVal AlarmList() As Brilavel.SmartSite.MainObject.ClassAlarmData)
+        If mMonitorBuffer IsNot Nothing Then mMonitorBuffer.TriggerBuffer(AlarmList)
     End Sub
     Private Sub ActionRecord()
         If AllControlDisable = True Then Return

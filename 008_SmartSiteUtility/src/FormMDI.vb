@@ -119,6 +119,11 @@ Partial Public Class FormMDI
     ''' </summary>
     ''' <remarks></remarks>
     Private mDispatcher As Dispatcher
+    ''' <summary>
+    ''' アラーム時のモニタ値をロギングデータにしてIPCで通知(IPC起動時のみ)
+    ''' </summary>
+    ''' <remarks></remarks>
+    Private mMonitorBuffer As ClassFuncMonitorBuffer
 
     ''' <summary>
     ''' フォーム終了処理中(終了時にGennect*コンポーネントをnothing)
