@@ -327,11 +327,12 @@ Public MustInherit Class ClassComModule
         Hcom = Nothing
     End Sub
     ''' <summary>
-    ''' Feeds a result through analysis without invoking the monitor callback or raising
-    ''' MonitorCompleted.
+    ''' Feeds a result through analysis and raises MonitorCompleted, without invoking the monitor
+    ''' callback.
     ''' </summary>
     Public Sub MonitorSetValue(ByVal Args As Object, ByVal CommStatus As Integer)
         MonitorAnalyze(Args, CommStatus)
+        RaiseEventMonitorCompleted()
     End Sub
 
 #End Region

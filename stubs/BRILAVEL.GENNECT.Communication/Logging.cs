@@ -160,7 +160,7 @@ namespace BRILAVEL.GENNECT.Communication
         /// <summary>Measures every channel parameter.Count times and reports the longest round.</summary>
         public void StartTest(ProductList products, LoggingTestParameter parameter, LoggingConst.MeasurementValueType valueType, int connectTimeout, int receiveTimeout)
         {
-            bool success = products.Products.Count > 0;
+            bool success = true;
             long delay = 0;
             foreach (ProductBase product in products.Products)
             {
