@@ -35,7 +35,9 @@ Partial Public Class MainWindowTests
         mm.SaveMapSetting()
         sm.SaveSetting()
         sm.InMapEditor = False
-        sm.Open()
+        Main.Form.ChangeModuleList(Name)                            ' the list loaded from its files, as at a start
+        Main.Pump(Function() Main.System IsNot Nothing AndAlso Main.System IsNot sm)
+        sm = Main.System
 
         Dim Until As Date = Now.AddSeconds(20)
         Dim Answer As New Timer With {.Interval = 100}
