@@ -395,21 +395,25 @@ namespace MonitoringLibrary.XController
         {
             m_stopwatch.Lap_time("QMeasureスタート");//10s
             m_products = (ProductList)arg;
-            int intervalMonitorMs = int.Parse(this.m_loggingConfiguration["intervalMonitorMs"].ToString());
+            // LAN instruments or not, the logging tick also feeds the PC's own modules (FormMDI QmeasCompleted)
+            {
 
-            // ロギングのインターバルをローカル変数に保存しておく（投げたオブジェクトがそのまま帰ってくるとは限らないため）
-            this.m_intervalMs = int.Parse(this.m_loggingConfiguration["intervalMs"].ToString());
-            this.m_duration = TimeSpan.Parse(this.m_loggingConfiguration["duration"].ToString());
-            this.m_divisionCount = int.Parse(this.m_loggingConfiguration["devideCount"].ToString());
-            this.m_connectTimeout = int.Parse(this.m_loggingConfiguration["timeoutConnect"].ToString());
-            this.m_receiveTimeout = int.Parse(this.m_loggingConfiguration["timeoutReceive"].ToString());
+                int intervalMonitorMs = int.Parse(this.m_loggingConfiguration["intervalMonitorMs"].ToString());
 
-            this.m_logging = new Logging(this.m_intervalMs, intervalMonitorMs, this.m_duration, this.m_divisionCount);
-            this.m_logging.QmeasCompleted += this.M_logging_QmeasCompleted;
-            this.m_logging.StartupLoggingCompleted += this.M_logging_StartupLoggingComeleted;
-            this.m_logging.StopLoggingComeleted += this.M_logging_StopLoggingComeleted;
+                // ロギングのインターバルをローカル変数に保存しておく（投げたオブジェクトがそのまま帰ってくるとは限らないため）
+                this.m_intervalMs = int.Parse(this.m_loggingConfiguration["intervalMs"].ToString());
+                this.m_duration = TimeSpan.Parse(this.m_loggingConfiguration["duration"].ToString());
+                this.m_divisionCount = int.Parse(this.m_loggingConfiguration["devideCount"].ToString());
+                this.m_connectTimeout = int.Parse(this.m_loggingConfiguration["timeoutConnect"].ToString());
+                this.m_receiveTimeout = int.Parse(this.m_loggingConfiguration["timeoutReceive"].ToString());
 
-            this.m_logging.Start(this.m_products, LoggingConst.MeasurementValueType.Format, this.m_connectTimeout, this.m_receiveTimeout);
+                this.m_logging = new Logging(this.m_intervalMs, intervalMonitorMs, this.m_duration, this.m_divisionCount);
+                this.m_logging.QmeasCompleted += this.M_logging_QmeasCompleted;
+                this.m_logging.StartupLoggingCompleted += this.M_logging_StartupLoggingComeleted;
+                this.m_logging.StopLoggingComeleted += this.M_logging_StopLoggingComeleted;
+
+                this.m_logging.Start(this.m_products, LoggingConst.MeasurementValueType.Format, this.m_connectTimeout, this.m_receiveTimeout);
+            }
         }
 
         private DateTime m_QmeasAddLogingExDateTime = DateTime.MinValue;
