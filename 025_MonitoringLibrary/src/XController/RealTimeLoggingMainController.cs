@@ -395,7 +395,7 @@ namespace MonitoringLibrary.XController
         {
             m_stopwatch.Lap_time("QMeasureスタート");//10s
             m_products = (ProductList)arg;
-            if (m_products.Products.Count >= 1)
+            // LAN instruments or not, the logging tick also feeds the PC's own modules (FormMDI QmeasCompleted)
             {
 
                 int intervalMonitorMs = int.Parse(this.m_loggingConfiguration["intervalMonitorMs"].ToString());
