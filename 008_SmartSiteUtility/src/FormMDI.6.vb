@@ -369,6 +369,7 @@ Partial Public Class FormMDI
             Me.Size = prevFormSize
             Me.Location = prevFormLocation
             SetFullScreenVisible(True)
+            SetVisibleDependentUponManageMode()
             If isListVisible Then
                 ActionShowList()
             End If
@@ -725,6 +726,7 @@ Partial Public Class FormMDI
             Menu.MenuItems(k).Visible = MenuVisible(k)
         Next
         MenuVisible = Nothing
+        SetVisibleDependentUponManageMode()
 
 
         ToolBar1.Visible = True
