@@ -118,7 +118,7 @@ Public Module Module2354Bin
     End Function
 
     Private Function GetFileName(ByVal strPath As String) As String
-        Dim strParts As String() = Split(strPath, "\")
+        Dim strParts As String() = strPath.Split("\"c, "/"c)
         If strParts.Length < 2 Then Return ("")
         Return (strParts(strParts.Length - 1))
     End Function
@@ -140,7 +140,7 @@ Public Module Module2354Bin
     'ComID  = 0~99
     'Month = 1～12
     'Day =1~31
-    '"Y2013_01\D02_00_01.bin"
+    '"Y2013_01\D02_00_01.BIN"
     Public Function GetDataFileName(ByVal ComID As Integer, _
                                     ByVal ModuleID As Integer, _
                                     ByVal time2300 As Integer, _
@@ -161,7 +161,7 @@ Public Module Module2354Bin
             If fCsvFile Then
                 sb.Append(".csv")
             Else
-                sb.Append(".bin")
+                sb.Append(".BIN")
             End If
 
 
