@@ -535,6 +535,16 @@ ERROR_EXIT:
 
         ComCol.DataSource = dt
     End Sub
+
+    ' Under Mono the item picked in the combo column never reaches the cell's Value, which
+    ' CheckSetting and SaveSetting read, so the pick is written to the cell when it is committed.
+    Private Sub DataGridView1_EditingControlShowing(ByVal sender As Object, ByVal e As DataGridViewEditingControlShowingEventArgs) Handles DataGridView1.EditingControlShowing
+        RemoveHandler CType(e.Control, ComboBox).SelectionChangeCommitted, AddressOf MemberCombo_SelectionChangeCommitted
+        AddHandler CType(e.Control, ComboBox).SelectionChangeCommitted, AddressOf MemberCombo_SelectionChangeCommitted
+    End Sub
+    Private Sub MemberCombo_SelectionChangeCommitted(ByVal sender As Object, ByVal e As EventArgs)
+        DataGridView1.CurrentCell.Value = CType(sender, ComboBox).SelectedValue
+    End Sub
 #End Region
 
 #End Region 'GUI設定関係

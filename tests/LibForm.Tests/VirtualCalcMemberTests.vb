@@ -1,0 +1,68 @@
+Imports Brilavel.SmartSite.Lib
+Imports Brilavel.SmartSite.LibForm
+Imports Brilavel.SmartSite.MainObject
+Imports Xunit
+
+' The dialog tests answer every open message box, so they must not run alongside each other.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>The virtual calc module's dialog with a measurement item picked from the identifier grid's drop-down.</summary>
+Public Class VirtualCalcMemberTests
+    Implements IClassFixture(Of SimSystem)
+
+    Private ReadOnly Sim As SimSystem
+
+    Public Sub New(ByVal a_Sim As SimSystem)
+        Sim = a_Sim
+    End Sub
+
+    Private Shared Function Grid(ByVal f As Form) As DataGridView
+        Return CType(f.Controls.Find("DataGridView1", True)(0), DataGridView)
+    End Function
+
+    <Fact>
+    Public Sub PickedMemberIsSavedAndKeptOnReopen()
+        Dim src As ClassMeasModule = Sim.AddMeas(SysDefine.MODULE_2301, Sim.Com)
+        Dim m As ClassVirtualCalcModule = CType(Sim.AddMeas(SysDefine.MODULE_CALC, Sim.VCom), ClassVirtualCalcModule)
+        Dim Texts As New List(Of String)
+        Dim Answer As New Timer With {.Interval = 50}
+        AddHandler Answer.Tick, Sub()
+                                    For Each o As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) x.GetType().Name.Contains("MessageBox")).ToArray()
+                                        Texts.Add(CStr(o.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(o)))
+                                        o.Close()
+                                    Next
+                                End Sub
+        Answer.Start()
+        Dim Picked As Object
+        Using f As New FormVirtualCalcModule(m, False)
+            f.Show()
+            CType(f.Controls.Find("CheckUse", True)(0), CheckBox).Checked = True
+            f.Controls.Find("TextBox1", True)(0).Text = "(M1+4)*2"
+            ' M1's drop-down: the 2301's first channel picked from the list, then Return.
+            Dim g As DataGridView = Grid(f)
+            g.CurrentCell = g.Rows(0).Cells(1)
+            g.BeginEdit(True)
+            Dim cb As ComboBox = CType(g.EditingControl, ComboBox)
+            cb.SelectedIndex = cb.FindStringExact(src.MeasMember(0).FullName)
+            ' Mono's drop-down list commits a click this way.
+            GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(cb, {EventArgs.Empty})
+            Picked = cb.SelectedValue
+            g.EndEdit()
+            CType(f.Controls.Find("ButOK", True)(0), Button).PerformClick()
+            Application.DoEvents()
+            Assert.Equal(New String() {}, Texts.ToArray())
+            Assert.Equal(DialogResult.OK, f.DialogResult)
+        End Using
+        Assert.True(m.LoadFile())
+        Dim c As ModuleCALC.ClassSettingCALC = Nothing, s() As ModuleMeasMember.ClassMeasMemberSetting = Nothing
+        m.GetSetting(c, s)
+        Assert.Equal("(M1+4)*2", c.CH(0).CalcExpression)
+        Assert.Equal(SysDefine.MakeMeasMemberSaveLoad(src.MeasMember(0)), c.CH(0).CHSettingCALCModule(0))
+        Using f As New FormVirtualCalcModule(m, False)
+            f.Show()
+            Assert.Equal(Picked, Grid(f).Rows(0).Cells(1).Value)
+        End Using
+        Answer.Dispose()
+    End Sub
+
+End Class
