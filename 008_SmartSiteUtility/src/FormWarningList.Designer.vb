@@ -76,7 +76,7 @@ Partial Class FormWarningList
         DataGridViewCellStyle15.SelectionBackColor = System.Drawing.Color.White
         DataGridViewCellStyle15.SelectionForeColor = System.Drawing.Color.Black
         Me.WarningView.RowsDefaultCellStyle = DataGridViewCellStyle15
-        Me.WarningView.RowTemplate.Height = 18
+        Me.WarningView.RowTemplate.Height = 19
         Me.WarningView.RowTemplate.ReadOnly = True
         Me.WarningView.RowTemplate.Resizable = System.Windows.Forms.DataGridViewTriState.[False]
         Me.WarningView.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect
