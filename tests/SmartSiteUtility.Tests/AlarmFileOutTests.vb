@@ -11,13 +11,9 @@ Partial Public Class MainWindowTests
     ''' </summary>
     <Fact>
     Public Sub AlarmFileOutWritesOneRowPerAlarmUnderItsHeader()
-        Dim Before As String = Main.System.GetConfigurationName()
-        Dim Name As String = "A" & Guid.NewGuid().ToString("N").Substring(0, 6)
-        Main.Answers.Enqueue(Name)
-        Main.Menu("MenuFileNew").PerformClick()
-        Main.Pump(Function() Main.System.GetConfigurationName() = Name)
+        Dim Before As String = Main.NewList("A")
         Main.MakeTree()
-        Dim Csv As String = Path.Combine(Path.GetTempPath(), Name & ".csv")
+        Dim Csv As String = Path.Combine(Path.GetTempPath(), Main.System.GetConfigurationName() & ".csv")
         Try
             Dim am As ClassAlarmManager = Main.System.GetAlarmManager()
             Dim m As ClassMeasModule = Main.System.GetAllMeasModule()(0)
@@ -35,10 +31,7 @@ Partial Public Class MainWindowTests
             Assert.All(Lines, Sub(l) Assert.Equal(Lines(0).Split(","c).Length, l.Split(","c).Length))
         Finally
             File.Delete(Csv)
-            Dim Dir As String = Main.System.GetConfigurationPath(False)
-            Main.Form.ChangeModuleList(Before)
-            Main.Pump(Function() Main.System IsNot Nothing AndAlso Main.System.GetConfigurationName() = Before)
-            IO.Directory.Delete(Dir, True)
+            Main.RestoreList(Before)
         End Try
     End Sub
 

@@ -30,35 +30,16 @@ Partial Public Class MainWindowTests
         Server.Start()
         Settings_BrilavelCommunicationLib.Default.ScanAddresses = "127.0.0.1"
         Settings_BrilavelCommunicationLib.Default.jsonPortDefine = "{""ports"":[{""model"":""LR8450"",""port"":" & Server.Port & "}]}"
-        Dim Before As String = Main.System.GetConfigurationName()
-        Dim Name As String = "G" & Guid.NewGuid().ToString("N").Substring(0, 6)
-        Main.Answers.Enqueue(Name)
-        Main.Menu("MenuFileNew").PerformClick()
-        Main.Pump(Function() Main.System.GetConfigurationName() = Name)
+        Dim Before As String = Main.NewList("G")
 
         ' The map editor adds the instrument (search, connect, tick its channel, close); the monitoring start and stop dialogs get OK.
-        Dim Stage As Integer = 0
-        Dim Until As Date = Now.AddSeconds(40)
+        Dim Editor As Timer = Main.DriveMapEditor()
         Dim Dialogs As New Timer With {.Interval = 100}
         AddHandler Dialogs.Tick, Sub()
                                      For Each d As Form In Application.OpenForms.OfType(Of Form)().Where(Function(x) TypeOf x Is StartMonitorFrm OrElse TypeOf x Is MonitoringLibrary.MessageBoxWithCheckbox).ToArray()
                                          Dim Ok As Button = CType(d.AcceptButton, Button)
                                          If Ok.Enabled Then d.BeginInvoke(New Action(AddressOf Ok.PerformClick))
                                      Next
-                                     Dim f As MapEditorFunctionFrm = Application.OpenForms.OfType(Of MapEditorFunctionFrm)().FirstOrDefault()
-                                     If f Is Nothing Then Return
-                                     Dim Click As Action(Of String) = Sub(t) f.BeginInvoke(New Action(AddressOf f.Controls.OfType(Of Button)().First(Function(b) b.Text = t).PerformClick))
-                                     Dim Channels As CheckedListBox = f.Controls.OfType(Of CheckedListBox)().First()
-                                     If Stage = 0 Then
-                                         Click("Search") : Stage = 1
-                                     ElseIf Stage = 1 AndAlso f.Controls.OfType(Of DataGridView)().First().Rows.Count > 0 Then
-                                         Click("Connect") : Stage = 2
-                                     ElseIf (Stage = 2 AndAlso Channels.Items.Count > 0 AndAlso Channels.Enabled) OrElse (Stage < 3 AndAlso Now > Until) Then
-                                         For i As Integer = 0 To Channels.Items.Count - 1
-                                             Channels.SetItemChecked(i, True)
-                                         Next
-                                         Click("Close") : Stage = 3
-                                     End If
                                  End Sub
         Dialogs.Start()
         Main.Menu("MenuFileMap").PerformClick()
@@ -78,15 +59,13 @@ Partial Public Class MainWindowTests
             Assert.True(File.Exists(Path.Combine(Root, Folder, "logging.json")))
         Finally
             Dialogs.Dispose()
+            Editor.Dispose()
             Server.Stop()
             Host.Stop()
             GennectGlobalVariable.IpcGuidReceiver = Nothing
             GennectGlobalVariable.DataRootDir = Nothing
             Environment.SetEnvironmentVariable("GENNECT_IPC_PORT", Nothing)
-            Dim Dir As String = Main.System.GetConfigurationPath(False)
-            Main.Form.ChangeModuleList(Before)
-            Main.Pump(Function() Main.System IsNot Nothing AndAlso Main.System.GetConfigurationName() = Before)
-            IO.Directory.Delete(Dir, True)
+            Main.RestoreList(Before)
             If Directory.Exists(Root) Then Directory.Delete(Root, True)
         End Try
     End Sub

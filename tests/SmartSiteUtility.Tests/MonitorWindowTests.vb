@@ -13,10 +13,7 @@ Partial Public Class MainWindowTests
     Public Sub MonitorWindowOfA2331ShowsItsReadings()
         ' The window maker SysMain.Main hands to ClassBridge.
         ClassBridge.MonitorWindowCreator = CType([Delegate].CreateDelegate(GetType(ClassBridge.DelegateMonitorWindowCreator), GetType(FormMDI).Assembly.GetType("SmartSiteUtility.SysMain").GetMethod("MonitorWindowCreator", BindingFlags.NonPublic Or BindingFlags.Static)), ClassBridge.DelegateMonitorWindowCreator)
-        Dim Name As String = "W" & Guid.NewGuid().ToString("N").Substring(0, 6)
-        Main.Answers.Enqueue(Name)
-        Main.Menu("MenuFileNew").PerformClick()
-        Main.Pump(Function() Main.System.GetConfigurationName() = Name)
+        Main.NewList("W")
         Dim sm As ClassSystemManager = Main.System
         sm.InMapEditor = True
         sm.Close()

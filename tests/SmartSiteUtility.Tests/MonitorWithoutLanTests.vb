@@ -12,11 +12,7 @@ Partial Public Class MainWindowTests
     ''' </summary>
     <Fact>
     Public Sub MonitoringStartsOnAListWithoutLanInstruments()
-        Dim Before As String = Main.System.GetConfigurationName()
-        Dim Name As String = "N" & Guid.NewGuid().ToString("N").Substring(0, 6)
-        Main.Answers.Enqueue(Name)
-        Main.Menu("MenuFileNew").PerformClick()
-        Main.Pump(Function() Main.System.GetConfigurationName() = Name)
+        Dim Before As String = Main.NewList("N")
         Dim sm As ClassSystemManager = Main.System
         sm.InMapEditor = True
         sm.Close()
@@ -35,7 +31,7 @@ Partial Public Class MainWindowTests
         mm.SaveMapSetting()
         sm.SaveSetting()
         sm.InMapEditor = False
-        Main.Form.ChangeModuleList(Name)                            ' the list loaded from its files, as at a start
+        Main.Form.ChangeModuleList(sm.GetConfigurationName())      ' the list loaded from its files, as at a start
         Main.Pump(Function() Main.System IsNot Nothing AndAlso Main.System IsNot sm)
         sm = Main.System
 
@@ -62,10 +58,7 @@ Partial Public Class MainWindowTests
             Assert.True(ClassMeasMember.IsMeasValueValid(m1Value))   ' the 2301's simulated reading
             Assert.Equal((m1Value + 4) * 2, ResultValue, 3)
         Finally
-            Dim Dir As String = sm.GetConfigurationPath(False)
-            Main.Form.ChangeModuleList(Before)
-            Main.Pump(Function() Main.System IsNot Nothing AndAlso Main.System.GetConfigurationName() = Before)
-            IO.Directory.Delete(Dir, True)
+            Main.RestoreList(Before)
         End Try
     End Sub
 

@@ -3,6 +3,7 @@ Imports System.Reflection
 Imports Brilavel.SmartSite.Lib
 Imports Brilavel.SmartSite.LibBridge
 Imports Brilavel.SmartSite.MainObject
+Imports MonitoringLibrary.XViews
 Imports SmartSiteUtility
 Imports Xunit
 
@@ -74,6 +75,52 @@ Public Class MainWindow
         sm.InMapEditor = False
         sm.Open()
     End Sub
+
+    ''' <summary>File > New list with a new name made from Prefix; returns the name of the list it leaves.</summary>
+    Public Function NewList(ByVal Prefix As String) As String
+        Dim Before As String = System.GetConfigurationName()
+        Dim Name As String = Prefix & Guid.NewGuid().ToString("N").Substring(0, 6)
+        Answers.Enqueue(Name)
+        Menu("MenuFileNew").PerformClick()
+        Pump(Function() System.GetConfigurationName() = Name)
+        Return Before
+    End Function
+
+    ''' <summary>Goes back to the list Before and deletes the folder of the list it leaves.</summary>
+    Public Sub RestoreList(ByVal Before As String)
+        Dim Dir As String = System.GetConfigurationPath(False)
+        Form.ChangeModuleList(Before)
+        Pump(Function() System IsNot Nothing AndAlso System.GetConfigurationName() = Before)
+        Directory.Delete(Dir, True)
+    End Sub
+
+    ''' <summary>
+    ''' A started timer that drives the modal map editor once it opens: search, connect the first instrument found,
+    ''' tick all its channels (after 40 s, whatever is there) and close; the fixture answers its "save?" with Yes.
+    ''' </summary>
+    Public Function DriveMapEditor() As Timer
+        Dim Stage As Integer = 0
+        Dim Until As Date = Now.AddSeconds(40)
+        Dim Editor As New Timer With {.Interval = 100}
+        AddHandler Editor.Tick, Sub()
+                                    Dim f As MapEditorFunctionFrm = Application.OpenForms.OfType(Of MapEditorFunctionFrm)().FirstOrDefault()
+                                    If f Is Nothing Then Return
+                                    Dim Click As Action(Of String) = Sub(t) f.BeginInvoke(New Action(AddressOf f.Controls.OfType(Of Button)().First(Function(b) b.Text = t).PerformClick))
+                                    Dim Channels As CheckedListBox = f.Controls.OfType(Of CheckedListBox)().First()
+                                    If Stage = 0 Then
+                                        Click("Search") : Stage = 1
+                                    ElseIf Stage = 1 AndAlso f.Controls.OfType(Of DataGridView)().First().Rows.Count > 0 Then
+                                        Click("Connect") : Stage = 2
+                                    ElseIf (Stage = 2 AndAlso Channels.Items.Count > 0 AndAlso Channels.Enabled) OrElse (Stage < 3 AndAlso Now > Until) Then
+                                        For i As Integer = 0 To Channels.Items.Count - 1
+                                            Channels.SetItemChecked(i, True)
+                                        Next
+                                        Click("Close") : Stage = 3
+                                    End If
+                                End Sub
+        Editor.Start()
+        Return Editor
+    End Function
 
     Public Function Find(Of T As Control)(ByVal f As Control, ByVal Name As String) As T
         Return CType(f.Controls.Find(Name, True)(0), T)
