@@ -3,6 +3,9 @@ Imports System.Reflection
 Imports System.Resources
 Imports Xunit
 
+' One test at a time: Mono 6.8 crashed (SIGSEGV) with these classes reading their resources on parallel threads.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ' Each class below sits in the namespace of a calling part and names the resource classes as that
 ' part's code does, so these tests bind exactly like the callers.
 
