@@ -1,18 +1,13 @@
 using System;
-using System.Collections.Generic;
 using System.Data;
 using System.Linq;
-using System.Reflection;
-using System.Threading;
 using System.Windows.Forms;
-using BRILAVEL.GENNECT.One.Common.Model;
-using PLoggingViewer.XController;
 using PLoggingViewer.XViews;
 using Xunit;
 
 namespace PLoggingViewer.Tests
 {
-    public class MonitorFilterAndDropTests : IDisposable
+    public partial class PLoggingViewerTests
     {
         // Two channels of one instrument, one point.
         private const string TwoChannelsJson = "{\"instruments\":[\"LR8450\",\"LR8450\"],\"color\":[\"FF0000\",\"0000FF\"],\"visibility\":[true,true],\"channel_id_name\":[\"CH1\",\"CH2\"],\"channel_disp_name\":[\"CH1\",\"CH2\"]," +
@@ -20,50 +15,11 @@ namespace PLoggingViewer.Tests
             "\"statistics\":[{\"channels\":[{\"ave\":{\"value\":\"1.0\",\"si\":\"\",\"unit\":\"V\"},\"max\":{\"date\":\"2024/05/01\",\"time\":\"09:00:00\",\"value\":\"1.0\",\"si\":\"\",\"unit\":\"V\"},\"min\":{\"date\":\"2024/05/01\",\"time\":\"09:00:00\",\"value\":\"1.0\",\"si\":\"\",\"unit\":\"V\"}},{\"ave\":{\"value\":\"25.0\",\"si\":\"\",\"unit\":\"degC\"},\"max\":{\"date\":\"2024/05/01\",\"time\":\"09:00:00\",\"value\":\"25.0\",\"si\":\"\",\"unit\":\"degC\"},\"min\":{\"date\":\"2024/05/01\",\"time\":\"09:00:00\",\"value\":\"25.0\",\"si\":\"\",\"unit\":\"degC\"}}]}],\"list\":[" +
             "{\"date\":\"2024/05/01\",\"time\":\"09:00:00\",\"channels\":[{\"exp\":\"1.00E+00\",\"value\":\"1.0\",\"si\":\"\",\"unit\":\"V\"},{\"exp\":\"2.50E+01\",\"value\":\"25.0\",\"si\":\"\",\"unit\":\"degC\"}]}]}";
 
-        private readonly ViewerBank mBank = new ViewerBank();
-
-        public void Dispose()
-        {
-            mBank.Dispose();
-        }
-
-        private string HeaderFileOf(string type, string file, string content)
-        {
-            return mBank.HeaderFileOf(new CommonHeader { Type = type, Datetime = "2024/05/01 09:00:00", Date = "2024/05/01", Time = "09:00:00", Title = "t", Model = new List<string> { "LR8450" } }, file, content);
-        }
-
-        private static void WaitFor(Func<bool> done)
-        {
-            for (int i = 0; i < 600 && !done(); i++)
-            {
-                Application.DoEvents();
-                Thread.Sleep(50);
-            }
-            Assert.True(done());
-        }
-
-        private class DropTarget : FrmViewerEx
-        {
-            public DropTarget(string headerFile) : base("ipcsrv_dataviewer", headerFile) { }
-
-            public RealTimeLoggingMainController Controller
-            {
-                get { return (RealTimeLoggingMainController)typeof(FrmViewerEx).GetField("mController", BindingFlags.NonPublic | BindingFlags.Instance).GetValue(this); }
-            }
-
-            public void Drop(string file)
-            {
-                var e = new DragEventArgs(new DataObject(DataFormats.FileDrop, new[] { file }), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.None);
-                OnDragEnter(e);
-                OnDragDrop(e);
-            }
-        }
-
         private DropTarget OpenViewer()
         {
             var viewer = new DropTarget(HeaderFileOf("logging", "20240501090000_logging.json", TwoChannelsJson));
             viewer.Show();
-            WaitFor(() => viewer.Controller.LoggingDataListBindingSource.DataSource is DataTable);
+            WaitFor(() => ControllerOf(viewer).LoggingDataListBindingSource.DataSource is DataTable);
             return viewer;
         }
 
@@ -71,7 +27,7 @@ namespace PLoggingViewer.Tests
         public void MonitorFilterAndCheckedOnly_HideTheChannelsTheyLeaveOut()
         {
             DropTarget viewer = OpenViewer();
-            RealTimeMonitorFrm monitor = viewer.Controller.MonitorView;
+            RealTimeMonitorFrm monitor = ControllerOf(viewer).MonitorView;
             Func<string, UCOneCHMeasData> channel = name => monitor.GetControlCollection.SelectMany(p => p.GetControlCollection).Single(c => c.ChItemName == name);
 
             monitor.Controls.Find("tbxFilter", true)[0].Text = "temp";
@@ -95,11 +51,11 @@ namespace PLoggingViewer.Tests
             viewer.Drop(HeaderFileOf("picture_img", "a.png", "png"));
             Assert.True(viewer.Enabled);
             Assert.False(indicator.Visible);
-            Assert.Single(viewer.Controller.Model.DicCommonHeader);
+            Assert.Single(ControllerOf(viewer).Model.DicCommonHeader);
 
             viewer.Drop(HeaderFileOf("logging", "20240501100000_logging.json", TwoChannelsJson));
             WaitFor(() => viewer.Enabled);
-            Assert.Equal(2, viewer.Controller.Model.DicCommonHeader.Count);
+            Assert.Equal(2, ControllerOf(viewer).Model.DicCommonHeader.Count);
             viewer.Close();
         }
     }

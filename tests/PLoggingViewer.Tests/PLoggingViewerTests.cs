@@ -22,7 +22,7 @@ using Xunit;
 
 namespace PLoggingViewer.Tests
 {
-    public class PLoggingViewerTests : IDisposable
+    public partial class PLoggingViewerTests : IDisposable
     {
         // One channel, three points 10 s apart (1.0, 2.0, 3.0 A) and their statistics.
         private const string LoggingJson = "{\"instruments\":[\"CM4372\"],\"color\":[\"FF0000\"],\"visibility\":[true],\"channel_id_name\":[\"CH1\"],\"channel_disp_name\":[\"CH1\"]," +
