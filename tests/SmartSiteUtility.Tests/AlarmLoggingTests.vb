@@ -6,7 +6,6 @@ Imports BRILAVEL.GENNECT.Communication
 Imports BRILAVEL.GENNECT.One.Common.IpcCommunication.Guids
 Imports Brilavel.SmartSite.MainObject
 Imports InstrumentStandIn
-Imports MonitoringLibrary.XViews
 Imports SmartSiteUtility
 Imports Xunit
 
@@ -34,15 +33,8 @@ Partial Public Class MainWindowTests
 
         ' The map editor adds the instrument (search, connect, tick its channel, close); the monitoring start and stop dialogs get OK.
         Dim Editor As Timer = Main.DriveMapEditor()
-        Dim Dialogs As New Timer With {.Interval = 100}
-        AddHandler Dialogs.Tick, Sub()
-                                     For Each d As Form In Application.OpenForms.OfType(Of Form)().Where(Function(x) TypeOf x Is StartMonitorFrm OrElse TypeOf x Is MonitoringLibrary.MessageBoxWithCheckbox).ToArray()
-                                         Dim Ok As Button = CType(d.AcceptButton, Button)
-                                         If Ok.Enabled Then d.BeginInvoke(New Action(AddressOf Ok.PerformClick))
-                                     Next
-                                 End Sub
-        Dialogs.Start()
         Main.Menu("MenuFileMap").PerformClick()
+        Dim Dialogs As Timer = Main.AnswerMonitorDialogs()
         Try
             Dim m As ClassMeasModule = Main.System.GetAllMeasModule()(0)
             m.SetPcAlarmHiLoValue(m.MeasMember(0), 1, 1)        ' /SIM swings the value around its limits

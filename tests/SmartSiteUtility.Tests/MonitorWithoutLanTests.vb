@@ -1,5 +1,4 @@
 Imports Brilavel.SmartSite.MainObject
-Imports MonitoringLibrary.XViews
 Imports Xunit
 
 Partial Public Class MainWindowTests
@@ -35,15 +34,7 @@ Partial Public Class MainWindowTests
         Main.Pump(Function() Main.System IsNot Nothing AndAlso Main.System IsNot sm)
         sm = Main.System
 
-        Dim Until As Date = Now.AddSeconds(20)
-        Dim Answer As New Timer With {.Interval = 100}
-        AddHandler Answer.Tick, Sub()
-                                    For Each f As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible AndAlso (TypeOf x Is StartMonitorFrm OrElse TypeOf x Is MonitoringLibrary.MessageBoxWithCheckbox)).ToArray()
-                                        Dim b As IButtonControl = If(CType(f.AcceptButton, Button).Enabled, f.AcceptButton, If(Now > Until, f.CancelButton, Nothing))
-                                        If b IsNot Nothing Then f.BeginInvoke(New Action(AddressOf b.PerformClick))
-                                    Next
-                                End Sub
-        Answer.Start()
+        Dim Answer As Timer = Main.AnswerMonitorDialogs()
         Main.Menu("MenuMonitorStart").PerformClick()
         Dim M1 As ClassMeasMember = sm.GetAllMeasModule().First(Function(m) m.ModuleType = SysDefine.MODULE_2301).MeasMember(0)
         Dim Result As ClassMeasMember = sm.GetAllMeasModule().OfType(Of ClassVirtualCalcModule)().Single().MeasMember(0)

@@ -122,6 +122,23 @@ Public Class MainWindow
         Return Editor
     End Function
 
+    ''' <summary>
+    ''' A started timer that answers the monitoring start dialog and the stop question with OK, or with Cancel when
+    ''' OK stays disabled for 20 s.
+    ''' </summary>
+    Public Function AnswerMonitorDialogs() As Timer
+        Dim Until As Date = Now.AddSeconds(20)
+        Dim Answer As New Timer With {.Interval = 100}
+        AddHandler Answer.Tick, Sub()
+                                    For Each f As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible AndAlso (TypeOf x Is StartMonitorFrm OrElse TypeOf x Is MonitoringLibrary.MessageBoxWithCheckbox)).ToArray()
+                                        Dim b As IButtonControl = If(CType(f.AcceptButton, Button).Enabled, f.AcceptButton, If(Now > Until, f.CancelButton, Nothing))
+                                        If b IsNot Nothing Then f.BeginInvoke(New Action(AddressOf b.PerformClick))
+                                    Next
+                                End Sub
+        Answer.Start()
+        Return Answer
+    End Function
+
     Public Function Find(Of T As Control)(ByVal f As Control, ByVal Name As String) As T
         Return CType(f.Controls.Find(Name, True)(0), T)
     End Function
