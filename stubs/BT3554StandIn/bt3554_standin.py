@@ -5,7 +5,8 @@
 # file that it reads at start and writes back after each change (values as the device's codes, as 012 decodes them):
 #   {"serial": "...", "version": "V1.00", "clock": "",
 #    "memory": {"A": [{"date": "2024-05-01", "time": "10:20:30", "r_range": 0, "r": 1234,
-#                      "v_range": 0, "v": 13800, "t": 700, "unit_t": 0, "judge": 1}, ...], ...},
+#                      "v_range": 0, "v": 13800, "t": 700, "unit_t": 0, "judge": 1,
+#                      "r_w": 1500, "r_f": 2000, "v_w": 3000}, ...], ...},
 #    "thresholds": {"1": {"r_range": 0, "r_w": 1500, "r_f": 2000, "v_range": 0, "v_w": 3000}, ...}}
 # Text replies end with CRLF; binary replies are the record bytes followed by CRLF.
 # usage: bt3554_standin.py <link path> <state.json>
@@ -24,6 +25,7 @@ def record(r):
     h, mi, s = (int(x) for x in r["time"].split(":"))
     y -= 2016
     rr, rv, vr, vv, t = r["r_range"], r["r"], r["v_range"], r["v"], r["t"]
+    w, f, vw = r.get("r_w", 0), r.get("r_f", 0), r.get("v_w", 0)
     b = [0] * 16
     b[0] = 0x80 | (y & 0x1F) << 2 | (mo >> 2) & 0x03
     b[1] = (mo & 0x03) << 6 | (d & 0x1F) << 1 | (h >> 4) & 0x01
@@ -35,6 +37,12 @@ def record(r):
     b[7] = (vv >> 2) & 0xFF
     b[8] = (vv & 0x03) << 6 | (t >> 5) & 0x3F
     b[9] = (t & 0x1F) << 3 | (r.get("unit_t", 0) & 1) << 2 | r.get("judge", 0) & 0x03
+    b[10] = (w >> 7) & 0xFF
+    b[11] = (w & 0x7F) << 1 | (f >> 14) & 0x01
+    b[12] = (f >> 6) & 0xFF
+    b[13] = (f & 0x3F) << 2 | (vw >> 12) & 0x03
+    b[14] = (vw >> 4) & 0xFF
+    b[15] = (vw & 0x0F) << 4
     return bytes(b)
 
 def threshold(th):

@@ -50,7 +50,7 @@ namespace PBattery.Tests
     public class BatteryTests
     {
         private const string Device = "{\"serial\":\"123456789\",\"memory\":{\"A\":[" +
-            "{\"date\":\"2024-05-01\",\"time\":\"10:20:30\",\"r_range\":0,\"r\":1234,\"v_range\":0,\"v\":3800,\"t\":250,\"unit_t\":0,\"judge\":1}," +
+            "{\"date\":\"2024-05-01\",\"time\":\"10:20:30\",\"r_range\":0,\"r\":1234,\"v_range\":0,\"v\":3800,\"t\":250,\"unit_t\":0,\"judge\":1,\"r_w\":1500,\"r_f\":2000,\"v_w\":3000}," +
             "{\"date\":\"2024-05-01\",\"time\":\"10:21:00\",\"r_range\":0,\"r\":1300,\"v_range\":0,\"v\":3700,\"t\":251,\"unit_t\":0,\"judge\":3}]," +
             "\"C\":[{\"date\":\"2024-05-02\",\"time\":\"09:00:00\",\"r_range\":1,\"r\":2000,\"v_range\":1,\"v\":12000,\"t\":240,\"unit_t\":0,\"judge\":1}]}," +
             "\"thresholds\":{\"3\":{\"r_range\":0,\"r_w\":1500,\"r_f\":2000,\"v_range\":0,\"v_w\":3000}}}";
@@ -114,6 +114,7 @@ namespace PBattery.Tests
                 Battery a = ReadBattery(headers[0]);
                 Assert.Equal(2, a.DataList.Count(d => d.Exist));
                 Assert.Equal(new[] { "PASS", "FAIL" }, a.DataList.Where(d => d.Exist).Select(d => d.C_judge).ToArray());
+                Assert.Equal(new[] { "1.500E-03", "2.000E-03", "3.000E+00" }, new[] { a.DataList[0].C_resistance_w, a.DataList[0].C_resistance_f, a.DataList[0].C_voltage_w });
             }
         }
 
