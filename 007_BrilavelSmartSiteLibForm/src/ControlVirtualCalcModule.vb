@@ -538,12 +538,18 @@ ERROR_EXIT:
 
     ' Under Mono the item picked in the combo column never reaches the cell's Value, which
     ' CheckSetting and SaveSetting read, so the pick is written to the cell when it is committed.
+    ' Nor does Mono look up the item of the cell's Value (the member's index): the drop-down is
+    ' opened on it, and the cell shows its Member.
     Private Sub DataGridView1_EditingControlShowing(ByVal sender As Object, ByVal e As DataGridViewEditingControlShowingEventArgs) Handles DataGridView1.EditingControlShowing
         RemoveHandler CType(e.Control, ComboBox).SelectionChangeCommitted, AddressOf MemberCombo_SelectionChangeCommitted
         AddHandler CType(e.Control, ComboBox).SelectionChangeCommitted, AddressOf MemberCombo_SelectionChangeCommitted
+        CType(e.Control, ComboBox).SelectedValue = DataGridView1.CurrentCell.Value
     End Sub
     Private Sub MemberCombo_SelectionChangeCommitted(ByVal sender As Object, ByVal e As EventArgs)
         DataGridView1.CurrentCell.Value = CType(sender, ComboBox).SelectedValue
+    End Sub
+    Private Sub DataGridView1_CellFormatting(ByVal sender As Object, ByVal e As DataGridViewCellFormattingEventArgs) Handles DataGridView1.CellFormatting
+        If e.ColumnIndex = ColumnMeasMember.Index Then e.Value = CType(ColumnMeasMember.DataSource, DataTable).Select("Index = " & CInt(e.Value))(0)("Member")
     End Sub
 #End Region
 

@@ -65,4 +65,25 @@ Public Class VirtualCalcMemberTests
         Answer.Dispose()
     End Sub
 
+    <Fact>
+    Public Sub StoredMemberIsShownByNameOnReopen()
+        Dim src As ClassMeasModule = Sim.AddMeas(SysDefine.MODULE_2301, Sim.Com)
+        Dim m As ClassVirtualCalcModule = CType(Sim.AddMeas(SysDefine.MODULE_CALC, Sim.VCom), ClassVirtualCalcModule)
+        Dim c As ModuleCALC.ClassSettingCALC = Nothing, s() As ModuleMeasMember.ClassMeasMemberSetting = Nothing
+        m.GetSetting(c, s)
+        c.CH(0).CHSettingCALCModule.Add(SysDefine.MakeMeasMemberSaveLoad(src.MeasMember(0)))
+        c.CH(0).CalcExpression = "(M1+4)*2"
+        s(0).Enabled = True
+        m.SetSetting(c, s, m.ModuleID)
+        Using f As New FormVirtualCalcModule(m, False)
+            f.Show()
+            Dim g As DataGridView = Grid(f)
+            Assert.Equal(src.MeasMember(0).FullName, g.Rows(0).Cells(1).FormattedValue)
+            ' M1's drop-down opens on that item.
+            g.CurrentCell = g.Rows(0).Cells(1)
+            g.BeginEdit(True)
+            Assert.Equal(src.MeasMember(0).FullName, g.EditingControl.Text)
+        End Using
+    End Sub
+
 End Class
