@@ -90,11 +90,13 @@ namespace PLoggingViewer.XViews
             Text = "List";
             Controls.Add(customDataGridView1);
             Load += (s, e) => mController.LoggingDataListStartUp(this);
-            // Mono の DataGridView は BindingSource の中身の差し替えで列を作り直さない: 結び直す
+            // Mono の DataGridView は BindingSource の中身の差し替えで列を作り直さない: 結び直す (列の自動サイズは結び直す間止める)
             mController.LoggingDataListBindingSource.DataSourceChanged += (s, e) =>
             {
+                customDataGridView1.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None;
                 customDataGridView1.DataSource = null;
                 customDataGridView1.DataSource = mController.LoggingDataListBindingSource;
+                customDataGridView1.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells;
             };
         }
     }
