@@ -61,16 +61,14 @@ namespace MonitoringLibrary.XController
                 return true;
             }
             List<string> uuids = mProductInfo.Select(p => ((BRILAVEL.GENNECT.Communication.ConnectionLan)p["connection"]).Uuid).ToList();
-            rt.Instruments = RepositoryView.LanRepository.Where(l => !l.IsEmpty && uuids.Contains(l.Uuid)).ToList();
             rt.UpdateProduct(mProductInfo);
             rt.UpdateSelectedChannels(ChannelRepository.GetAllChecked());
+            rt.UpdateInstrumentsChannels();
+            // 起動時は ComID 順の i 番目のモジュールに i 番目の機器を当てるので、作り直したモジュールの ComID 順に保存する
+            rt.Instruments = RepositoryView.LanRepository.Where(l => !l.IsEmpty && uuids.Contains(l.Uuid)).OrderBy(l => rt.GENNECTXSSU_Combine.GetComIDfromModelSerial(l.Instrument, l.Serial)).ToList();
             if (SystemManager != null)
             {
                 rt.SaveInstrumentsChannels(SystemManager);
-            }
-            rt.UpdateInstrumentsChannels();
-            if (SystemManager != null)
-            {
                 // モジュールの作り直しの結果を保存する(閉じた後の Open で読み直される)
                 SystemManager.GetModuleManager.SaveMapSetting();
                 SystemManager.SaveSetting();
