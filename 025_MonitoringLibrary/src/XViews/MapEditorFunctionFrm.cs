@@ -158,6 +158,7 @@ namespace MonitoringLibrary.XViews
         private void FillChannels()
         {
             mIsFilling = true;
+            clbChannels.BeginUpdate();
             clbChannels.Items.Clear();
             foreach (KeyValuePair<string, List<ChannelInfo>> instrument in mController.ChannelRepository.Repository)
             {
@@ -166,6 +167,8 @@ namespace MonitoringLibrary.XViews
                     clbChannels.Items.Add(new ChannelItem(instrument.Key, channel), channel.IsChecked);
                 }
             }
+            // 描画を最後にまとめる(Mono は表示後に追加したチェック済みの最後の項目のチェックを描かない)
+            clbChannels.EndUpdate();
             mIsFilling = false;
         }
 
