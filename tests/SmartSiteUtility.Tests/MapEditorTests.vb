@@ -27,4 +27,35 @@ Partial Public Class MainWindowTests
             Main.RestoreList(Before)
         End Try
     End Sub
+
+    ''' <summary>
+    ''' Two instruments added in two map editor passes (the second one tops the editor's list) keep their own model
+    ''' and serial when the list is read back from its files: the start names the modules in ComID order.
+    ''' </summary>
+    <Fact>
+    Public Sub TwoInstrumentsAddedInTwoEditorPassesAreNamedRightAfterTheListIsReloaded()
+        Dim First As New InstrumentServer("LR8450", "250101001", "CH1:Voltage:V:1.5", 0)
+        Dim Second As New InstrumentServer("LR8410", "240202002", "CH1:Voltage:V:2.5", 0)
+        First.Start()
+        Second.Start()
+        Settings_BrilavelCommunicationLib.Default.ScanAddresses = "127.0.0.1"
+        Dim Ports As String = "{""ports"":[{""model"":""LR8450"",""port"":" & First.Port & "}"
+        Dim Before As String = Main.NewList("R")
+        Try
+            For Each Pass As Integer In {1, 2}
+                Settings_BrilavelCommunicationLib.Default.jsonPortDefine = Ports & If(Pass = 2, ",{""model"":""LR8410"",""port"":" & Second.Port & "}", "") & "]}"
+                Dim Editor As Timer = Main.DriveMapEditor(Pass)
+                Main.Menu("MenuFileMap").PerformClick()
+                Editor.Dispose()
+            Next
+            Dim Saved As ClassSystemManager = Main.System
+            Main.Form.ChangeModuleList(Saved.GetConfigurationName())
+            Main.Pump(Function() Main.System IsNot Nothing AndAlso Main.System IsNot Saved)
+            Assert.Equal({"LR8450#250101001", "LR8410#240202002"}, Main.System.GetAllMeasModule().OrderBy(Function(m) m.ComID).Select(Function(m) ModuleHelper.GetModelName(m) & "#" & ModuleHelper.GetSerialName(m)))
+        Finally
+            First.Stop()
+            Second.Stop()
+            Main.RestoreList(Before)
+        End Try
+    End Sub
 End Class

@@ -95,10 +95,10 @@ Public Class MainWindow
     End Sub
 
     ''' <summary>
-    ''' A started timer that drives the modal map editor once it opens: search, connect the first instrument found,
-    ''' tick all its channels (after 40 s, whatever is there) and close; the fixture answers its "save?" with Yes.
+    ''' A started timer that drives the modal map editor once it opens: search, connect once the list holds Instruments
+    ''' instruments, tick all their channels (after 40 s, whatever is there) and close; the fixture answers its "save?" with Yes.
     ''' </summary>
-    Public Function DriveMapEditor() As Timer
+    Public Function DriveMapEditor(Optional ByVal Instruments As Integer = 1) As Timer
         Dim Stage As Integer = 0
         Dim Until As Date = Now.AddSeconds(40)
         Dim Editor As New Timer With {.Interval = 100}
@@ -109,7 +109,7 @@ Public Class MainWindow
                                     Dim Channels As CheckedListBox = f.Controls.OfType(Of CheckedListBox)().First()
                                     If Stage = 0 Then
                                         Click("Search") : Stage = 1
-                                    ElseIf Stage = 1 AndAlso f.Controls.OfType(Of DataGridView)().First().Rows.Count > 0 Then
+                                    ElseIf Stage = 1 AndAlso f.Controls.OfType(Of DataGridView)().First().Rows.Count >= Instruments Then
                                         Click("Connect") : Stage = 2
                                     ElseIf (Stage = 2 AndAlso Channels.Items.Count > 0 AndAlso Channels.Enabled) OrElse (Stage < 3 AndAlso Now > Until) Then
                                         For i As Integer = 0 To Channels.Items.Count - 1
