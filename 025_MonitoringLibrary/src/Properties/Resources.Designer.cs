@@ -123,6 +123,11 @@ namespace MonitoringLibrary.Properties
             get { return ResourceManager.GetString("Txt_Warn_Instruments_NotConnected", resourceCulture); }
         }
 
+        internal static string Txt_Warn_Instruments_NotReached
+        {
+            get { return ResourceManager.GetString("Txt_Warn_Instruments_NotReached", resourceCulture); }
+        }
+
         internal static System.Drawing.Icon blank_white
         {
             get { return ((System.Drawing.Icon)(ResourceManager.GetObject("blank_white", resourceCulture))); }

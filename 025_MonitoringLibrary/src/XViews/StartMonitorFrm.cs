@@ -111,7 +111,7 @@ namespace MonitoringLibrary.XViews
             }
             cmbInterval.SelectedItem = defaultInterval;
             cmbInterval.Enabled = true;
-            lblStatus.Text = e.IsSuccess ? string.Empty : Properties.Resources.Txt_Warn_Instruments_NotConnected;
+            lblStatus.Text = e.IsSuccess ? string.Empty : Properties.Resources.Txt_Warn_Instruments_NotReached;
             btnOk.Enabled = e.IsSuccess;
         }
     }
