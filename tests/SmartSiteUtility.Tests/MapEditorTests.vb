@@ -58,4 +58,46 @@ Partial Public Class MainWindowTests
             Main.RestoreList(Before)
         End Try
     End Sub
+
+    ''' <summary>
+    ''' Connect with a ticked instrument added by an address where nothing answers (no model or serial known): the
+    ''' "not connected" list names it by its address and port.
+    ''' </summary>
+    <Fact>
+    Public Sub MapEditorNamesAnInstrumentThatCannotBeReachedByItsAddressAndPort()
+        Dim Detail As String = Nothing
+        Dim Stage As Integer = 0
+        Dim Until As Date = Now.AddSeconds(40)
+        Dim Before As String = Main.NewList("U")
+        Dim Editor As New Timer With {.Interval = 100}
+        AddHandler Editor.Tick, Sub()
+                                    Dim f As MapEditorFunctionFrm = Application.OpenForms.OfType(Of MapEditorFunctionFrm)().FirstOrDefault()
+                                    If f Is Nothing Then Return
+                                    Dim Click As Action(Of String) = Sub(t) f.BeginInvoke(New Action(AddressOf f.Controls.OfType(Of Button)().First(Function(b) b.Text = t).PerformClick))
+                                    Dim Grid As DataGridView = f.Controls.OfType(Of DataGridView)().First()
+                                    Dim Question As MessageDetailFrm = Application.OpenForms.OfType(Of MessageDetailFrm)().FirstOrDefault()
+                                    If Stage = 0 Then
+                                        f.Controls.OfType(Of TextBox)().First().Text = "127.0.0.2"
+                                        f.Controls.OfType(Of TextBox)().Last().Text = "8932"
+                                        Click("Add") : Stage = 1
+                                    ElseIf Stage = 1 AndAlso Grid.Rows.Count > 0 AndAlso CStr(Grid.Rows(0).Cells("IP").Value) = "127.0.0.2" Then
+                                        Grid.Rows(0).Cells(0).Value = True
+                                        Click("Connect") : Stage = 2
+                                    ElseIf Stage = 2 AndAlso Question IsNot Nothing Then
+                                        Detail = Question.Controls.OfType(Of TextBox)().First().Text
+                                        Question.BeginInvoke(New Action(AddressOf CType(Question.CancelButton, Button).PerformClick))
+                                        Stage = 3
+                                    ElseIf (Stage = 3 AndAlso Question Is Nothing) OrElse (Stage < 3 AndAlso Now > Until) Then
+                                        Click("Delete") : Click("Close") : Stage = 4
+                                    End If
+                                End Sub
+        Editor.Start()
+        Main.Menu("MenuFileMap").PerformClick()
+        Editor.Dispose()
+        Try
+            Assert.Contains("127.0.0.2:8932", Detail)
+        Finally
+            Main.RestoreList(Before)
+        End Try
+    End Sub
 End Class

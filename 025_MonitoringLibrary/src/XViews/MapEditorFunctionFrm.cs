@@ -110,7 +110,7 @@ namespace MonitoringLibrary.XViews
         {
             Dictionary<string, string> mapUuidInstrument = mController.RepositoryView.LanRepository
                 .Where(l => !l.IsEmpty && l.IsChecked && !string.IsNullOrEmpty(l.Uuid))
-                .ToDictionary(l => l.Uuid, l => string.Format("{0}#{1}", l.Instrument, l.Serial));
+                .ToDictionary(l => l.Uuid, l => string.IsNullOrEmpty(l.InstrumentId) ? string.Format("{0}:{1}", l.Ip, l.Port) : string.Format("{0}#{1}", l.Instrument, l.Serial));
             var parameter = new Dictionary<string, object>
             {
                 { "parentController", mController },
