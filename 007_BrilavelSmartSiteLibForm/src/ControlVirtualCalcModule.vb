@@ -537,7 +537,9 @@ ERROR_EXIT:
     End Sub
 
     ' Under Mono the item picked in the combo column never reaches the cell's Value, which
-    ' CheckSetting and SaveSetting read, so the pick is written to the cell when it is committed.
+    ' CheckSetting and SaveSetting read, so the pick is written to the cell when it is committed,
+    ' and the edit is ended there by CancelEdit, which keeps that Value: Mono's EndEdit parses the
+    ' shown name as the index, fails, and keeps the cell in edit, so no click reaches another row.
     ' Nor does Mono look up the item of the cell's Value (the member's index): the drop-down is
     ' opened on it, and the cell shows its Member.
     Private Sub DataGridView1_EditingControlShowing(ByVal sender As Object, ByVal e As DataGridViewEditingControlShowingEventArgs) Handles DataGridView1.EditingControlShowing
@@ -547,6 +549,7 @@ ERROR_EXIT:
     End Sub
     Private Sub MemberCombo_SelectionChangeCommitted(ByVal sender As Object, ByVal e As EventArgs)
         DataGridView1.CurrentCell.Value = CType(sender, ComboBox).SelectedValue
+        DataGridView1.CancelEdit()
     End Sub
     Private Sub DataGridView1_CellFormatting(ByVal sender As Object, ByVal e As DataGridViewCellFormattingEventArgs) Handles DataGridView1.CellFormatting
         If e.ColumnIndex = ColumnMeasMember.Index Then e.Value = CType(ColumnMeasMember.DataSource, DataTable).Select("Index = " & CInt(e.Value))(0)("Member")

@@ -86,4 +86,30 @@ Public Class VirtualCalcMemberTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub NextRowIsReachedByClickAfterAPick()
+        Dim src As ClassMeasModule = Sim.AddMeas(SysDefine.MODULE_2301, Sim.Com)
+        Dim m As ClassVirtualCalcModule = CType(Sim.AddMeas(SysDefine.MODULE_CALC, Sim.VCom), ClassVirtualCalcModule)
+        Dim NonPublic As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Using f As New FormVirtualCalcModule(m, False)
+            f.Show()
+            CType(f.Controls.Find("CheckUse", True)(0), CheckBox).Checked = True
+            Dim g As DataGridView = Grid(f)
+            ' M1 and then M2: a click on the row's cell, then the channel picked from its drop-down.
+            For row As Integer = 0 To 1
+                Dim r As Rectangle = g.GetCellDisplayRectangle(1, row, False)
+                Dim Click As New MouseEventArgs(MouseButtons.Left, 1, r.X + 5, r.Y + r.Height \ 2, 0)
+                GetType(DataGridView).GetMethod("OnMouseDown", NonPublic).Invoke(g, {Click})
+                GetType(DataGridView).GetMethod("OnMouseUp", NonPublic).Invoke(g, {Click})
+                Assert.Equal(row, g.CurrentCell.RowIndex)
+                g.BeginEdit(True)
+                Dim cb As ComboBox = CType(g.EditingControl, ComboBox)
+                cb.SelectedIndex = cb.FindStringExact(src.MeasMember(row).FullName)
+                GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", NonPublic).Invoke(cb, {EventArgs.Empty})
+            Next
+            Assert.Equal(src.MeasMember(0).FullName, g.Rows(0).Cells(1).FormattedValue)
+            Assert.Equal(src.MeasMember(1).FullName, g.Rows(1).Cells(1).FormattedValue)
+        End Using
+    End Sub
+
 End Class
