@@ -51,6 +51,7 @@ namespace PLoggingViewer
                     col.Add(new PMessagePlugin(EPMessageType.Information, item.Type, Properties.Resources.Msg_Error_Unsupported_Data, new List<string>()));
                 }
             }
+            completion?.Invoke(col);
         }
     }
 }
