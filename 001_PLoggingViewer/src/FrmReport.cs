@@ -1178,55 +1178,55 @@ namespace PLoggingViewer
 
 
 
-                if (dic_channel.ContainsKey(0))
+                if (dic_channel.ContainsKey(0) && i < GetChannelByIndex(0).ListMeas.Count)
                 {
-                    ch1_d_num = dic_channel[0] ? (mLoggingEx.Channels[0].ListMeas[i].Index + 1).ToString() : "";
-                    ch1_date = dic_channel[0] ? mLoggingEx.Channels[0].ListMeas[i].Date : "";
-                    ch1_time = dic_channel[0] ? mLoggingEx.Channels[0].ListMeas[i].Time : "";
-                    ch1_value = dic_channel[0] ? mLoggingEx.Channels[0].ListMeas[i].Value : "";
-                    ch1_unit = dic_channel[0] ? mLoggingEx.Channels[0].ListMeas[i].Unit : "";
+                    ch1_d_num = dic_channel[0] ? (GetChannelByIndex(0).ListMeas[i].Index + 1).ToString() : "";
+                    ch1_date = dic_channel[0] ? GetChannelByIndex(0).ListMeas[i].Date : "";
+                    ch1_time = dic_channel[0] ? GetChannelByIndex(0).ListMeas[i].Time : "";
+                    ch1_value = dic_channel[0] ? GetChannelByIndex(0).ListMeas[i].Value : "";
+                    ch1_unit = dic_channel[0] ? GetChannelByIndex(0).ListMeas[i].Unit : "";
                 }
 
-                if (dic_channel.ContainsKey(1))
+                if (dic_channel.ContainsKey(1) && i < GetChannelByIndex(1).ListMeas.Count)
                 {
-                    ch2_value = dic_channel[1] ? mLoggingEx.Channels[1].ListMeas[i].Value : "";
-                    ch2_unit = dic_channel[1] ? mLoggingEx.Channels[1].ListMeas[i].Unit : "";
+                    ch2_value = dic_channel[1] ? GetChannelByIndex(1).ListMeas[i].Value : "";
+                    ch2_unit = dic_channel[1] ? GetChannelByIndex(1).ListMeas[i].Unit : "";
                 }
 
-                if (dic_channel.ContainsKey(2))
+                if (dic_channel.ContainsKey(2) && i < GetChannelByIndex(2).ListMeas.Count)
                 {
-                    ch3_value = dic_channel[2] ? mLoggingEx.Channels[2].ListMeas[i].Value : "";
-                    ch3_unit = dic_channel[2] ? mLoggingEx.Channels[2].ListMeas[i].Unit : "";
+                    ch3_value = dic_channel[2] ? GetChannelByIndex(2).ListMeas[i].Value : "";
+                    ch3_unit = dic_channel[2] ? GetChannelByIndex(2).ListMeas[i].Unit : "";
                 }
 
-                if (dic_channel.ContainsKey(3))
+                if (dic_channel.ContainsKey(3) && i < GetChannelByIndex(3).ListMeas.Count)
                 {
-                    ch4_value = dic_channel[3] ? mLoggingEx.Channels[3].ListMeas[i].Value : "";
-                    ch4_unit = dic_channel[3] ? mLoggingEx.Channels[3].ListMeas[i].Unit : "";
+                    ch4_value = dic_channel[3] ? GetChannelByIndex(3).ListMeas[i].Value : "";
+                    ch4_unit = dic_channel[3] ? GetChannelByIndex(3).ListMeas[i].Unit : "";
                 }
 
-                if (dic_channel.ContainsKey(4))
+                if (dic_channel.ContainsKey(4) && i < GetChannelByIndex(4).ListMeas.Count)
                 {
-                    ch5_value = dic_channel[4] ? mLoggingEx.Channels[4].ListMeas[i].Value : "";
-                    ch5_unit = dic_channel[4] ? mLoggingEx.Channels[4].ListMeas[i].Unit : "";
+                    ch5_value = dic_channel[4] ? GetChannelByIndex(4).ListMeas[i].Value : "";
+                    ch5_unit = dic_channel[4] ? GetChannelByIndex(4).ListMeas[i].Unit : "";
                 }
 
-                if (dic_channel.ContainsKey(5))
+                if (dic_channel.ContainsKey(5) && i < GetChannelByIndex(5).ListMeas.Count)
                 {
-                    ch6_value = dic_channel[5] ? mLoggingEx.Channels[5].ListMeas[i].Value : "";
-                    ch6_unit = dic_channel[5] ? mLoggingEx.Channels[5].ListMeas[i].Unit : "";
+                    ch6_value = dic_channel[5] ? GetChannelByIndex(5).ListMeas[i].Value : "";
+                    ch6_unit = dic_channel[5] ? GetChannelByIndex(5).ListMeas[i].Unit : "";
                 }
 
-                if (dic_channel.ContainsKey(6))
+                if (dic_channel.ContainsKey(6) && i < GetChannelByIndex(6).ListMeas.Count)
                 {
-                    ch7_value = dic_channel[6] ? mLoggingEx.Channels[6].ListMeas[i].Value : "";
-                    ch7_unit = dic_channel[6] ? mLoggingEx.Channels[6].ListMeas[i].Unit : "";
+                    ch7_value = dic_channel[6] ? GetChannelByIndex(6).ListMeas[i].Value : "";
+                    ch7_unit = dic_channel[6] ? GetChannelByIndex(6).ListMeas[i].Unit : "";
                 }
 
-                if (dic_channel.ContainsKey(7))
+                if (dic_channel.ContainsKey(7) && i < GetChannelByIndex(7).ListMeas.Count)
                 {
-                    ch8_value = dic_channel[7] ? mLoggingEx.Channels[7].ListMeas[i].Value : "";
-                    ch8_unit = dic_channel[7] ? mLoggingEx.Channels[7].ListMeas[i].Unit : "";
+                    ch8_value = dic_channel[7] ? GetChannelByIndex(7).ListMeas[i].Value : "";
+                    ch8_unit = dic_channel[7] ? GetChannelByIndex(7).ListMeas[i].Unit : "";
                 }
 
                 DateTime.TryParse(string.Format("{0} {1}", ch1_date, ch1_time), out time_span);
@@ -1288,6 +1288,11 @@ namespace PLoggingViewer
 
         }
         #endregion
+
+        private LoggingEx.LChannel GetChannelByIndex(int ch_index)
+        {
+            return mLoggingEx.Channels.FirstOrDefault(c => c.Index == ch_index);
+        }
 
         #region ImageArrayToImage
         public static Image ByteArrayToImage(byte[] b)
