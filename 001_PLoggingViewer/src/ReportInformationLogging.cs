@@ -10,32 +10,32 @@ namespace PLoggingViewer
         /// <summary>
         /// レポートタイトル
         /// </summary>
-        private string Title { get; set; }
+        public string Title { get; set; }
 
         /// <summary>
         /// 説明
         /// </summary>
-        private string Subtitle { get; set; }
+        public string Subtitle { get; set; }
 
         /// <summary>
         /// 出力先
         /// </summary>
-        private string Destination { get; set; }
+        public string Destination { get; set; }
 
         /// <summary>
         /// 技師名
         /// </summary>
-        private string Author { get; set; }
+        public string Author { get; set; }
 
         /// <summary>
         /// ロゴ
         /// </summary>
-        private byte[] Logo { get; set; }
+        public byte[] Logo { get; set; }
 
         /// <summary>
         /// 作成日時
         /// </summary>
-        private DateTime CreationDatetime { get; set; }
+        public DateTime CreationDatetime { get; set; }
 
         /// <summary>
         /// コンストラクタ
