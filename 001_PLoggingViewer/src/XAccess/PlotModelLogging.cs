@@ -224,6 +224,10 @@ namespace PLoggingViewer.XAccess
                             mValueMaxMinDisplay = mValueMaxMinAbsolute;
                         }
                     }
+                    else
+                    {
+                        mValueMaxMinDisplay = mValueMaxMinAbsolute;
+                    }
 
                     #endregion
                 }
@@ -314,7 +318,7 @@ namespace PLoggingViewer.XAccess
             #region Calculate X max min
             if (loggingEx.Channels.Count > 0)
             {
-                var loggingChannel = loggingEx.Channels[0];
+                var loggingChannel = loggingEx.Channels.FirstOrDefault(c => c != null && c.ListMeas != null && c.ListMeas.Count > 0) ?? loggingEx.Channels[0];
                 if (loggingChannel.ListMeas.Count > 1)
                 {
                     absoluteRange_X.Min = loggingChannel.ListMeas[0].Datetime;
