@@ -90,6 +90,22 @@ namespace PLoggingViewer.Tests
             Assert.False(Directory.Exists(Path.GetDirectoryName(headerFile)));
         }
 
+        [Fact]
+        public void DataList_ARangeAskedWhileTheListIsBuilt_IsTheOneShown()
+        {
+            var viewer = new FrmViewerEx("ipcsrv_dataviewer", HeaderFileOf("logging", "20240501090000_logging.json", LoggingJson));
+            RealTimeLoggingMainController controller = ControllerOf(viewer);
+            viewer.Show();
+            WaitFor(() => controller.LoggingDataListBindingSource.DataSource is DataTable);
+
+            Func<int, int, Dictionary<string, object>> seconds = (min, max) => new Dictionary<string, object> { { "minDateTime", new DateTime(2024, 5, 1, 9, 0, min) }, { "maxDateTime", new DateTime(2024, 5, 1, 9, 0, max) } };
+            controller.Execute(controller.CommandUpdateLoggingDataList, seconds(0, 20));
+            controller.Execute(controller.CommandUpdateLoggingDataList, seconds(10, 10));
+            WaitFor(() => ((DataTable)controller.LoggingDataListBindingSource.DataSource).Rows.Count == 1);
+            Assert.Equal("2.0 A", ((DataTable)controller.LoggingDataListBindingSource.DataSource).Rows[0][2]);
+            viewer.Close();
+        }
+
         // The viewer as a drop lands on it: DragEnter, then DragDrop of the files.
         private class DropTarget : FrmViewerEx
         {

@@ -16,6 +16,11 @@ namespace PLoggingViewer.XCommands
         /// </summary>
         private BackgroundWorker mWorker;
 
+        /// <summary>
+        /// 実行中に受け付けた最新の表示範囲
+        /// </summary>
+        private Dictionary<string, object> mPendingArgs;
+
         #endregion
 
         #region コンストラクタ
@@ -54,6 +59,11 @@ namespace PLoggingViewer.XCommands
             else
             {
                 Console.WriteLine("Busy!");
+                this.mPendingArgs = new Dictionary<string, object>()
+                {
+                    { "minDateTime", minDateTime },
+                    { "maxDateTime", maxDateTime },
+                };
             }
         }
         #endregion
@@ -86,6 +96,13 @@ namespace PLoggingViewer.XCommands
 
         private void MWorker_RunWorkerCompleted(object sender, RunWorkerCompletedEventArgs e)
         {
+            var pending = this.mPendingArgs;
+            if (pending != null)
+            {
+                this.mPendingArgs = null;
+                this.mWorker.RunWorkerAsync(pending);
+                return;
+            }
             if (e.Error != null)
             {
                 return;
