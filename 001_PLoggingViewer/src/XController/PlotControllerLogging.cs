@@ -84,7 +84,7 @@ namespace PLoggingViewer.XController
             //Because .HandleMouseDown is invoked for the ManipulatorBase class and not the IController Interface,
             //we must latter
             //rely on HandleMouseUp to clear out the MouseDownManipulator                        
-            this.HandleMouseUp(view, args);
+            manipulator.Started(args);
         }
 
         public delegate void ShowAllEventHandler(object parameter);
