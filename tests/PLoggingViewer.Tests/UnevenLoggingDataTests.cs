@@ -31,6 +31,17 @@ namespace PLoggingViewer.Tests
         }
 
         [Fact]
+        public void Viewer_StatisticsOfTheFirstChannelOnly_GraphsAndListsBothChannels()
+        {
+            DropTarget viewer = OpenViewer(TwoChannelsJsonWith(l => l.Statistics[0].ChannelList.RemoveAt(1)));
+
+            Assert.Equal(2, ControllerOf(viewer).GraphView.PltvGraph.Model.Series.Count);
+            DataRow row = Assert.Single(((DataTable)ControllerOf(viewer).LoggingDataListBindingSource.DataSource).Rows.Cast<DataRow>());
+            Assert.Equal(new object[] { "1.0 V", "25.0 degC" }, new[] { row[2], row[3] });
+            viewer.Close();
+        }
+
+        [Fact]
         public void Report_WithTheFirstChannelHidden_FillsTheSecondChannelsValues()
         {
             DropTarget viewer = OpenViewer(TwoChannelsJson);

@@ -171,7 +171,7 @@ namespace PLoggingViewer.XHelper
                 logging_ex.Channels[ch].ChannelDisplayName = RealTimeLoggingHelper.GetChannelName(logging, ch, chMax);
                 logging_ex.Channels[ch].Comment = RealTimeLoggingHelper.GetChannelName(logging, ch, chMax);
                 logging_ex.Channels[ch].ChannelIdName = string.Format("{0}#{1}", GetInstrument(logging, ch, chMax), GetChannelName(logging, ch, chMax));
-                logging_ex.Channels[ch].Statistic = logging.Statistics[0].ChannelList[ch];
+                logging_ex.Channels[ch].Statistic = (ch < chStatistics ? logging.Statistics[0].ChannelList[ch] : null) ?? new Logging.LStatistic.LSChannel() { Ave = new Logging.LStatistic.LSChannel.LAverage(), Max = new Logging.LStatistic.LSChannel.LMaxMin(), Min = new Logging.LStatistic.LSChannel.LMaxMin() };
                 logging_ex.Channels[ch].Unit = dicSIList.ContainsKey(ch) ? dicSIList[ch] : "";
                 logging_ex.Channels[ch].ListMeas = new List<LoggingEx.LMChannel>();
 
