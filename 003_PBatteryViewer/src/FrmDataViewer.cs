@@ -587,6 +587,7 @@ namespace PBatteryViewer
                     {
                         if (str_r == BatteryConst.GetErrStringR(EErrorR.Over, 0))
                         {
+                            if (mController.Property == null) return;
                             string color = mController.Property.ColorFailR;
                             BatteryColorHelper.GetColor(color, out back_color_r);
                         }
