@@ -91,7 +91,7 @@ namespace PBatteryViewer
                 IsPanEnabled = false,
                 MajorGridlineStyle = LineStyle.Solid,
                 MinorGridlineStyle = LineStyle.Dot,
-                LabelFormatter = (y) => string.Format("{0}", (y * GetDoubleComponent(_view_parameter, eMaxRangeR, eMaxRangeV))),
+                LabelFormatter = (y) => string.Format("{0}", (y * ((EViewParameter._R_V == _view_parameter || EViewParameter._R_T == _view_parameter) ? GetDoubleComponentR(eMaxRangeR) : GetDoubleComponent(_view_parameter, eMaxRangeR, eMaxRangeV)))),
                 Key = "Y-Axis-First",
             });
 
