@@ -51,8 +51,8 @@ namespace GENNECTXHelper
         {
             WaitTimer = new System.Windows.Forms.Timer();
             WaitTimer.Tick += new EventHandler(waittmr_Tick);
-            WaitTimer.Interval = 1;
-            Count = millisec;
+            WaitTimer.Interval = Math.Max(1, millisec);
+            Count = Math.Min(1, millisec);
             IsAbort = true;
             WaitTimer.Start();
 
