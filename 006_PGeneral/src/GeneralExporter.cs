@@ -227,6 +227,7 @@ namespace PGeneral
                     list_message.Add(new PMessagePlugin(EPMessageType.Error,
                                                         PGeneral.Properties.Resources.Txt_Plugin_Name,
                                                         PGeneral.Properties.Resources.Msg_Error_DataFileNotCreated));
+                    list_contents.Add(null);
                     continue;
                 }
 
@@ -236,6 +237,7 @@ namespace PGeneral
                     list_message.Add(new PMessagePlugin(EPMessageType.Error,
                                                         PGeneral.Properties.Resources.Txt_Plugin_Name,
                                                         PGeneral.Properties.Resources.Msg_Error_DataFileNotCreated));
+                    list_contents.Add(null);
                     continue;
                 }
                 if (file_path_list_tmp.Count == 0)
@@ -243,6 +245,7 @@ namespace PGeneral
                     list_message.Add(new PMessagePlugin(EPMessageType.Error,
                                                         PGeneral.Properties.Resources.Txt_Plugin_Name,
                                                         PGeneral.Properties.Resources.Msg_Error_DataFileNotCreated));
+                    list_contents.Add(null);
                     continue;
                 }
 
@@ -257,6 +260,7 @@ namespace PGeneral
                                             new PMessagePlugin(EPMessageType.Error,
                                                 PGeneral.Properties.Resources.Txt_Plugin_Name, error_message);
                     list_message.Add(mes);
+                    list_contents.Add(null);
                     continue;
                 }
                 else
@@ -264,7 +268,7 @@ namespace PGeneral
             }
 
 
-            if (list_contents.Count == 0)
+            if (list_contents.All(c => c == null))
             {
                 list_message.Add(new PMessagePlugin(EPMessageType.Error,
                                                     PGeneral.Properties.Resources.Txt_Plugin_Name,
