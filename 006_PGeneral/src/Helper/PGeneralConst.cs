@@ -143,7 +143,7 @@ namespace PGeneral.Helper
             { ESiPrefix.Nano, "E-09" },
             { ESiPrefix.Micro, "E-06" },
             { ESiPrefix.Milli, "E-03" },
-            { ESiPrefix.Centi, "1.0E-02" },
+            { ESiPrefix.Centi, "E-02" },
             { ESiPrefix.Deci, "E-01" },
             { ESiPrefix.Deca, "E+01" },
             { ESiPrefix.Hecto, "E+02" },
