@@ -42,6 +42,17 @@ namespace PLoggingViewer.Tests
         }
 
         [Fact]
+        public void Viewer_ARowWithoutTheSecondChannel_GraphsAndListsTheRow()
+        {
+            DropTarget viewer = OpenViewer(TwoChannelsJsonWith(l => l.ListList[0].ChannelList.RemoveAt(1)));
+
+            Assert.Equal(2, ControllerOf(viewer).GraphView.PltvGraph.Model.Series.Count);
+            DataRow row = Assert.Single(((DataTable)ControllerOf(viewer).LoggingDataListBindingSource.DataSource).Rows.Cast<DataRow>());
+            Assert.Equal("1.0 V", row[2]);
+            viewer.Close();
+        }
+
+        [Fact]
         public void Report_WithTheFirstChannelHidden_FillsTheSecondChannelsValues()
         {
             DropTarget viewer = OpenViewer(TwoChannelsJson);

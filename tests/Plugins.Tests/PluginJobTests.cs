@@ -171,6 +171,52 @@ namespace Plugins.Tests
         }
 
         [Fact]
+        public void Logging_ExportFile_WritesTheMaxAndMinOfAChannelWithoutAverage()
+        {
+            CommonHeader header = AddDataSet("logging", "20240501090000_logging.json", "2024/05/01 09:00:00", LoggingJson.Replace("\"ave\":{\"value\":\"1.5\",\"si\":\"\",\"unit\":\"A\"},", ""));
+            string target = Path.Combine(mOut, "l.csv");
+
+            PMessagePlugin message;
+            Assert.Equal(1, new PLogging.PExportLogging().RunExport(header, target, mOpt, out message));
+
+            Assert.Contains("CH1,,,2.0,A,2024/05/01,09:00:10,1.0,A,2024/05/01,09:00:00", File.ReadAllLines(target));
+        }
+
+        [Fact]
+        public void Logging_ExportFile_WithAnEmptyStatisticsList_WritesTheData()
+        {
+            CommonHeader header = AddDataSet("logging", "20240501090000_logging.json", "2024/05/01 09:00:00", WithoutStatistics(LoggingJson));
+            string target = Path.Combine(mOut, "l.csv");
+
+            PMessagePlugin message;
+            Assert.Equal(1, new PLogging.PExportLogging().RunExport(header, target, mOpt, out message));
+
+            Assert.Contains("2,2024/05/01,09:00:10,2024/05/01 09:00:10,2.00E+00", File.ReadAllLines(target));
+        }
+
+        [Fact]
+        public void Logging_ExportFolder_JoinsConsecutiveDataSetsWithEmptyStatisticsLists()
+        {
+            var headers = new List<CommonHeader>
+            {
+                AddDataSet("logging", "a_logging.json", "2024/05/01 09:00:00", WithoutStatistics(LoggingJson)),
+                AddDataSet("logging", "b_logging.json", "2024/05/01 09:00:20", WithoutStatistics(LoggingJson.Replace("09:00:10", "09:00:30").Replace("09:00:00", "09:00:20"))),
+            };
+
+            List<PMessagePlugin> messages;
+            Assert.Equal(1, new PLogging.PExportLogging().RunExport(headers, mOut, mOpt, out messages));
+
+            string[] lines = File.ReadAllLines(Assert.Single(Directory.GetFiles(mOut)));
+            Assert.Contains("4,2024/05/01,09:00:30,2024/05/01 09:00:30,2.00E+00", lines);
+        }
+
+        private static string WithoutStatistics(string json)
+        {
+            int at = json.IndexOf("\"statistics\""), end = json.IndexOf("\"list\"");
+            return json.Remove(at, end - at).Insert(at, "\"statistics\":[],");
+        }
+
+        [Fact]
         public void Logging_ExportFolder_NamesFilesBySaveTimeTypeAndCount()
         {
             var headers = new List<CommonHeader>

@@ -137,7 +137,7 @@ namespace PLoggingViewer.XHelper
                 chComment = logging.Comment.Count;
             }
 
-            if (logging.Statistics != null)
+            if (logging.Statistics != null && logging.Statistics.Any())
             {
                 if (logging.Statistics[0].ChannelList != null)
                 {
@@ -199,11 +199,14 @@ namespace PLoggingViewer.XHelper
                         m.Date = l.Date;
                         m.Time = l.Time;
                         m.Datetime = DateTime.Parse(string.Format("{0} {1}", l.Date, l.Time));
-                        m.Value = l.ChannelList[ch].Value;
-                        m.Exp = l.ChannelList[ch].Exp;
+                        if (l.ChannelList != null && ch < l.ChannelList.Count)
+                        {
+                            m.Value = l.ChannelList[ch].Value;
+                            m.Exp = l.ChannelList[ch].Exp;
+                            m.Unit = string.Format("{0}{1}", l.ChannelList[ch].Si, l.ChannelList[ch].Unit);
+                        }
                         //基数単位が入ったデータを数値データとして扱えるようにする。
                         m.DoubleValue = RealTimeLoggingHelper.GetDoubleValue(m.Value);
-                        m.Unit = string.Format("{0}{1}", l.ChannelList[ch].Si, l.ChannelList[ch].Unit);
 
                         // MAX  MIN を取得する。
                         double max_min_value = GetDoubleValueForMaxMin(m.Value);

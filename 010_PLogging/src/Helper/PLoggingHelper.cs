@@ -176,6 +176,10 @@ namespace PLogging.Helper
 
                     logging = JsonSerializer.Deserialize<Logging>(json_utf8, null);
                 }
+                if (logging != null && (logging.Statistics == null || !logging.Statistics.Any()))
+                {
+                    logging.Statistics = new List<Logging.LStatistic>() { new Logging.LStatistic() { ChannelList = new List<Logging.LStatistic.LSChannel>() } };
+                }
             }
             catch (Exception e)
             {
@@ -222,7 +226,7 @@ namespace PLogging.Helper
                 comment_count = logging.Comment.Count;
             }
 
-            if (logging.Statistics != null)
+            if (logging.Statistics != null && logging.Statistics.Any())
             {
                 if (logging.Statistics[0].ChannelList != null)
                 {
@@ -249,11 +253,23 @@ namespace PLogging.Helper
             for (int i = 0; i < max_ch; i++)
             {
                 logging_ex.Channels[i].Index = i;
-                logging_ex.Channels[i].Instrument = logging.Instruments[i];
-                logging_ex.Channels[i].Color = logging.Color[i];
-                logging_ex.Channels[i].Comment = logging.Comment[i];
+                if (i < instruimenet_count)
+                {
+                    logging_ex.Channels[i].Instrument = logging.Instruments[i];
+                }
+                if (i < color_count)
+                {
+                    logging_ex.Channels[i].Color = logging.Color[i];
+                }
+                if (i < comment_count)
+                {
+                    logging_ex.Channels[i].Comment = logging.Comment[i];
+                }
 
-                logging_ex.Channels[i].Statistic = logging.Statistics[0].ChannelList[i];
+                if (i < stat_ch_count)
+                {
+                    logging_ex.Channels[i].Statistic = logging.Statistics[0].ChannelList[i];
+                }
 
                 logging_ex.Channels[i].Unit = dict_unit.ContainsKey(i) ? dict_unit[i] : "";
 
@@ -267,10 +283,13 @@ namespace PLogging.Helper
                     ch_meas.Date = data.Date;
                     ch_meas.Time = data.Time;
                     ch_meas.Datetime = DateTime.Parse(string.Format("{0} {1}", data.Date, data.Time));
-                    ch_meas.Value = data.ChannelList[i].Value;
-                    ch_meas.Exp = data.ChannelList[i].Exp;
+                    if (data.ChannelList != null && i < data.ChannelList.Count)
+                    {
+                        ch_meas.Value = data.ChannelList[i].Value;
+                        ch_meas.Exp = data.ChannelList[i].Exp;
+                        ch_meas.Unit = string.Format("{0}{1}", data.ChannelList[i].Si, data.ChannelList[i].Unit);
+                    }
                     ch_meas.DoubleValue = GetDoubleValue(ch_meas.Value);
-                    ch_meas.Unit = string.Format("{0}{1}", data.ChannelList[i].Si, data.ChannelList[i].Unit);
                     logging_ex.Channels[i].ListMeas.Add(ch_meas);
                     index++;
                 }
@@ -388,9 +407,10 @@ namespace PLogging.Helper
             {
                 return ret;
             }
-            if (string.IsNullOrEmpty(channel.Ave.Value) &&
+            if ((channel.Ave != null) &&
+                (string.IsNullOrEmpty(channel.Ave.Value) &&
                 string.IsNullOrEmpty(channel.Ave.Si) &&
-                string.IsNullOrEmpty(channel.Ave.Unit))
+                string.IsNullOrEmpty(channel.Ave.Unit)))
             {
                 return ret;
             }
