@@ -2315,7 +2315,7 @@ namespace PBattery
             {
                 //数値変換
                 double dDigit = Math.Pow(10, GetDigitV(v_range));
-                double_v = (int_v) / dDigit;
+                double_v = (int_v - (str_version == "V9.00" ? 16000 : 10000)) / dDigit;
             }
             else
             {
@@ -2354,7 +2354,7 @@ namespace PBattery
             {
                 //数値変換
                 double dDigit = Math.Pow(10, GetDigitV_3554(v_range));
-                double_v = (int_v) / dDigit;
+                double_v = (int_v - 6000) / dDigit;
             }
             else
             {
