@@ -629,8 +629,11 @@ namespace PBattery
                 return ret;
             }
 
+            int folder_index = -1;
+            List<int> list_loaded_index = new List<int>();
             foreach (string contents_folder_path in list_contents_folder_path)
             {
+                folder_index++;
                 if (!Directory.Exists(contents_folder_path))
                 {
                     _list_message.Add(new PluginContract.PMessagePlugin(
@@ -685,7 +688,11 @@ namespace PBattery
                     continue;
                 };
                 list_contents.Add(contents);
+                list_loaded_index.Add(folder_index);
             }
+            // 読み込めたデータに合わせてヘッダーと日時文字列を揃える
+            KeepLoadedItems(list_common_header, list_loaded_index);
+            KeepLoadedItems(list_info_object, list_loaded_index);
             if (list_contents.Count == 0)
             {
                 return ret;
@@ -1182,6 +1189,17 @@ namespace PBattery
 
             ret = true;
             return ret;
+        }
+
+        /// <summary>
+        /// 指定したインデックスの要素のみをリストに残す
+        /// </summary>
+        private static void KeepLoadedItems<T>(List<T> list, List<int> list_loaded_index)
+        {
+            if (list == null) return;
+            List<T> kept = list_loaded_index.Where(i => i < list.Count).Select(i => list[i]).ToList();
+            list.Clear();
+            list.AddRange(kept);
         }
     }
 }
