@@ -242,11 +242,13 @@ namespace PBattery
                     double v_th_w = threshold != null ? BatteryConst.GetDoubleValueThV(threshold.C_voltage_w, true, true) : BatteryConst.GetDoubleValueThV(data.C_voltage_w, b_exit, b_on_off);
 
                     //船方時はゼロにしてマキシマムとミニマムから除外しておく
-                    if (double.IsNaN(r_val))
+                    bool b_nan_r = double.IsNaN(r_val);
+                    bool b_nan_v = double.IsNaN(v_val);
+                    if (b_nan_r)
                     {
                         r_val = 0;
                     }
-                    if (double.IsNaN(v_val))
+                    if (b_nan_v)
                     {
                         v_val = 0;
                     }
@@ -256,10 +258,10 @@ namespace PBattery
                     }
 
                     //最大値・最小値を取得する
-                    if (max_min_r.Max < r_val) { max_min_r.Max = r_val; }
-                    if (max_min_r.Min > r_val) { max_min_r.Min = r_val; }
-                    if (max_min_v.Max < v_val) { max_min_v.Max = v_val; }
-                    if (max_min_v.Min > v_val) { max_min_v.Min = v_val; }
+                    if (!b_nan_r && max_min_r.Max < r_val) { max_min_r.Max = r_val; }
+                    if (!b_nan_r && max_min_r.Min > r_val) { max_min_r.Min = r_val; }
+                    if (!b_nan_v && max_min_v.Max < v_val) { max_min_v.Max = v_val; }
+                    if (!b_nan_v && max_min_v.Min > v_val) { max_min_v.Min = v_val; }
                     if (max_min_t.Max < t_val) { max_min_t.Max = t_val; }
                     if (max_min_t.Min > t_val) { max_min_t.Min = t_val; }
 
@@ -277,7 +279,7 @@ namespace PBattery
                         {
                             judge_count.FialR++;
                         }
-                        else if (!double.IsNaN(r_val) && !double.IsNaN(r_th_w) && !double.IsNaN(r_th_f))
+                        else if (!b_nan_r && !double.IsNaN(r_th_w) && !double.IsNaN(r_th_f))
                         {
                             if (r_th_f < r_val)
                             {
@@ -299,9 +301,9 @@ namespace PBattery
                         if (BatteryConst.GetErrStringV(EErrorV.P_OVER, EBRangeV.V_6) == v_str ||
                             BatteryConst.GetErrStringV(EErrorV.N_OVER, EBRangeV.V_6) == v_str)
                         {
-                            judge_count.Pass++;
+                            judge_count.PassV++;
                         }
-                        else if (!double.IsNaN(v_val) && !double.IsNaN(v_th_w))
+                        else if (!b_nan_v && !double.IsNaN(v_th_w))
                         {
                             if (v_th_w > v_val)
                             {
@@ -360,9 +362,9 @@ namespace PBattery
             if (cnt_t[EBUnitT.degF] > 0)            { unit_t = EBUnitT.degF; range_chk_t++; }
             if (cnt_v[EBRangeV.V_6] > 0)            { max_range_v = EBRangeV.V_6; range_chk_v++; }
             if (cnt_v[EBRangeV.V_60] > 0)           { max_range_v = EBRangeV.V_60; range_chk_v++; }
-            b_mix_range_r = range_chk_r == 1;
-            b_mix_range_v = range_chk_v == 1;
-            b_mix_unit_t = range_chk_t == 1;
+            b_mix_range_r = range_chk_r > 1;
+            b_mix_range_v = range_chk_v > 1;
+            b_mix_unit_t = range_chk_t > 1;
         }
 
         #endregion

@@ -235,5 +235,24 @@ namespace PBattery.Tests
                 }
             }
         }
+
+        [Fact]
+        public void ViewerCountsAnOverRangeVoltageAsAVoltagePassAndShowsOneTemperatureUnit()
+        {
+            using (var bank = new BatteryBank())
+            {
+                string over = "2;2024/06/01;08:11:00;300m\u03a9;120.0;m\u03a9;150.0;m\u03a9;200.0;m\u03a9;60V;+OVER;V;11.00;V;23.6;\u00b0C;PASS;\r\n";
+                string header_file = Path.Combine(bank.Dir, "headers.json");
+                File.WriteAllText(header_file, JsonSerializer.Serialize(ImportCsv(bank, CsvBT3554 + over)), Encoding.UTF8);
+                using (var viewer = new PBatteryViewer.FrmBatteryViewer("ipcsrv_dataviewer", header_file))
+                {
+                    PBatteryViewer.FrmDataViewer data = viewer.DataViewer;
+                    data.CbxParameterGraph.SelectedIndex = (int)PBatteryViewer.EViewParameter._V;
+                    Assert.Equal(new[] { "2", "0" }, new[] { "tbxGraphJudgePass", "tbxGraphJudgeWarn" }.Select(n => data.Controls.Find(n, true)[0].Text).ToArray());
+                    data.CbxParameterGraph.SelectedIndex = (int)PBatteryViewer.EViewParameter._T;
+                    Assert.Equal("\u00b0C", data.PltvGraph.Model.Axes[1].Unit);
+                }
+            }
+        }
     }
 }
