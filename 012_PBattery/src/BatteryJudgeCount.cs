@@ -61,13 +61,19 @@ namespace PBattery
             mPass = 0;
             mWarn = 0;
             mFail = 0;
+            mOff = 0;
+            mNoJudge = 0;
 
             mPassR = 0;
             mWarnR = 0;
             mFailR = 0;
+            mOffR = 0;
+            mNoJudgeR = 0;
 
             mPassV = 0;
             mWarnV = 0;
+            mOffV = 0;
+            mNoJudgeV = 0;
 
         }
     }
