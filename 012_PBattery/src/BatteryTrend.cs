@@ -57,6 +57,7 @@ namespace PBattery
                 for (int i = 0; i < 500; i++)
                 {
                     BDataPlot plot_data = new BDataPlot(i + 1);
+                    this.DataList.Add(plot_data);
                 }
             }
         }
