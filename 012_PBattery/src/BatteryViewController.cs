@@ -571,7 +571,7 @@ namespace PBattery
                 // データテーブルの更新
                 this.mModel.DbCore.SetDt(table, strConnString);
 
-                return true;
+                return flg;
             }
             catch (Exception ex)
             {
