@@ -570,6 +570,9 @@ namespace PBattery
             }
             catch (Exception ex)
             {
+                this.splitContainer.Panel1.Enabled = true;
+                this.btnCloseDelete.Enabled = true;
+                this.btnDeleteMemory.Enabled = true;
                 MessageHelper.ShowMsgErrorEx(ex.Message, this);
             }
         }
@@ -1333,7 +1336,7 @@ namespace PBattery
 
                         foreach (string uuid in linkedUuid)
                         {
-                            DataGridViewRow row = (from r in this.dgvThreshTableList.Rows.Cast<DataGridViewRow>() where (r.Cells["ColUuid"].Value.ToString()).Equals(uuid) select r).First();
+                            DataGridViewRow row = (from r in this.dgvThreshTableList.Rows.Cast<DataGridViewRow>() where Convert.ToString(r.Cells["ColUuid"].Value).Equals(uuid) select r).FirstOrDefault();
                             if (row != null) 
                             {
                                 row.Selected = true;
