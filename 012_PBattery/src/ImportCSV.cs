@@ -1070,6 +1070,10 @@ namespace PBattery
                                                 if (mColumnHeaderDictionary_BT3554.ContainsValue(strArray[i]))
                                                 {
                                                     var key = mColumnHeaderDictionary_BT3554.FirstOrDefault(x => x.Value == strArray[i]).Key;
+                                                    if (key == CsvColumnHeader_BT3554.Unit_R && i > 0 && csvColumnHeaderDictionary_BT3554.ContainsKey(i - 1) && csvColumnHeaderDictionary_BT3554[i - 1] == CsvColumnHeader_BT3554.T)
+                                                    {
+                                                        key = CsvColumnHeader_BT3554.Unit_T;
+                                                    }
                                                     csvColumnHeaderDictionary_BT3554[i] = key;
                                                 }
                                             }

@@ -141,6 +141,17 @@ namespace PBattery.Tests
         }
 
         [Fact]
+        public void BT3554CsvInFahrenheitKeepsItsTemperatureUnit()
+        {
+            using (var bank = new BatteryBank())
+            {
+                Battery.BData d1 = ReadBattery(ImportCsv(bank, CsvBT3554.Replace("23.5;\u00b0C", "74.3;\u00b0F")).Single()).DataList.Single();
+                Assert.Equal("74.3E+00", d1.Temperature);
+                Assert.Equal((int)EBUnitT.degF, d1.TempUnit);
+            }
+        }
+
+        [Fact]
         public void ExportedCsvImportsBackIntoHeadersAndData()
         {
             using (var bank = new BatteryBank())
