@@ -33,9 +33,12 @@ namespace PImage
                 }
 
                 // Objectを変換し出力する
-                if (!ConvertObject(image_object, target_file_path))
+                using (image_object)
                 {
-                    return ret;
+                    if (!ConvertObject(image_object, target_file_path))
+                    {
+                        return ret;
+                    }
                 }
             }
             catch (System.Exception exp)
