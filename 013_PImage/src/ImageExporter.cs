@@ -261,10 +261,10 @@ namespace PImage
 
             foreach (string folder_path in list_contents_folder_path)
             {
-                if (!System.IO.Directory.Exists(folder_path)) continue;
+                if (!System.IO.Directory.Exists(folder_path)) { list_contents.Add(null); continue; }
                 List<string> list_file_path = System.IO.Directory.GetFiles(folder_path).ToList();
-                if (list_file_path == null) continue;
-                if (list_file_path.Count == 0) continue;
+                if (list_file_path == null) { list_contents.Add(null); continue; }
+                if (list_file_path.Count == 0) { list_contents.Add(null); continue; }
 
                 ImageContent content;
                 string err_message = "";
@@ -273,13 +273,14 @@ namespace PImage
                     PMessagePlugin _message = string.IsNullOrEmpty(err_message) ? new PMessagePlugin(EPMessageType.Error, Resources.Txt_Plugin_DataType_Image, Resources.Msg_Error_DataFileNotCreated, null)
                                                                                 : new PMessagePlugin(EPMessageType.Error, Resources.Txt_Plugin_DataType_Image, err_message, null);
                     _list_message.Add(_message);
+                    list_contents.Add(null);
                     continue;
                 }
 
                 list_contents.Add(content);
             }
 
-            if (list_contents.Count == 0)
+            if (list_contents.All(c => c == null))
             {
                 _list_message.Add(new PMessagePlugin(EPMessageType.Error, Resources.Txt_Plugin_Name_Image, Resources.Msg_Error_DataFileNotCreated, null));
                 return ret;
