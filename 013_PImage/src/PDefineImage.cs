@@ -108,7 +108,7 @@ namespace PImage
     public class PDefineImageMemo : IPDefine
     {
         private bool mValid = true;
-        private string mAssembly = "PGeneral.dll";
+        private string mAssembly = "PImage.dll";
         private string mResourceID_Name = "Txt_Plugin_Name_Memo";
         private string mResourceID_DataType = "Txt_Plugin_DataType_Memo";
         private string mResourceID_Instrument = "";

@@ -17,7 +17,7 @@ namespace PImage
         /// <summary>使用可能フラグ</summary>
         private bool mValid = true;
         /// <summary>アセンブリファイルパス</summary>
-        private String mAssembly = "PGeneral.dll";
+        private String mAssembly = "PImage.dll";
         /// <summary>プラグイン名リソースID</summary>
         private String mResourceID_Name = "Txt_Plugin_Name_General";
         /// <summary>プラグインデータ種別名リソースID</summary>

@@ -19,7 +19,7 @@ namespace PPDF
 			get { return mValid; }
 			set { mValid = value; }
 		}
-		private string mAssembly = "PGeneral.dll";
+		private string mAssembly = "PPDF.dll";
 		public string Assembly
 		{
 			get { return mAssembly; }
