@@ -67,7 +67,7 @@ namespace Brilavel.SmartSite.Data
         public int CompareTo(Class2300Alarm other)
         {
             int ret;
-            int size = (int)((this.AlarmDate - other.AlarmDate).Ticks / System.TimeSpan.TicksPerSecond);
+            int size = Math.Sign((this.AlarmDate - other.AlarmDate).Ticks / System.TimeSpan.TicksPerSecond);
             if (size != 0)
             {
                 ret = size;

@@ -1,4 +1,5 @@
 using System;
+using System.Collections.Generic;
 using Brilavel.SmartSite.Data;
 using Xunit;
 using A = Brilavel.SmartSite.Data.Module2300Alarm.Enum2300Alarm;
@@ -50,6 +51,19 @@ public class Class2300AlarmTests
         Assert.Equal(Base.AddHours(1), a.PowerRecoveryDate);
         Assert.Equal(Base.AddSeconds(60), a.AlarmDate);
         Assert.Equal("停電", Module2300Alarm.Get2300AlarmTypeString(A.TARGET_BASE_UNLOAD));
+    }
+
+    [Fact]
+    public void AlarmOfAnAllOnesTimeSortsFirst()
+    {
+        var known = Class2300Alarm.GetAlarmDataVer3Format(Record(21, 0));
+        var record = Record(21, 0);
+        for (int i = 4; i < 8; i++) record[i] = 0xff;
+        var unknown = Class2300Alarm.GetAlarmDataVer3Format(record);
+        var list = new List<Class2300Alarm> { known, unknown };
+        list.Sort();
+        Assert.Equal(DateTime.MinValue, unknown.AlarmDate);
+        Assert.Same(unknown, list[0]);
     }
 
     [Fact]
