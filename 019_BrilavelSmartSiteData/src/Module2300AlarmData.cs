@@ -144,7 +144,7 @@ namespace Brilavel.SmartSite.Data
                     result = a.AlarmItem.AlarmKind - other.AlarmItem.AlarmKind;
                     if (result != 0)
                     {
-                        if (a.AlarmItem.AlarmKind >= 15) //15以上の異常系はコメントより前に表示するように逆順にしておく
+                        if (a.AlarmItem.AlarmKind >= 15 && other.AlarmItem.AlarmKind >= 15) //15以上の異常系はコメントより前に表示するように逆順にしておく
                             ret = result;
                         else
                             ret = result * -1;

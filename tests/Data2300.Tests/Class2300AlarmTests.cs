@@ -66,6 +66,19 @@ public class Class2300AlarmTests
         Assert.Same(unknown, list[0]);
     }
 
+    // An alarm of kind 15 or more and one below it, at the same time and channel: both start orders sort alike.
+    [Fact]
+    public void AlarmsOfOneTimeAndChannelSortAlikeFromEitherOrder()
+    {
+        var high = new ClassAlarmData(new ClassAlarmDataItem { AlarmDate = Base, ChNo = 1, AlarmKind = (int)A.LoRapidOccur });
+        var low = new ClassAlarmData(new ClassAlarmDataItem { AlarmDate = Base, ChNo = 1, AlarmKind = (int)A.LoOccur });
+        var one = new List<ClassAlarmData> { high, low };
+        var two = new List<ClassAlarmData> { low, high };
+        one.Sort();
+        two.Sort();
+        Assert.Equal(one, two);
+    }
+
     [Fact]
     public void UnknownKindsGiveNoAlarm()
     {
