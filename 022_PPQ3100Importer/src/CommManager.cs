@@ -260,7 +260,7 @@ namespace PPQ3100Importer
                 {
                     // データの受信
                     recv_size = m_CommIf.RecieveData(ref recv_bytes, request_size);
-                    if (recv_size < 0)
+                    if (recv_size <= 0)
                     {
                         m_Status = ECOMMSTATUS.RECV_ERROR;
                         LogWriter.PutLog("RecieveData(): IComm.RecieveData(): Read Error");
