@@ -81,7 +81,7 @@ namespace GENNECTXFileBank
                         {
                             if (text.Split(' ').Length != 5) return "";
                         }
-                        length += text.Length + 2;//CRLFで-2
+                        length += Encoding.UTF8.GetByteCount(text) + 2;//CRLFで-2
 
                         // EOFまでこれを繰り返す
 
@@ -98,7 +98,7 @@ namespace GENNECTXFileBank
                             {
                                 if (!DateTime.TryParse(logDate + " " + logTime, out result))
                                 {
-                                    length -= (text.Length + 2);
+                                    length -= (Encoding.UTF8.GetByteCount(text) + 2);
                                     return "";
                                 }
                             }

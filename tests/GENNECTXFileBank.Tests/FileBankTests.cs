@@ -98,6 +98,17 @@ namespace GENNECTXFileBank.Tests
         }
 
         [Fact]
+        public void UploadAfterANonAsciiFileNameIsAnnounced()
+        {
+            Upload("192.168.1.10", "/1/測定.csv", new byte[] { 1 });
+            Upload("192.168.1.10", "/1/W0002.csv", new byte[] { 1 });
+            RunLoop();
+
+            Assert.True(File.Exists(Path.Combine("bank", ReceiveHeader().Folder) + "/1/測定.csv"));
+            Assert.True(File.Exists(Path.Combine("bank", ReceiveHeader().Folder) + "/1/W0002.csv"));
+        }
+
+        [Fact]
         public void FailedMoveIsListedForRetryAndRetriedOnTheNextPass()
         {
             // The data set folder of /<9 digits>/<8 digits> comes from the moved-folder list; a file in its place makes the move fail.
