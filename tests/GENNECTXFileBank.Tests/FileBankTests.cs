@@ -48,10 +48,10 @@ namespace GENNECTXFileBank.Tests
             File.AppendAllText("ftplog/u_ex240501.log", "2024-05-01 10:00:0" + (++mLine) + " " + ip + " STOR " + ftpFile + "\r\n");
         }
 
-        private void RunLoop()
+        // As Program.Main does: the service's language sets the culture of the thread that runs the loop.
+        private void RunLoop(string lang = "en-US")
         {
-            var main = new Main("en-US");
-            mLoop = new Thread(main.checkFile) { IsBackground = true };
+            mLoop = new Thread(() => new Main(lang).checkFile()) { IsBackground = true };
             mLoop.Start();
         }
 
@@ -67,12 +67,12 @@ namespace GENNECTXFileBank.Tests
         }
 
         // A logger binary file: HW header (count of header blocks, trigger date/time) and an HW-001 block (interval, samples, start).
-        private static byte[] LoggerBinary()
+        private static byte[] LoggerBinary(string interval = "1s")
         {
             var bytes = new byte[1024];
             Action<int, string> put = (offset, text) => Encoding.ASCII.GetBytes(text).CopyTo(bytes, offset);
             put(12, "2"); put(84, "24-05-01"); put(96, "10:00:00");
-            put(512, "HW-001"); put(512 + 24, "1s"); put(512 + 36, "60"); put(512 + 72, "0");
+            put(512, "HW-001"); put(512 + 24, interval); put(512 + 36, "60"); put(512 + 72, "0");
             return bytes;
         }
 
@@ -95,6 +95,15 @@ namespace GENNECTXFileBank.Tests
             Assert.Equal(header.Folder, header.Uuid);
             Assert.True(File.Exists(Path.Combine("bank", header.Folder) + bankFile));
             Assert.False(File.Exists("ftproot" + ftpFile));
+        }
+
+        [Fact]
+        public void SubSecondIntervalUnderACommaDecimalLanguage()
+        {
+            Upload("192.168.1.10", "/1/W0001.mem", LoggerBinary("100ms"));
+            RunLoop("it-IT");
+
+            Assert.Equal("2024/05/01 10:00:00～2024/05/01 10:00:05", ReceiveHeader().Comment);
         }
 
         [Fact]

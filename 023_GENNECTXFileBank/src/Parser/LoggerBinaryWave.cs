@@ -155,8 +155,8 @@ namespace GENNECTXFileBank.Parser
             string interval = INTERVALS[pickContent(buf, 2, 1)];
             int start = Int32.Parse(pickContent(buf, 6, 1));
             int end = start + Int32.Parse(pickContent(buf, 3, 1)) - 1;
-            startDatetime = triggerDatetime.AddSeconds(start * Double.Parse(interval));
-            endDatetime = triggerDatetime.AddSeconds(end * Double.Parse(interval));
+            startDatetime = triggerDatetime.AddSeconds(start * Double.Parse(interval, CultureInfo.InvariantCulture));
+            endDatetime = triggerDatetime.AddSeconds(end * Double.Parse(interval, CultureInfo.InvariantCulture));
         }
 
         private string pickContent(string buf, int index, int len)
