@@ -83,6 +83,7 @@ namespace GENNECTXFileBank.Tests
         [InlineData("192.168.1.11", "/2/M0001.txt", "Date,CH1", "Memory", "RecorderMeasure", "2024-05-01 11:00:00", "", "/2/M0001.txt")]
         [InlineData("192.168.1.12", "/3/240501/PW001.csv", "2024-05-01 10:00:00,START\r\nDate,CH1\r\n2024-05-01 10:20:00,STOP", "PowerLogger", "PowerLoggerFolder",
             "2024/05/01 10:00:00", "2024/05/01 10:00:00～2024/05/01 10:20:00", "/3_240501/PW001.csv")]
+        [InlineData("192.168.1.12", "/3/240501/PW002.csv", "Date,CH1\r\n2024-05-01 10:20:00,1", "PowerLogger", "PowerLoggerFolder", " ", "～2024/05/01 10:20:00", "/3_240501/PW002.csv")]
         [InlineData("192.168.1.13", "/4/EVENT/00001.evt", "\0\0\0\0", "PQ3100", "PQAFolder", "2024/05/01 11:00:00", "", "/4/EVENT/00001.evt")]
         [InlineData("192.168.1.11", "/2/S0001.png", "png", "Memory", "Image", "2024-05-01 11:00:00", "", "/2/S0001.png")]
         public void UploadIsParsedMovedAndAnnounced(string ip, string ftpFile, string content, string type, string title, string datetime, string comment, string bankFile)

@@ -29,8 +29,9 @@ namespace GENNECTXFileBank.Parser
             }
                 
             string time_period = startTime + "～" + endTime;
-            commonHeader.Date = startTime.Split(' ')[0];
-            commonHeader.Time = startTime.Split(' ')[1];
+            string[] startParts = startTime.Split(' ');
+            commonHeader.Date = startParts[0];
+            commonHeader.Time = startParts.Length > 1 ? startParts[1] : "";
 
             commonHeader.Datetime = commonHeader.Date + " " + commonHeader.Time;
             commonHeader.Title = Properties.Resources.Txt_Title_PowerLoggerFolder;
