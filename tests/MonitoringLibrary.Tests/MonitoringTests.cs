@@ -210,3 +210,56 @@ namespace MonitoringLibrary.Tests
         }
     }
 }
+
+namespace MonitoringLibrary.Tests
+{
+    using BRILAVEL.GENNECT.One.Common.Utilities;
+    using Brilavel.SmartSite.MainObject;
+
+    public class MonitorBufferTests
+    {
+        private static Dictionary<string, object> Measured(string ch, string value)
+        {
+            return new Dictionary<string, object>
+            {
+                { "sensor", new Dictionary<string, string> { { "model", "LR8450" }, { "serial", "250101001" }, { "ch", ch } } },
+                { "datetime", "" }, { "value", value }, { "exp", "E+00" }, { "unit", "V" }, { "si", "" },
+            };
+        }
+
+        [Fact]
+        public void Alarm_FilesTheBufferedValuesOfAChannelMissingFromTheFirstSample()
+        {
+            string root = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"));
+            var buffer = new ClassFuncMonitorBuffer(root, "MonitoringLibrary.Tests", null, null);
+            buffer.StartWatchAlarm(buffer.Interval, 8, 0);
+            try
+            {
+                // CH2 gave no answer in the first round.
+                DateTime time = new DateTime(2024, 5, 1, 10, 0, 0);
+                buffer.AddBuffer(new QmeasCompletedEventArgs(time, new List<Dictionary<string, object>> { Measured("CH1", "+1.5000E+00") }),
+                                 CommonUtility.TimeResolutionAbs.Time0_1Sec);
+                buffer.AddBuffer(new QmeasCompletedEventArgs(time.AddSeconds(1), new List<Dictionary<string, object>> { Measured("CH1", "+1.5100E+00"), Measured("CH2", "+2.5000E+00") }),
+                                 CommonUtility.TimeResolutionAbs.Time0_1Sec);
+
+                buffer.TriggerBuffer(new[] { new ClassAlarmData() });
+                DateTime limit = DateTime.Now.AddSeconds(10);
+                while (!(Directory.Exists(root) && Directory.GetFiles(root, "logging.json", SearchOption.AllDirectories).Any()) && DateTime.Now < limit)
+                {
+                    Thread.Sleep(20);
+                }
+
+                string file = Assert.Single(Directory.Exists(root) ? Directory.GetFiles(root, "logging.json", SearchOption.AllDirectories) : new string[0]);
+                Assert.Contains("LR8450#250101001#CH2", File.ReadAllText(file));
+            }
+            finally
+            {
+                buffer.StopWatchAlarm();
+                if (Directory.Exists(root))
+                {
+                    Directory.Delete(root, true);
+                }
+            }
+        }
+    }
+}

@@ -130,7 +130,7 @@ namespace MonitoringLibrary.XAccess {
 					if (channel == null)
 						continue;
 
-					if (i == 0) {
+					if (i == 0 || !channelStatistics.ContainsKey(channel.ChannelIdName)) {
 						if (!channelStatistics.ContainsKey(channel.ChannelIdName)) {
 							channelStatistics[channel.ChannelIdName] = new Dictionary<string, object> {
 								{ "Instrument",         string.Format("{0}#{1}", channel.Model, channel.Serial) },
