@@ -113,6 +113,27 @@ namespace MonitoringLibrary.Tests
         }
 
         [Fact]
+        public void LanScan_ReplacesTheListedEntryOfTheInstrumentItFindsAgain()
+        {
+            MainViewController controller = CreateMainController();
+            // Added by address in an earlier pass; its last check did not reach it.
+            controller.Model.RepositoryInterface.AddToTop(new LanInterface
+            {
+                Instrument = "LR8450", Serial = "250101001", Ip = "127.0.0.1", Port = mInstrument.Port.ToString(),
+                Mac = mInstrument.Mac, IsManualTcp = true, Ready = false, ReadyState = ELanReadyState.Unchecked,
+            });
+            bool updated = false;
+            controller.Model.RepositoryInterface.LanUpdator.LanRepositoryUpdated += (s, e) => updated = true;
+
+            controller.Execute(controller.CommandStartLanScan, new Dictionary<string, object> { { "isConsoleCall", false } }, null);
+            WaitFor(() => updated);
+
+            LanInterface lan = controller.Model.RepositoryInterface.LanRepository.Single(l => !l.IsEmpty);
+            Assert.True(lan.Ready);
+            Assert.Equal(ELanReadyState.Discovered, lan.ReadyState);
+        }
+
+        [Fact]
         public void Monitor_DeliversTheValueOfTheSelectedChannel()
         {
             MainViewController main = CreateMainController();

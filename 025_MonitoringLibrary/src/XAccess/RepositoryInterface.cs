@@ -268,7 +268,7 @@ namespace MonitoringLibrary.XAccess
 
                 for (int i = 0; i < mUsbRepository.Count; i++)
                 {
-                    if (!string.IsNullOrEmpty(mUsbRepository[i].Uuid))
+                    if (string.IsNullOrEmpty(mUsbRepository[i].Uuid))
                     {
                         continue;
                     }
@@ -286,7 +286,7 @@ namespace MonitoringLibrary.XAccess
 
                 for (int i = 0; i < mLanRepository.Count; i++)
                 {
-                    if (!string.IsNullOrEmpty(mLanRepository[i].Uuid))
+                    if (string.IsNullOrEmpty(mLanRepository[i].Uuid))
                     {
                         continue;
                     }
@@ -304,7 +304,7 @@ namespace MonitoringLibrary.XAccess
 
                 for (int i = 0; i < mRsRepository.Count; i++)
                 {
-                    if (!string.IsNullOrEmpty(mRsRepository[i].Uuid))
+                    if (string.IsNullOrEmpty(mRsRepository[i].Uuid))
                     {
                         continue;
                     }
@@ -321,7 +321,7 @@ namespace MonitoringLibrary.XAccess
                 BtInterface bt = obj as BtInterface;
                 for (int i = 0; i < mBtRepository.Count; i++)
                 {
-                    if (!string.IsNullOrEmpty(mBtRepository[i].Uuid))
+                    if (string.IsNullOrEmpty(mBtRepository[i].Uuid))
                     {
                         continue;
                     }
@@ -339,7 +339,7 @@ namespace MonitoringLibrary.XAccess
 
                 for (int i = 0; i < mGpibRepository.Count; i++)
                 {
-                    if (!string.IsNullOrEmpty(mGpibRepository[i].Uuid))
+                    if (string.IsNullOrEmpty(mGpibRepository[i].Uuid))
                     {
                         continue;
                     }
@@ -362,7 +362,7 @@ namespace MonitoringLibrary.XAccess
 
                 for (int i = 0; i < mUsbRepository.Count; i++)
                 {
-                    if (!string.IsNullOrEmpty(mUsbRepository[i].Uuid))
+                    if (string.IsNullOrEmpty(mUsbRepository[i].Uuid))
                     {
                         continue;
                     }
@@ -386,7 +386,7 @@ namespace MonitoringLibrary.XAccess
 
                 for (int i = 0; i < mLanRepository.Count; i++)
                 {
-                    if (string.IsNullOrEmpty(mLanRepository[i].Uuid) && mLanRepository[i].Uuid == lan.Uuid)
+                    if (!string.IsNullOrEmpty(mLanRepository[i].Uuid) && mLanRepository[i].Uuid == lan.Uuid)
                     {
                         isExist = true;
                         mLanRepository[i] = lan;
@@ -414,7 +414,7 @@ namespace MonitoringLibrary.XAccess
 
                 for (int i = 0; i < mRsRepository.Count; i++)
                 {
-                    if (!string.IsNullOrEmpty(mRsRepository[i].Uuid))
+                    if (string.IsNullOrEmpty(mRsRepository[i].Uuid))
                     {
                         continue;
                     }
@@ -438,13 +438,14 @@ namespace MonitoringLibrary.XAccess
 
                 for (int i = 0; i < mBtRepository.Count; i++)
                 {
-                    if (!string.IsNullOrEmpty(mBtRepository[i].Uuid))
+                    if (string.IsNullOrEmpty(mBtRepository[i].Uuid))
                     {
                         continue;
                     }
 
                     if (mBtRepository[i].Uuid == bt.Uuid)
                     {
+                        isExist = true;
                         mBtRepository[i] = bt;
                         break;
                     }
@@ -461,15 +462,14 @@ namespace MonitoringLibrary.XAccess
 
                 for (int i = 0; i < mGpibRepository.Count; i++)
                 {
-                    isExist = true;
-
-                    if (!string.IsNullOrEmpty(mGpibRepository[i].Uuid))
+                    if (string.IsNullOrEmpty(mGpibRepository[i].Uuid))
                     {
                         continue;
                     }
 
                     if (mGpibRepository[i].Uuid == gpib.Uuid)
                     {
+                        isExist = true;
                         mGpibRepository[i] = gpib;
                         break;
                     }
@@ -491,7 +491,7 @@ namespace MonitoringLibrary.XAccess
 
                 for (int i = 0; i < mUsbRepository.Count; i++)
                 {
-                    if (!string.IsNullOrEmpty(mUsbRepository[i].Uuid))
+                    if (string.IsNullOrEmpty(mUsbRepository[i].Uuid))
                     {
                         continue;
                     }
@@ -515,7 +515,7 @@ namespace MonitoringLibrary.XAccess
 
                 for (int i = 0; i < mLanRepository.Count; i++)
                 {
-                    if (string.IsNullOrEmpty(mLanRepository[i].Uuid) && mLanRepository[i].Uuid == lan.Uuid)
+                    if (!string.IsNullOrEmpty(mLanRepository[i].Uuid) && mLanRepository[i].Uuid == lan.Uuid)
                     {
                         isExist = true;
                         mLanRepository[i] = lan;
@@ -542,7 +542,7 @@ namespace MonitoringLibrary.XAccess
 
                 for (int i = 0; i < mRsRepository.Count; i++)
                 {
-                    if (!string.IsNullOrEmpty(mRsRepository[i].Uuid))
+                    if (string.IsNullOrEmpty(mRsRepository[i].Uuid))
                     {
                         continue;
                     }
@@ -566,13 +566,14 @@ namespace MonitoringLibrary.XAccess
 
                 for (int i = 0; i < mBtRepository.Count; i++)
                 {
-                    if (!string.IsNullOrEmpty(mBtRepository[i].Uuid))
+                    if (string.IsNullOrEmpty(mBtRepository[i].Uuid))
                     {
                         continue;
                     }
 
                     if (mBtRepository[i].Uuid == bt.Uuid)
                     {
+                        isExist = true;
                         mBtRepository[i] = bt;
                         break;
                     }
@@ -589,15 +590,14 @@ namespace MonitoringLibrary.XAccess
 
                 for (int i = 0; i < mGpibRepository.Count; i++)
                 {
-                    isExist = true;
-
-                    if (!string.IsNullOrEmpty(mGpibRepository[i].Uuid))
+                    if (string.IsNullOrEmpty(mGpibRepository[i].Uuid))
                     {
                         continue;
                     }
 
                     if (mGpibRepository[i].Uuid == gpib.Uuid)
                     {
+                        isExist = true;
                         mGpibRepository[i] = gpib;
                         break;
                     }
