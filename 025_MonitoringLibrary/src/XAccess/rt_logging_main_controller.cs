@@ -490,7 +490,6 @@ namespace MonitoringLibrary.XAccess
                 if (info.Type == type)
                 {
                     info.IsChecked = isChecked;
-                    break;
                 }
             }
         }
