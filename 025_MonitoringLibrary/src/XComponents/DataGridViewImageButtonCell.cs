@@ -210,6 +210,7 @@ namespace MonitoringLibrary.XComponents
             cell.HotButtonImage = this.HotButtonImage;
             cell.ButtonState = this.ButtonState;
             cell.Enabled = this.Enabled;
+            cell.ButtonVisible = this.ButtonVisible;
 
             return cell;
         }
