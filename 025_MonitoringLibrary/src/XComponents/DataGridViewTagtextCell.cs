@@ -49,7 +49,8 @@ namespace MonitoringLibrary.XComponents
                             {
                                 if (!((this.GetValue(rowIndex) == null) || (string.IsNullOrEmpty(this.GetValue(rowIndex).ToString()))))
                                 {
-                                    Bitmap bmp = new Bitmap(TagImage, new Size(12, 12));
+                                    using (Bitmap bmp = new Bitmap(TagImage, new Size(12, 12)))
+                                    {
 
                                     Point drawPoint = cellBounds.Location;
                                     drawPoint.X = drawPoint.X + 1;
@@ -108,6 +109,7 @@ namespace MonitoringLibrary.XComponents
                                     }
 
                                     return;
+                                    }
                                 }
                             }
                         }
