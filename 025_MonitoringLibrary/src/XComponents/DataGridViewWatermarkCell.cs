@@ -43,6 +43,7 @@ namespace MonitoringLibrary.XComponents
 
         protected override void Paint(Graphics graphics, Rectangle clipBounds, Rectangle cellBounds, int rowIndex, DataGridViewElementStates cellState, object value, object formattedValue, string errorText, DataGridViewCellStyle cellStyle, DataGridViewAdvancedBorderStyle advancedBorderStyle, DataGridViewPaintParts paintParts)
         {
+            Font watermarkFont = null;
             if ((this.OwningColumn.Site == null) || (!this.OwningColumn.Site.DesignMode))
             {
                 if ((this.RowIndex < 0) || (!this.IsInEditMode))
@@ -52,7 +53,7 @@ namespace MonitoringLibrary.XComponents
                         if (((this.GetValue(rowIndex) == null) || (string.IsNullOrEmpty(this.GetValue(rowIndex).ToString()))) || (this.GetValue(rowIndex) == DBNull.Value))
                         {
                             // ウォーターマークテキストの描画
-                            cellStyle.Font = new Font(cellStyle.Font, FontStyle.Italic);
+                            cellStyle.Font = watermarkFont = new Font(cellStyle.Font, FontStyle.Italic);
                             cellStyle.ForeColor = Color.Gray;
                             formattedValue = this.WatermarkText;
                         }
@@ -61,6 +62,7 @@ namespace MonitoringLibrary.XComponents
             }
 
             base.Paint(graphics, clipBounds, cellBounds, rowIndex, cellState, value, formattedValue, errorText, cellStyle, advancedBorderStyle, paintParts);
+            if (watermarkFont != null) watermarkFont.Dispose();
         }
     }
 }
