@@ -375,7 +375,7 @@ namespace MonitoringLibrary.XController
         }
         public void QMeasStop(bool isStopInstruments)
         {
-            if (m_logging.IsStarted)
+            if (m_logging != null && m_logging.IsStarted)
             {
                 m_logging.Stop(m_products, isStopInstruments);
 
