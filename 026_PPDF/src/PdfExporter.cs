@@ -230,6 +230,7 @@ namespace PPDF
 		private bool GetListContentsObject(List<string> list_contents_folder_path, List<CommonHeader> list_common_header, List<object> list_info_object, ref List<PMessagePlugin> _list_message, out List<StandardContent> list_contents)
 		{
 			list_contents = new List<StandardContent>();
+			int idx = 0;
 
 			bool bRet = false;
 
@@ -246,6 +247,8 @@ namespace PPDF
 				if(!Directory.Exists(contents_folder_path))
 				{
 					_list_message.Add(new PMessagePlugin(EPMessageType.WARNING, Properties.Resources.Txt_Plugin_Name, Properties.Resources.Msg_Error_DataFileNotCreated, null));
+					list_common_header.RemoveAt(idx);
+					list_info_object.RemoveAt(idx);
 					continue;
 				}
 
@@ -254,12 +257,16 @@ namespace PPDF
 				if (file_list == null)
 				{
 					_list_message.Add(new PMessagePlugin(EPMessageType.WARNING, Properties.Resources.Txt_Plugin_Name, Properties.Resources.Msg_Error_DataFileNotCreated, null));
+					list_common_header.RemoveAt(idx);
+					list_info_object.RemoveAt(idx);
 					continue;
 				}
 
 				if (file_list.Count == 0)
 				{
 					_list_message.Add(new PMessagePlugin(EPMessageType.WARNING, Properties.Resources.Txt_Plugin_Name, Properties.Resources.Msg_Error_DataFileNotCreated, null));
+					list_common_header.RemoveAt(idx);
+					list_info_object.RemoveAt(idx);
 					continue;
 				}
 
@@ -270,10 +277,13 @@ namespace PPDF
 				{
 					PMessagePlugin msg = string.IsNullOrEmpty(err_msg) ? new PMessagePlugin(EPMessageType.WARNING, Properties.Resources.Txt_Plugin_Name, Properties.Resources.Msg_Error_DataFileNotCreated, null) : new PMessagePlugin(EPMessageType.WARNING, Properties.Resources.Txt_Plugin_Name, err_msg, null);
 					_list_message.Add(msg);
+					list_common_header.RemoveAt(idx);
+					list_info_object.RemoveAt(idx);
 					continue;
 				}
 
 				list_contents.Add(pdf_content);		//only 1file
+				idx++;
 			}
 
 			if (list_contents.Count == 0)
