@@ -209,7 +209,7 @@ namespace PLogging.Helper
 
             int max_ch = 0;
             int color_count = 0;
-            int instruimenet_count = 0;
+            int instrument_count = 0;
             int comment_count = 0;
             int stat_ch_count = 0;
             Dictionary<int, string> dict_unit = new Dictionary<int, string>();
@@ -219,7 +219,7 @@ namespace PLogging.Helper
             }
             if (logging.Instruments != null)
             {
-                instruimenet_count = logging.Instruments.Count;
+                instrument_count = logging.Instruments.Count;
             }
             if (logging.Comment != null)
             {
@@ -242,7 +242,7 @@ namespace PLogging.Helper
                 }
             }
 
-            max_ch = Max(color_count, instruimenet_count, comment_count, stat_ch_count);
+            max_ch = Max(color_count, instrument_count, comment_count, stat_ch_count);
 
             for (int i = 0; i < max_ch; i++)
             {
@@ -253,7 +253,7 @@ namespace PLogging.Helper
             for (int i = 0; i < max_ch; i++)
             {
                 logging_ex.Channels[i].Index = i;
-                if (i < instruimenet_count)
+                if (i < instrument_count)
                 {
                     logging_ex.Channels[i].Instrument = logging.Instruments[i];
                 }
