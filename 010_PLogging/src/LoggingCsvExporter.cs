@@ -499,7 +499,7 @@ namespace PLogging
         }
 
         private bool GetChannelBlock(
-            List<string> list_instrumet,
+            List<string> list_instrument,
             List<string> list_color,
             List<string> list_comment,
             string _separator,
@@ -515,7 +515,7 @@ namespace PLogging
 
             StringBuilder sb = new StringBuilder();
 
-            int instrument_count = (list_instrumet == null) ? 0 : list_instrumet.Count;
+            int instrument_count = (list_instrument == null) ? 0 : list_instrument.Count;
             int color_count = (list_color == null) ? 0 : list_color.Count;
             int comment_count = (list_comment == null) ? 0 : list_comment.Count;
 
@@ -524,7 +524,7 @@ namespace PLogging
 
             for (int i = 0; i < channel_count; i++)
             {
-                if (PLoggingHelper.IsEmptyStringList(i, list_instrumet, list_color, list_comment))
+                if (PLoggingHelper.IsEmptyStringList(i, list_instrument, list_color, list_comment))
                     continue;
 
                 string channel = "";
@@ -534,7 +534,7 @@ namespace PLogging
                 channel = string.Format(str_channel_name_fmt, i + 1);
                 if (i < instrument_count)
                 {
-                    instrument = (string.IsNullOrEmpty(list_instrumet[i])) ? "" : list_instrumet[i];
+                    instrument = (string.IsNullOrEmpty(list_instrument[i])) ? "" : list_instrument[i];
                 }
 
                 if (i < comment_count)
