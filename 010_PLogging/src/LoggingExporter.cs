@@ -223,12 +223,12 @@ namespace PLogging
 
             CommonHeader commonHeader = (CommonHeader)exportObject["commonHeader"];
             Logging logging = (Logging)exportObject["logging"];
-            string strErrorMeesage = "";
-            if(!loggingCsvExporter.Save(strSaveFilePath,logging,commonHeader,commonOption,ref strErrorMeesage))
+            string strErrorMessage = "";
+            if(!loggingCsvExporter.Save(strSaveFilePath,logging,commonHeader,commonOption,ref strErrorMessage))
             {
                 message = new PMessagePlugin();
-                strErrorMeesage = string.IsNullOrEmpty(strErrorMeesage) ? Resources.Msg_Error_DataFileNotCreated : strErrorMeesage;
-                message.Set(EPMessageType.Alert , Resources.Txt_Plugin_Name, strErrorMeesage);
+                strErrorMessage = string.IsNullOrEmpty(strErrorMessage) ? Resources.Msg_Error_DataFileNotCreated : strErrorMessage;
+                message.Set(EPMessageType.Alert , Resources.Txt_Plugin_Name, strErrorMessage);
                 return ret;
             }
 
@@ -254,10 +254,10 @@ namespace PLogging
 
                 LoggingCsvExporter loggingCsvExporter = new LoggingCsvExporter();
 
-                string strErrorMeesage = "";  
-                if(!loggingCsvExporter.Save(strSaveFilePath,logging,commonHeader,commonOption,ref strErrorMeesage))
+                string strErrorMessage = "";  
+                if(!loggingCsvExporter.Save(strSaveFilePath,logging,commonHeader,commonOption,ref strErrorMessage))
                 {
-                    PMessagePlugin message = string.IsNullOrEmpty(strErrorMeesage) ? new PMessagePlugin(EPMessageType.Alert , Resources.Txt_Plugin_Name, Resources.Msg_Error_DataFileNotCreated) : new PMessagePlugin(EPMessageType.Alert , Resources.Txt_Plugin_Name, strErrorMeesage);
+                    PMessagePlugin message = string.IsNullOrEmpty(strErrorMessage) ? new PMessagePlugin(EPMessageType.Alert , Resources.Txt_Plugin_Name, Resources.Msg_Error_DataFileNotCreated) : new PMessagePlugin(EPMessageType.Alert , Resources.Txt_Plugin_Name, strErrorMessage);
                     messages.Add(message);
                     continue;
                 }
