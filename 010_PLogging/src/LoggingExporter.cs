@@ -340,18 +340,18 @@ namespace PLogging
                         {"minDateTime" , ""}
                     }).ToList();
 
-                    DateTime logginginStart;
-                    if(!DateTime.TryParse(string.Format("{0} {1}" , ((Logging)listItem["logging"]).Start.Date , ((Logging)listItem["logging"]).Start.Time) , out logginginStart))
+                    DateTime loggingStart;
+                    if(!DateTime.TryParse(string.Format("{0} {1}" , ((Logging)listItem["logging"]).Start.Date , ((Logging)listItem["logging"]).Start.Time) , out loggingStart))
                     {
-                        logginginStart = stopMax;
+                        loggingStart = stopMax;
                     }
-                    DateTime logginginStop;
-                    if(!DateTime.TryParse(string.Format("{0} {1}" , ((Logging)listItem["logging"]).Stop.Date , ((Logging)listItem["logging"]).Stop.Time) , out logginginStop))
+                    DateTime loggingStop;
+                    if(!DateTime.TryParse(string.Format("{0} {1}" , ((Logging)listItem["logging"]).Stop.Date , ((Logging)listItem["logging"]).Stop.Time) , out loggingStop))
                     {
-                        logginginStop = startMin;
+                        loggingStop = startMin;
                     }
-                    startMin = new DateTime(Math.Min(startMin.Ticks , logginginStart.Ticks));
-                    stopMax = new DateTime(Math.Max(stopMax.Ticks , logginginStop.Ticks));
+                    startMin = new DateTime(Math.Min(startMin.Ticks , loggingStart.Ticks));
+                    stopMax = new DateTime(Math.Max(stopMax.Ticks , loggingStop.Ticks));
 
                     // calc statistics
                     for(int i = 0 ; i < ((Logging)listItem["logging"]).Statistics[0].ChannelList.Count; i ++)
