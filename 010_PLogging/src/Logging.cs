@@ -218,7 +218,7 @@ namespace PLogging
                 Dictionary<String, Object> element;
                 element = elementUpdate = csi.Current;
                 yield return element;
-                while ((more = csi.MoveNext()) && IsCancattable(csi.Current, elementUpdate))
+                while ((more = csi.MoveNext()) && IsConcatenable(csi.Current, elementUpdate))
                 {
                     element = elementUpdate = csi.Current;
                     yield return element;
@@ -227,7 +227,7 @@ namespace PLogging
             }
         }
         //逐次チェックしてリストの連続性を確認するメソッド
-        private static bool IsCancattable(Dictionary<String, Object> myCsv, Dictionary<String, Object> hisCsv)
+        private static bool IsConcatenable(Dictionary<String, Object> myCsv, Dictionary<String, Object> hisCsv)
         {
             TimeSpan myInterval = (TimeSpan)myCsv["interval"];
             TimeSpan hisInterval = (TimeSpan)hisCsv["interval"];
