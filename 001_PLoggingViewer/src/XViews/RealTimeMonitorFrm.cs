@@ -157,7 +157,7 @@ namespace PLoggingViewer.XViews {
                     item.ResumeLayout();
                 }
 
-                prodmd.UCProductMeasData_ResumuLayout();
+                prodmd.UCProductMeasData_ResumeLayout();
             }
 
             flowLayoutPanel1.ResumeLayout();
@@ -318,7 +318,7 @@ namespace PLoggingViewer.XViews {
                     item.ResumeLayout();
                 }
 
-                prodmd.UCProductMeasData_ResumuLayout();
+                prodmd.UCProductMeasData_ResumeLayout();
             }
 
             flowLayoutPanel1.ResumeLayout();

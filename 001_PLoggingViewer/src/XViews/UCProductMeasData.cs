@@ -213,7 +213,7 @@ namespace PLoggingViewer.XViews
             this.fpnlUCOneCHData.SuspendLayout();
         }
 
-        public void UCProductMeasData_ResumuLayout()
+        public void UCProductMeasData_ResumeLayout()
         {
             this.fpnlUCOneCHData.ResumeLayout();
             this.splitContainerHeaderMain.ResumeLayout();
@@ -260,7 +260,7 @@ namespace PLoggingViewer.XViews
 
             this.Expand();
 
-            UCProductMeasData_ResumuLayout();
+            UCProductMeasData_ResumeLayout();
 
         }
 
