@@ -28,9 +28,9 @@ namespace PLoggingViewer.XCommands
             #region ファイルマネージャー更新
             List<CommonHeader> listHeaders = this.RTLoggingMainController.Model.DicCommonHeader.Count > 0 ? this.RTLoggingMainController.Model.DicCommonHeader.Values.ToList() : new List<CommonHeader>();  
 
-            this.RTLoggingMainController.View.DataMgr.SubscriveOrDesubscribeSelectionEvent(false);
+            this.RTLoggingMainController.View.DataMgr.SubscribeOrUnsubscribeSelectionEvent(false);
             RTLoggingMainController.View.DataMgr.DgvDataMgr.BindData(listHeaders, "");
-            this.RTLoggingMainController.View.DataMgr.SubscriveOrDesubscribeSelectionEvent(true);
+            this.RTLoggingMainController.View.DataMgr.SubscribeOrUnsubscribeSelectionEvent(true);
 
             this.RTLoggingMainController.View.DataMgr.UpdateDgv(selectedKey);
             #endregion

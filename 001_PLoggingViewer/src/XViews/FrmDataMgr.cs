@@ -42,11 +42,11 @@ namespace PLoggingViewer.XViews
 
             Controls.Add(dgvDataMgr);
             Controls.Add(lblIndicator);
-            SubscriveOrDesubscribeSelectionEvent(true);
+            SubscribeOrUnsubscribeSelectionEvent(true);
         }
 
         /// <summary>選択イベントを受ける/受けない</summary>
-        public void SubscriveOrDesubscribeSelectionEvent(bool subscribe)
+        public void SubscribeOrUnsubscribeSelectionEvent(bool subscribe)
         {
             dgvDataMgr.SelectionChanged -= DgvDataMgr_SelectionChanged;
             if (subscribe) dgvDataMgr.SelectionChanged += DgvDataMgr_SelectionChanged;
@@ -56,7 +56,7 @@ namespace PLoggingViewer.XViews
         public void UpdateDgv(string str_key)
         {
             string loadedKey = mLoadedKey;
-            SubscriveOrDesubscribeSelectionEvent(false);
+            SubscribeOrUnsubscribeSelectionEvent(false);
             dgvDataMgr.GroupTemplate.Column = dgvDataMgr.Columns["Col_DB_Type"];
             dgvDataMgr.Sort(new CommonHeaderComparer());
             foreach (OutlookGridRow row in dgvDataMgr.Rows)
@@ -64,7 +64,7 @@ namespace PLoggingViewer.XViews
                 if (row.IsGroupRow && row.Group != null) row.Group.DispValue = mController.GetTypeString(row.Group.Value as string);
                 row.Selected = !row.IsGroupRow && GetUuidKey(row) == str_key;
             }
-            SubscriveOrDesubscribeSelectionEvent(true);
+            SubscribeOrUnsubscribeSelectionEvent(true);
             DgvDataMgr_SelectionChanged(dgvDataMgr, EventArgs.Empty);
             // 読み込みが始まらなかった (ドロップで何も加わらなかったなど): 操作できる状態に戻す
             if (mLoadedKey == loadedKey) { lblIndicator.Visible = false; mController.View.Enabled = true; }
