@@ -6,9 +6,9 @@ namespace PLoggingViewer
     internal class CommandRTLoggingCommon
     {
         public RealTimeLoggingMainController RTLoggingMainController { get; set; }
-        public CommandRTLoggingCommon(RealTimeLoggingMainController realTimeLoggingmainController)
+        public CommandRTLoggingCommon(RealTimeLoggingMainController realTimeLoggingMainController)
         {
-            RTLoggingMainController = realTimeLoggingmainController;
+            RTLoggingMainController = realTimeLoggingMainController;
         }
         public RealTimeLoggingMain Parent { get; set; }
     }
