@@ -293,8 +293,8 @@ namespace PLoggingViewer.XController
                     LoggingEx loggingDataEx = this.GetLoggingEx();
                     if (loggingDataEx.Channels == null) { return; }
                     
-                    int channelIdendifier = this.GetChannelIdentifier(channel_view);
-                    var channel = loggingDataEx.Channels.Find(ch => ch.Index == channelIdendifier);
+                    int channelIdentifier = this.GetChannelIdentifier(channel_view);
+                    var channel = loggingDataEx.Channels.Find(ch => ch.Index == channelIdentifier);
                     channel_view.SetColor(ColorTranslator.FromHtml(string.Format("#{0}", channel.Color)));
                     channel_view.CH_Index = channel.Index;
                 }
