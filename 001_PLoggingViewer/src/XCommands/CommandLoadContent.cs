@@ -88,10 +88,10 @@ namespace PLoggingViewer.XCommands
 
             //ヘッダ情報と補足情報を読込む
             LoggingEx loggingEx;
-            InstrumentChannelItems steup;
+            InstrumentChannelItems instrumentChannelItems;
             Dictionary<int, bool> indexVisibilities;
             Dictionary<int, string> mapIndexChannelName;
-            if (!RealTimeLoggingHelper.GetLoggingEx(logging, out loggingEx, out steup, out indexVisibilities, out mapIndexChannelName))
+            if (!RealTimeLoggingHelper.GetLoggingEx(logging, out loggingEx, out instrumentChannelItems, out indexVisibilities, out mapIndexChannelName))
             {
                 return;
             }
@@ -101,7 +101,7 @@ namespace PLoggingViewer.XCommands
 
             if (!RTLoggingMainController.DicInstrumentChannelItems.ContainsKey(uuid))
             {
-                RTLoggingMainController.DicInstrumentChannelItems[uuid] = steup;
+                RTLoggingMainController.DicInstrumentChannelItems[uuid] = instrumentChannelItems;
             }
             
             #endregion
