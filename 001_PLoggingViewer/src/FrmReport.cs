@@ -455,9 +455,9 @@ namespace PLoggingViewer
                 bool bControl_Graph = false;
                 bControl_Graph = cbxGraph.Checked;
 
-                int n_statistics = 0, n_result = 0, n_grpah = 0;
+                int n_statistics = 0, n_result = 0, n_graph = 0;
                 GetNum(bControl_Statistics, bControl_List, bControl_Graph, out n_statistics, 
-                    out n_result, out n_grpah);
+                    out n_result, out n_graph);
                 #endregion
 
                 #region Parameter
@@ -484,7 +484,7 @@ namespace PLoggingViewer
                 ReportParameter reportP21 = new ReportParameter("pLGraphVisible", bControl_Graph ? Boolean.TrueString : Boolean.FalseString, false);
                 ReportParameter reportP22 = new ReportParameter("pLStatisticNum", n_statistics.ToString(), false);
                 ReportParameter reportP23 = new ReportParameter("pLResultNum", n_result.ToString(), false);
-                ReportParameter reportP24 = new ReportParameter("pLGraphNum", n_grpah.ToString(), false);
+                ReportParameter reportP24 = new ReportParameter("pLGraphNum", n_graph.ToString(), false);
                 ReportParameter reportP25 = new ReportParameter("pLSingleDate", b_single_date ? Boolean.TrueString : Boolean.FalseString);
                 ReportParameter reportP26 = new ReportParameter("pFontFamily", CommonUtility.GetDefaultFontFamily(Thread.CurrentThread.CurrentUICulture), false);
                 List<ReportParameter> reportParameters = new List<ReportParameter>();
