@@ -29,7 +29,7 @@ namespace PLoggingViewer.XComponents
         private bool mDragLeft;
         private bool mDragRight;
 
-        public int NumberTickes { get; set; }
+        public int NumberTicks { get; set; }
         public int PointIndex_Min { get; set; }
         public int PointIndex_Max { get; set; }
 

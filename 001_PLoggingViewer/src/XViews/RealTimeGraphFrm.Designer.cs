@@ -138,7 +138,7 @@ namespace PLoggingViewer.XViews
             this.customTrackBar1.BackColor = System.Drawing.SystemColors.ControlDarkDark;
             resources.ApplyResources(this.customTrackBar1, "customTrackBar1");
             this.customTrackBar1.Name = "customTrackBar1";
-            this.customTrackBar1.NumberTickes = 2;
+            this.customTrackBar1.NumberTicks = 2;
             this.customTrackBar1.PointIndex_Max = 0;
             this.customTrackBar1.PointIndex_Min = 0;
             // 
