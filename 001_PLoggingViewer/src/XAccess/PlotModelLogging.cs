@@ -8,6 +8,7 @@ using OxyPlot.Series;
 using OxyPlot.Annotations;
 using System.Globalization;
 using PLogging;
+using PLoggingViewer.XController;
 using PLoggingViewer.XViews;
 using BRILAVEL.GENNECT.One.Common.LogInfo.PLogging;
 
@@ -141,10 +142,10 @@ namespace PLoggingViewer.XAccess
 
                     if (intervalSeconds > 0)
                     {
-                        if ((int)(mDateTimeMaxMinAbsolute.Max - mDateTimeMaxMinAbsolute.Min).TotalSeconds / intervalSeconds >= 1024)
+                        if ((int)(mDateTimeMaxMinAbsolute.Max - mDateTimeMaxMinAbsolute.Min).TotalSeconds / intervalSeconds >= RealTimeLoggingMainController.DISPLAY_DATAPOINT)
                         {
                             mDateTimeMaxMinDisplay.Max = mDateTimeMaxMinAbsolute.Max;
-                            mDateTimeMaxMinDisplay.Min = mDateTimeMaxMinAbsolute.Max.Subtract(TimeSpan.FromSeconds(intervalSeconds * 1024));
+                            mDateTimeMaxMinDisplay.Min = mDateTimeMaxMinAbsolute.Max.Subtract(TimeSpan.FromSeconds(intervalSeconds * RealTimeLoggingMainController.DISPLAY_DATAPOINT));
                         }
                         else
                         {
