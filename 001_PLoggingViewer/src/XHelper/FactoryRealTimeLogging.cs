@@ -26,9 +26,7 @@ namespace PLoggingViewer.XHelper
 
         protected override IModel CreateModel()
         {
-            RealTimeLoggingModel _model = new RealTimeLoggingModel();
-
-            return _model;
+            return new RealTimeLoggingModel();
         }
     }
 }

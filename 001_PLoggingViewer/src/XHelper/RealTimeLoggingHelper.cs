@@ -271,8 +271,7 @@ namespace PLoggingViewer.XHelper
         public static double GetDoubleValue(string value)
         {
             //基数単位が入ったデータを数値データとして扱えるようにする。
-            double ret = PLoggingHelper.GetDoubleValue(value);
-            return ret;
+            return PLoggingHelper.GetDoubleValue(value);
         }
 
         /// <summary>
@@ -282,8 +281,7 @@ namespace PLoggingViewer.XHelper
         /// <returns></returns>
         public static double GetDoubleValueForMaxMin(string value)
         {
-            double ret = PLoggingHelper.GetDoubleValueForMaxMin(value);
-            return ret;
+            return PLoggingHelper.GetDoubleValueForMaxMin(value);
         }
 
         /// <summary>
