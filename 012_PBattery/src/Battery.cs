@@ -44,7 +44,7 @@ namespace PBattery
 			else
 			{
 				this.DataList = new List<BData>();
-				for (int i = 0; i < 500; i++)
+				for (int i = 0; i < BatteryConst.Unit_Data_Count; i++)
 				{
 					BColor bcolor = new BColor();
 					BData bdata = new BData(i + 1);

@@ -69,7 +69,7 @@ namespace PBattery
             else
             {
                 DataList = new List<BDataPlot>();
-                for (int i = 0; i < 500; i++)
+                for (int i = 0; i < BatteryConst.Unit_Data_Count; i++)
                 {
                     //色情報
                     BColor color = new BColor();

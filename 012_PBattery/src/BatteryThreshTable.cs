@@ -89,7 +89,7 @@ namespace PBattery
             }
             else
             {
-                for (int i = 0; i < 200; i++)
+                for (int i = 0; i < BatteryConst.Thresh_Data_Count; i++)
                 {
                     //プロット
                     BThreshold tData = new BThreshold(i + 1);

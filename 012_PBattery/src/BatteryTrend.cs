@@ -54,7 +54,7 @@ namespace PBattery
                 this.Selected = true;
                 this.Color = OxyPlot.OxyColors.White;
                 this.DataList = new List<BDataPlot>();
-                for (int i = 0; i < 500; i++)
+                for (int i = 0; i < BatteryConst.Unit_Data_Count; i++)
                 {
                     BDataPlot plot_data = new BDataPlot(i + 1);
                     this.DataList.Add(plot_data);

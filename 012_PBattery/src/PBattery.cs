@@ -551,7 +551,7 @@ namespace PBattery {
         /// <returns></returns>
         private static bool GetManageDictionary_3554(out Dictionary<int, bool> thresh_dictionary) {
             thresh_dictionary = new Dictionary<int, bool>();
-            for (int i = 0; i < 200; i++) {
+            for (int i = 0; i < BatteryConst.Thresh_Data_Count; i++) {
                 thresh_dictionary.Add(i + 1, true);
             }
 
