@@ -434,7 +434,7 @@ namespace PBatteryViewer
                 {
                     // 電圧値がある場合は単位を取得
                     EBRangeV range_v;
-                    if (BatteryConst.GetRangeV(cell_range_v.Value.ToString().ToString(), out range_v))
+                    if (BatteryConst.GetRangeV(cell_range_v.Value.ToString(), out range_v))
                     {
                         str_unit_v = BatteryConst.GetUnitV(range_v);
                     }

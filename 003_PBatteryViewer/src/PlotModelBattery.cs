@@ -151,11 +151,11 @@ namespace PBatteryViewer
             rModel.Annotations.Add(new LineAnnotation
             {
                 Type = LineAnnotationType.Vertical,
-                X = (double)(0),
-                MinimumX = (double)(0),
-                MaximumX = (double)(500),
-                MinimumY = (double)-10,
-                MaximumY = (double)60,
+                X = 0,
+                MinimumX = 0,
+                MaximumX = 500,
+                MinimumY = -10,
+                MaximumY = 60,
                 StrokeThickness = 2,
                 Color = OxyColors.DarkGray,
                 Text = ""
@@ -963,11 +963,11 @@ namespace PBatteryViewer
             rModel.Annotations.Add(new LineAnnotation
             {
                 Type = LineAnnotationType.Vertical,
-                X = (double)(0),
-                MinimumX = (double)(0),
-                MaximumX = (double)(500),
-                MinimumY = (double)-10,
-                MaximumY = (double)60,
+                X = 0,
+                MinimumX = 0,
+                MaximumX = 500,
+                MinimumY = -10,
+                MaximumY = 60,
                 StrokeThickness = 2,
                 Color = OxyColors.DarkGray,
                 Text = ""
