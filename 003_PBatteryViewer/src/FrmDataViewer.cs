@@ -228,7 +228,7 @@ namespace PBatteryViewer
                 case EViewParameter._R:
                     tbxGraphJudgePass.Text = judge_count.PassR.ToString();
                     tbxGraphJudgeWarn.Text = judge_count.WarnR.ToString();
-                    tbxGraphJudgeFail.Text = judge_count.FialR.ToString();
+                    tbxGraphJudgeFail.Text = judge_count.FailR.ToString();
                     break;
                     // V判定のみ表示。記録抽出でカウントしたV判定の値を表示
                 case EViewParameter._V:
@@ -251,7 +251,7 @@ namespace PBatteryViewer
                 case EViewParameter._R_T:
                     tbxGraphJudgePass.Text = judge_count.PassR.ToString();
                     tbxGraphJudgeWarn.Text = judge_count.WarnR.ToString();
-                    tbxGraphJudgeFail.Text = judge_count.FialR.ToString();
+                    tbxGraphJudgeFail.Text = judge_count.FailR.ToString();
                     break;
                 case EViewParameter._V_T:
                     tbxGraphJudgePass.Text = judge_count.PassV.ToString();
@@ -272,7 +272,7 @@ namespace PBatteryViewer
                 case EDataParameter._R:
                     tbxDataJudgePass.Text = judge_count.PassR.ToString();
                     tbxDataJudgeWarn.Text = judge_count.WarnR.ToString();
-                    tbxDataJudgeFail.Text = judge_count.FialR.ToString();
+                    tbxDataJudgeFail.Text = judge_count.FailR.ToString();
                     break;
                     // V表示のときはV判定のみカウント
                 case EDataParameter._V:

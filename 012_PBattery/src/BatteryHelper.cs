@@ -277,13 +277,13 @@ namespace PBattery
                         //パス判定を取得する
                         if (BatteryConst.GetErrStringR(EErrorR.P_OVER, EBRangeR.mohm_3) == r_str)
                         {
-                            judge_count.FialR++;
+                            judge_count.FailR++;
                         }
                         else if (!b_nan_r && !double.IsNaN(r_th_w) && !double.IsNaN(r_th_f))
                         {
                             if (r_th_f < r_val)
                             {
-                                judge_count.FialR++;
+                                judge_count.FailR++;
                             }
                             else if (r_th_w < r_val)
                             {

@@ -29,7 +29,7 @@ namespace PBattery
 
         public int PassR { get { return mPassR; } set { mPassR = value; } }
         public int WarnR { get { return mWarnR; } set { mWarnR = value; } }
-        public int FialR { get { return mFailR; } set { mFailR = value; } }
+        public int FailR { get { return mFailR; } set { mFailR = value; } }
         public int OffR { get { return mOffR; } set { mOffR = value; } }
         public int NoJudgeR { get { return mNoJudgeR; } set { mNoJudgeR = value; } }
 
