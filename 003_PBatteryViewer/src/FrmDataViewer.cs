@@ -333,7 +333,7 @@ namespace PBatteryViewer
                 var str_r_fail = cell_r_fail == null ? "" : cell_r_fail.Value == null ? "" : cell_r_fail.Value.ToString();
                 Color back_color_r = System.Drawing.SystemColors.Window;
                 Color fore_color_r = System.Drawing.SystemColors.ControlText;
-                GetCellPrppertyR(b_exist, str_judge, str_range_r, str_r, str_r_warn, str_r_fail, out back_color_r, out fore_color_r, out format_r_str);
+                GetCellPropertyR(b_exist, str_judge, str_range_r, str_r, str_r_warn, str_r_fail, out back_color_r, out fore_color_r, out format_r_str);
                 e.Value = format_r_str;
                 e.CellStyle.BackColor = back_color_r;
                 e.CellStyle.ForeColor = fore_color_r;
@@ -515,7 +515,7 @@ namespace PBatteryViewer
         /// <summary>
         /// 指定されたセルの書式を取得する
         /// </summary>
-        private void GetCellPrppertyR(bool b_exist, string str_judge, string str_range_r, string str_r, string str_r_warn, string str_r_fail, out Color back_color_r, out Color fore_color_r, out string str_format_r)
+        private void GetCellPropertyR(bool b_exist, string str_judge, string str_range_r, string str_r, string str_r_warn, string str_r_fail, out Color back_color_r, out Color fore_color_r, out string str_format_r)
         {
             back_color_r = System.Drawing.SystemColors.Window;
             fore_color_r = System.Drawing.SystemColors.ControlText;

@@ -561,42 +561,42 @@ namespace PBatteryViewer
             switch (_viewparam)
             {
                 case EViewParameter._R:
-                    dRtn = GetMaximunR(_axis_y_parameter, rmaxR, MaxMinR, is_absolute);
+                    dRtn = GetMaximumR(_axis_y_parameter, rmaxR, MaxMinR, is_absolute);
                     break;
                 case EViewParameter._V:
-                    dRtn = GetMaximunV(_axis_y_parameter, rmaxV, MaxMinV, is_absolute);
+                    dRtn = GetMaximumV(_axis_y_parameter, rmaxV, MaxMinV, is_absolute);
                     break;
                 case EViewParameter._T:
-                    dRtn = GetMaximunT(_axis_y_parameter, uT, MaxMinT, bMixuT, is_absolute);
+                    dRtn = GetMaximumT(_axis_y_parameter, uT, MaxMinT, bMixuT, is_absolute);
                     break;
                 case EViewParameter._R_V:
                     if (bFirst)
                     {
-                        dRtn = GetMaximunR(_axis_y_parameter, rmaxR, MaxMinR, is_absolute);
+                        dRtn = GetMaximumR(_axis_y_parameter, rmaxR, MaxMinR, is_absolute);
                     }
                     else
                     {
-                        dRtn = GetMaximunV(_axis_y_parameter, rmaxV, MaxMinV, is_absolute);
+                        dRtn = GetMaximumV(_axis_y_parameter, rmaxV, MaxMinV, is_absolute);
                     }
                     break;
                 case EViewParameter._R_T:
                     if (bFirst)
                     {
-                        dRtn = GetMaximunR(_axis_y_parameter, rmaxR, MaxMinR, is_absolute);
+                        dRtn = GetMaximumR(_axis_y_parameter, rmaxR, MaxMinR, is_absolute);
                     }
                     else
                     {
-                        dRtn = GetMaximunT(_axis_y_parameter, uT, MaxMinT, bMixuT, is_absolute);
+                        dRtn = GetMaximumT(_axis_y_parameter, uT, MaxMinT, bMixuT, is_absolute);
                     }
                     break;
                 case EViewParameter._V_T:
                     if (bFirst)
                     {
-                        dRtn = GetMaximunV(_axis_y_parameter, rmaxV, MaxMinV, is_absolute);
+                        dRtn = GetMaximumV(_axis_y_parameter, rmaxV, MaxMinV, is_absolute);
                     }
                     else
                     {
-                        dRtn = GetMaximunT(_axis_y_parameter, uT, MaxMinT, bMixuT, is_absolute);
+                        dRtn = GetMaximumT(_axis_y_parameter, uT, MaxMinT, bMixuT, is_absolute);
                     }
                     break;
             }
@@ -611,42 +611,42 @@ namespace PBatteryViewer
             switch (_viewparam)
             {
                 case EViewParameter._R:
-                    dRtn = GetMinimunR(_axis_y_parameter, rmaxR, MaxMinR, is_absolute);
+                    dRtn = GetMinimumR(_axis_y_parameter, rmaxR, MaxMinR, is_absolute);
                     break;
                 case EViewParameter._V:
-                    dRtn = GetMinimunV(_axis_y_parameter, rmaxV, MaxMinV, is_absolute);
+                    dRtn = GetMinimumV(_axis_y_parameter, rmaxV, MaxMinV, is_absolute);
                     break;
                 case EViewParameter._T:
-                    dRtn = GetMinimunT(_axis_y_parameter, uT, MaxMinT, bMixuT, is_absolute);
+                    dRtn = GetMinimumT(_axis_y_parameter, uT, MaxMinT, bMixuT, is_absolute);
                     break;
                 case EViewParameter._R_V:
                     if (bFirst)
                     {
-                        dRtn = GetMinimunR(_axis_y_parameter, rmaxR, MaxMinR, is_absolute);
+                        dRtn = GetMinimumR(_axis_y_parameter, rmaxR, MaxMinR, is_absolute);
                     }
                     else
                     {
-                        dRtn = GetMinimunV(_axis_y_parameter, rmaxV, MaxMinV, is_absolute);
+                        dRtn = GetMinimumV(_axis_y_parameter, rmaxV, MaxMinV, is_absolute);
                     }
                     break;
                 case EViewParameter._R_T:
                     if (bFirst)
                     {
-                        dRtn = GetMinimunR(_axis_y_parameter, rmaxR, MaxMinR, is_absolute);
+                        dRtn = GetMinimumR(_axis_y_parameter, rmaxR, MaxMinR, is_absolute);
                     }
                     else
                     {
-                        dRtn = GetMinimunT(_axis_y_parameter, uT, MaxMinT, bMixuT, is_absolute);
+                        dRtn = GetMinimumT(_axis_y_parameter, uT, MaxMinT, bMixuT, is_absolute);
                     }
                     break;
                 case EViewParameter._V_T:
                     if (bFirst)
                     {
-                        dRtn = GetMinimunV(_axis_y_parameter, rmaxV, MaxMinV, is_absolute);
+                        dRtn = GetMinimumV(_axis_y_parameter, rmaxV, MaxMinV, is_absolute);
                     }
                     else
                     {
-                        dRtn = GetMinimunT(_axis_y_parameter, uT, MaxMinT, bMixuT, is_absolute);
+                        dRtn = GetMinimumT(_axis_y_parameter, uT, MaxMinT, bMixuT, is_absolute);
                     }
                     break;
             }
@@ -654,7 +654,7 @@ namespace PBatteryViewer
             return dRtn;
         }
 
-        private static double GetMinimunR(EViewAxisY _axis_y_parameter, EBRangeR max_range_r, BMaxMin maxmin_r, bool is_absolute)
+        private static double GetMinimumR(EViewAxisY _axis_y_parameter, EBRangeR max_range_r, BMaxMin maxmin_r, bool is_absolute)
         {
             double dMin = 0.0;
             if (!is_absolute)
@@ -675,7 +675,7 @@ namespace PBatteryViewer
             return dMin;
         }
 
-        private static double GetMaximunR(EViewAxisY _axis_y_parameter, EBRangeR max_range_r, BMaxMin maxmin_r, bool is_absolute)
+        private static double GetMaximumR(EViewAxisY _axis_y_parameter, EBRangeR max_range_r, BMaxMin maxmin_r, bool is_absolute)
         {
             double dMax = 3.4100000000000006;
             if (!is_absolute)
@@ -696,7 +696,7 @@ namespace PBatteryViewer
             return dMax;
         }
 
-        private static double GetMinimunV(EViewAxisY _axis_y_parameter, EBRangeV max_range_v, BMaxMin maxmin_v, bool is_absolute)
+        private static double GetMinimumV(EViewAxisY _axis_y_parameter, EBRangeV max_range_v, BMaxMin maxmin_v, bool is_absolute)
         {
             double dMin = 0.0;
             if (!is_absolute)
@@ -710,7 +710,7 @@ namespace PBatteryViewer
             return dMin;
         }
 
-        private static double GetMaximunV(EViewAxisY _axis_y_parameter, EBRangeV max_range_v, BMaxMin maxmin_v, bool is_absolute)
+        private static double GetMaximumV(EViewAxisY _axis_y_parameter, EBRangeV max_range_v, BMaxMin maxmin_v, bool is_absolute)
         {
             double dMax = 6.6000000000000005;
             if (!is_absolute)
@@ -731,7 +731,7 @@ namespace PBatteryViewer
             return dMax;
         }
 
-        private static double GetMinimunT(EViewAxisY _axis_y_parameter, EBUnitT unit_t, BMaxMin maxmin_t, bool is_mix_unit, bool is_absolute)
+        private static double GetMinimumT(EViewAxisY _axis_y_parameter, EBUnitT unit_t, BMaxMin maxmin_t, bool is_mix_unit, bool is_absolute)
         {
             double dMin = 0.0;
             if (!is_absolute)
@@ -752,7 +752,7 @@ namespace PBatteryViewer
             return dMin;
         }
 
-        private static double GetMaximunT(EViewAxisY _axis_y_parameter, EBUnitT unit_t, BMaxMin maxmin_t, bool is_mix_unit, bool is_absolute)
+        private static double GetMaximumT(EViewAxisY _axis_y_parameter, EBUnitT unit_t, BMaxMin maxmin_t, bool is_mix_unit, bool is_absolute)
         {
             double dMax = 3.4100000000000006;
 
