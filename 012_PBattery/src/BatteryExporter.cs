@@ -354,20 +354,20 @@ namespace PBattery
         /// </summary>
         /// <param name="list_common_header_in">配線情報（本体、センシングポートとの対応情報が含まれています）</param>
         /// <param name="_list_message"></param>
-        /// <param name="list_coomon_header_out">配線情報（本体、センシングポートとの対応情報が含まれています）</param>
+        /// <param name="list_common_header_out">配線情報（本体、センシングポートとの対応情報が含まれています）</param>
         /// <param name="list_contents_path_out">生波形データを指すパスリスト</param>
         /// <param name="list_info_object_out">日時文字列のリスト</param>
         /// <returns>成功すればtrue、異常があれば、falseが返されます</returns>
         private bool GetListContentsPath(List<CommonHeader> list_common_header_in
             , ref List<PMessagePlugin> _list_message
-            , out List<CommonHeader> list_coomon_header_out
+            , out List<CommonHeader> list_common_header_out
             , out List<string> list_contents_path_out
             , out List<object> list_info_object_out
             )
         {
             bool ret = false;
 
-            list_coomon_header_out = new List<CommonHeader>();
+            list_common_header_out = new List<CommonHeader>();
             list_contents_path_out = new List<string>();
             list_info_object_out = new List<object>();
             _list_message = new List<PMessagePlugin>();
@@ -470,7 +470,7 @@ namespace PBattery
                 #endregion
 
                 list_contents_path_out.Add(filePath);
-                list_coomon_header_out.Add(cheader);
+                list_common_header_out.Add(cheader);
                 list_info_object_out.Add(infoObj);
             }
 

@@ -564,11 +564,11 @@ namespace PBattery {
         /// <param name="data_num"></param>
         /// <param name="_bin_source"></param>
         /// <param name="_usb"></param>
-        /// <param name="threshould"></param>
+        /// <param name="threshold"></param>
         /// <returns></returns>
-        private static bool GetThreshData(int data_num, List<Byte> _bin_source, CommInfoUsb _usb, out BatteryThreshTable.BThreshold threshould) {
+        private static bool GetThreshData(int data_num, List<Byte> _bin_source, CommInfoUsb _usb, out BatteryThreshTable.BThreshold threshold) {
             bool rtn_flg = false;
-            threshould = new BatteryThreshTable.BThreshold();
+            threshold = new BatteryThreshTable.BThreshold();
 
             try {
                 if (_bin_source[0] == 0xFF) return rtn_flg;
@@ -634,14 +634,14 @@ namespace PBattery {
                     return rtn_flg;
                 }
 
-                threshould.Exist = BatteryConst.CheckExistThreshold((EBRangeR)range_r_num1, (EBRangeV)range_v_num1, r_value_ret, r_value_f_ret, v_value_ret);
-                threshould.D_Num = data_num;
-                threshould.Name = "";
-                threshould.Rrange = range_r_ret;
-                threshould.Vrange = range_v_ret;
-                threshould.C_resistance_w = r_value_ret_str;
-                threshould.C_resistance_f = r_value_f_ret_str;
-                threshould.C_voltage_w = v_value_ret_str;
+                threshold.Exist = BatteryConst.CheckExistThreshold((EBRangeR)range_r_num1, (EBRangeV)range_v_num1, r_value_ret, r_value_f_ret, v_value_ret);
+                threshold.D_Num = data_num;
+                threshold.Name = "";
+                threshold.Rrange = range_r_ret;
+                threshold.Vrange = range_v_ret;
+                threshold.C_resistance_w = r_value_ret_str;
+                threshold.C_resistance_f = r_value_f_ret_str;
+                threshold.C_voltage_w = v_value_ret_str;
 
             } catch (Exception e) {
                 MessageHelper.ShowMsgError(e.Message);
@@ -657,11 +657,11 @@ namespace PBattery {
         /// </summary>
         /// <param name="data_num"></param>
         /// <param name="_bin_source"></param>
-        /// <param name="threshould"></param>
+        /// <param name="threshold"></param>
         /// <returns></returns>
-        private static bool GetThreshData_3554(int data_num, List<Byte> _bin_source, out BatteryThreshTable.BThreshold threshould) {
+        private static bool GetThreshData_3554(int data_num, List<Byte> _bin_source, out BatteryThreshTable.BThreshold threshold) {
             bool rtn_flg = false;
-            threshould = new BatteryThreshTable.BThreshold();
+            threshold = new BatteryThreshTable.BThreshold();
 
             try {
                 if (_bin_source[0] == 0xFF) return rtn_flg;
@@ -734,14 +734,14 @@ namespace PBattery {
                     return rtn_flg;
                 }
 
-                threshould.Exist = use_th_ret;
-                threshould.D_Num = data_num;
-                threshould.Name = "";
-                threshould.Rrange = range_r_ret + "Ω";
-                threshould.Vrange = range_v_ret;
-                threshould.C_resistance_w = r_value_ret_str;
-                threshould.C_resistance_f = v_value_ret_str;
-                threshould.C_voltage_w = th_v_ret_str;
+                threshold.Exist = use_th_ret;
+                threshold.D_Num = data_num;
+                threshold.Name = "";
+                threshold.Rrange = range_r_ret + "Ω";
+                threshold.Vrange = range_v_ret;
+                threshold.C_resistance_w = r_value_ret_str;
+                threshold.C_resistance_f = v_value_ret_str;
+                threshold.C_voltage_w = th_v_ret_str;
 
             } catch (Exception e) {
                 MessageHelper.ShowMsgError(e.Message);
