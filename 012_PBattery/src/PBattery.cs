@@ -576,22 +576,13 @@ namespace PBattery {
                 int range_r_num_ret;
                 int th_r_num_ret;
 
-                int tmp_shift_num_1 = _bin_source[0] >> 6 & 0x03;
-                int range_r_num1 = tmp_shift_num_1;
-                int tmp_shift_num_2 = _bin_source[0] << 9 & 0x7E00;
-                int tmp_shift_num_3 = _bin_source[1] << 1 & 0x01FE;
-                int tmp_shift_num_4 = _bin_source[2] >> 7 & 0x0001;
-                range_r_num_ret = tmp_shift_num_2 | tmp_shift_num_3 | tmp_shift_num_4;
+                int range_r_num1 = _bin_source[0] >> 6 & 0x03;
+                range_r_num_ret = (_bin_source[0] << 9 & 0x7E00) | (_bin_source[1] << 1 & 0x01FE) | (_bin_source[2] >> 7 & 0x0001);
 
-                int tmp_shift_num_5 = _bin_source[2] << 8 & 0x7F00;
-                int tmp_shift_num_6 = _bin_source[3] & 0xFF;
-                th_r_num_ret = tmp_shift_num_5 | tmp_shift_num_6;
+                th_r_num_ret = (_bin_source[2] << 8 & 0x7F00) | (_bin_source[3] & 0xFF);
 
-                int tmp_shift_num_7 = _bin_source[4] >> 6 & 0x03;
-                int range_v_num1 = tmp_shift_num_7;
-                int tmp_shift_num_8 = _bin_source[4] << 8 & 0x3F00;
-                int tmp_shift_num_9 = _bin_source[5] & 0xFF;
-                int th_v_num = tmp_shift_num_8 | tmp_shift_num_9;
+                int range_v_num1 = _bin_source[4] >> 6 & 0x03;
+                int th_v_num = (_bin_source[4] << 8 & 0x3F00) | (_bin_source[5] & 0xFF);
 
                 string range_r_ret = BatteryConst.GetRangeR((EBRangeR)range_r_num1);
 
@@ -673,24 +664,14 @@ namespace PBattery {
                 int range_v_num_ret;
                 int th_v_num;
 
-                int tmp_shift_num_1 = _bin_source[0] >> 7 & 0x01;
-                use_flg = tmp_shift_num_1;
-                int tmp_shift_num_2 = _bin_source[0] >> 6 & 0x03;
-                range_r_num_ret = tmp_shift_num_2;
-                int tmp_shift_num_3 = _bin_source[0] << 6 & 0xFC0;
-                int tmp_shift_num_4 = _bin_source[1] >> 2 & 0x3F;
-                th_r_num_ret = tmp_shift_num_3 | tmp_shift_num_4;
+                use_flg = _bin_source[0] >> 7 & 0x01;
+                range_r_num_ret = _bin_source[0] >> 6 & 0x03;
+                th_r_num_ret = (_bin_source[0] << 6 & 0xFC0) | (_bin_source[1] >> 2 & 0x3F);
 
-                int tmp_shift_num_5 = _bin_source[1] << 10 & 0xC00;
-                int tmp_shift_num_6 = _bin_source[2] << 2 & 0x3fc;
-                int tmp_shift_num_7 = _bin_source[3] >> 6 & 0x03;
-                th_v_num = tmp_shift_num_5 | tmp_shift_num_6 | tmp_shift_num_7;
+                th_v_num = (_bin_source[1] << 10 & 0xC00) | (_bin_source[2] << 2 & 0x3fc) | (_bin_source[3] >> 6 & 0x03);
 
-                int tmp_shift_num_8 = _bin_source[3] >> 5 & 0x01;
-                neg_vth_sign_ret = tmp_shift_num_8;
-                int tmp_shift_num_9 = _bin_source[3] << 8 & 0x1F00;
-                int tmp_shift_num_10 = _bin_source[4] & 0xFF;
-                range_v_num_ret = tmp_shift_num_9 | tmp_shift_num_10;
+                neg_vth_sign_ret = _bin_source[3] >> 5 & 0x01;
+                range_v_num_ret = (_bin_source[3] << 8 & 0x1F00) | (_bin_source[4] & 0xFF);
 
 
 
