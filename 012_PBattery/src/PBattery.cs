@@ -573,13 +573,13 @@ namespace PBattery {
             try {
                 if (_bin_source[0] == 0xFF) return rtn_flg;
 
-                int range_r_num_ret;
-                int th_r_num_ret;
+                int th_r_w_num_ret;
+                int th_r_f_num_ret;
 
                 int range_r_num1 = _bin_source[0] >> 6 & 0x03;
-                range_r_num_ret = (_bin_source[0] << 9 & 0x7E00) | (_bin_source[1] << 1 & 0x01FE) | (_bin_source[2] >> 7 & 0x0001);
+                th_r_w_num_ret = (_bin_source[0] << 9 & 0x7E00) | (_bin_source[1] << 1 & 0x01FE) | (_bin_source[2] >> 7 & 0x0001);
 
-                th_r_num_ret = (_bin_source[2] << 8 & 0x7F00) | (_bin_source[3] & 0xFF);
+                th_r_f_num_ret = (_bin_source[2] << 8 & 0x7F00) | (_bin_source[3] & 0xFF);
 
                 int range_v_num1 = _bin_source[4] >> 6 & 0x03;
                 int th_v_num = (_bin_source[4] << 8 & 0x3F00) | (_bin_source[5] & 0xFF);
@@ -588,25 +588,25 @@ namespace PBattery {
 
 
                 double r_value_ret;
-                if (!BatteryConst.GetValueR(range_r_num_ret, (EBRangeR)range_r_num1, out r_value_ret)) {
+                if (!BatteryConst.GetValueR(th_r_w_num_ret, (EBRangeR)range_r_num1, out r_value_ret)) {
                     MessageHelper.ShowMsgError(Properties.Resources.Msg_Error_InvalidDataFormat);
                     return rtn_flg;
                 }
 
                 double r_value_f_ret;
-                if (!BatteryConst.GetValueR(th_r_num_ret, (EBRangeR)range_r_num1, out r_value_f_ret)) {
+                if (!BatteryConst.GetValueR(th_r_f_num_ret, (EBRangeR)range_r_num1, out r_value_f_ret)) {
                     MessageHelper.ShowMsgError(Properties.Resources.Msg_Error_InvalidDataFormat);
                     return rtn_flg;
                 }
 
                 string r_value_ret_str;
-                if (!BatteryConst.GetValueR(range_r_num_ret, (EBRangeR)range_r_num1, out r_value_ret_str)) {
+                if (!BatteryConst.GetValueR(th_r_w_num_ret, (EBRangeR)range_r_num1, out r_value_ret_str)) {
                     MessageHelper.ShowMsgError(Properties.Resources.Msg_Error_InvalidDataFormat);
                     return rtn_flg;
                 }
 
                 string r_value_f_ret_str;
-                if (!BatteryConst.GetValueR(th_r_num_ret, (EBRangeR)range_r_num1, out r_value_f_ret_str)) {
+                if (!BatteryConst.GetValueR(th_r_f_num_ret, (EBRangeR)range_r_num1, out r_value_f_ret_str)) {
                     MessageHelper.ShowMsgError(Properties.Resources.Msg_Error_InvalidDataFormat);
                     return rtn_flg;
                 }
