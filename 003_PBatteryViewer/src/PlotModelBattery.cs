@@ -224,13 +224,13 @@ namespace PBatteryViewer
 
             switch (max_range_r)
             {
-                case EBRangeR.R50mOhm:
-                case EBRangeR.R350mOhm:
-                case EBRangeR.R3500mOhm:
+                case EBRangeR.mohm_3:
+                case EBRangeR.mohm_30:
+                case EBRangeR.mohm_300:
                     dComponent = 1000.0;
                     break;
 
-                case EBRangeR.R35Ohm:
+                case EBRangeR.ohm_3:
                     dComponent = 1.0;
                     break;
             }
@@ -888,8 +888,8 @@ namespace PBatteryViewer
 
             iTotal = battery_trend_list.Count;
 
-            EBRangeR rmaxR = EBRangeR.R50mOhm;
-            EBRangeV rmaxV = EBRangeV.R20V;
+            EBRangeR rmaxR = EBRangeR.mohm_3;
+            EBRangeV rmaxV = EBRangeV.V_6;
             EBUnitT uT = EBUnitT.Cels;
             bool bMixuT = false;
 
@@ -1170,12 +1170,12 @@ namespace PBatteryViewer
         private static bool GetTrendProperty(List<BatteryTrend> battery_trend_list, out EBRangeR max_range_r, out EBRangeV max_range_v, out EBUnitT unit_t, out bool is_mix_unit_t, out BMaxMin maxmin_r, out BMaxMin maxmin_v, out BMaxMin maxmin_t, out BDateTimeMaxMin maxmin_datetime)
         {
             bool bRtn = false;
-            max_range_r = EBRangeR.R50mOhm;
-            max_range_v = EBRangeV.R20V;
+            max_range_r = EBRangeR.mohm_3;
+            max_range_v = EBRangeV.V_6;
             unit_t = EBUnitT.Cels;
             is_mix_unit_t = false;
-            EBRangeR eRange_r = EBRangeR.R50mOhm;
-            EBRangeV eRange_v = EBRangeV.R20V;
+            EBRangeR eRange_r = EBRangeR.mohm_3;
+            EBRangeV eRange_v = EBRangeV.V_6;
             EBUnitT eUnit_t = EBUnitT.Cels;
             BDateTimeMaxMin datetime_min_max = new BDateTimeMaxMin(DateTime.MaxValue, DateTime.MinValue);
 

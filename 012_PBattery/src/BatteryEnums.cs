@@ -10,14 +10,13 @@ namespace PBattery
     public enum EBRangeR
     {
         mohm_3, mohm_30, mohm_300, ohm_3,
-        R50mOhm = mohm_3, R350mOhm = mohm_30, R3500mOhm = mohm_300, R35Ohm = ohm_3,
     }
 
     /// <summary>Resistance range (3554).</summary>
     public enum EBRangeR_3554 { mohm_3, mohm_30, mohm_300, ohm_3 }
 
     /// <summary>Voltage range (BT3554).</summary>
-    public enum EBRangeV { V_6, V_60, R20V = V_6 }
+    public enum EBRangeV { V_6, V_60 }
 
     /// <summary>Voltage range (3554).</summary>
     public enum EBRangeV_3554 { V_6, V_60 }
