@@ -1105,12 +1105,12 @@ namespace PBattery
         /// 温度計算
         /// （摂氏0度にて200で返却されるので-200）
         /// </summary>
-        public static double GetDeC_T(int int_t)
+        public static double GetDegC_T(int int_t)
         {
             return (int_t - 200) / 20.0;
         }
 
-        public static double GetDeC_T_3554(int int_t)
+        public static double GetDegC_T_3554(int int_t)
         {
             return (int_t - 100) / 10.0;
         }
@@ -1123,7 +1123,7 @@ namespace PBattery
 
         public static double GetDegF_T_3554(int int_t)
         {
-            double ge_c = GetDeC_T_3554(int_t);
+            double ge_c = GetDegC_T_3554(int_t);
             return ge_c * 1.8 + 32;//応用
         }
         #endregion
@@ -2485,7 +2485,7 @@ namespace PBattery
             {
                 if (unit_t == EBUnitT.degC)
                 {
-                    double_t = GetDeC_T(int_t);
+                    double_t = GetDegC_T(int_t);
                 }
                 else if (EBUnitT.degF == unit_t)
                 {
@@ -2526,7 +2526,7 @@ namespace PBattery
             {
                 if (unit_t == EBUnitT_3554.degC)
                 {
-                    double_t = GetDeC_T_3554(int_t);
+                    double_t = GetDegC_T_3554(int_t);
                 }
                 else if (EBUnitT_3554.degF == unit_t)
                 {
@@ -2834,7 +2834,7 @@ namespace PBattery
             {
                 if (unit_t == EBUnitT.degC)
                 {
-                    double_t = GetDeC_T(int_t);
+                    double_t = GetDegC_T(int_t);
                     string_t = GetFormatValueT(double_t);
                 }
                 else if (EBUnitT.degF == unit_t)
@@ -2879,7 +2879,7 @@ namespace PBattery
             {
                 if (unit_t == EBUnitT_3554.degC)
                 {
-                    double_t = GetDeC_T_3554(int_t);
+                    double_t = GetDegC_T_3554(int_t);
                     string_t = GetFormatValueT_3554(double_t);
                 }
                 else if (EBUnitT_3554.degF == unit_t)
