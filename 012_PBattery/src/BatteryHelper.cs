@@ -205,8 +205,8 @@ namespace PBattery
                 }
 
                 //存在状態を確認する
-                bool b_exit = data.Exist;
-                if (b_exit == true)
+                bool b_exist = data.Exist;
+                if (b_exist == true)
                 {
                     //各レンジを取得
                     EBRangeR ebrangeR = BatteryConst.GetRangeR(data.Rrange);
@@ -230,16 +230,16 @@ namespace PBattery
                     bool b_on_off = threshold != null || BatteryConst.GetJudgeOnOff(judge_string);
 
                     //値情報を取得
-                    double r_val = BatteryConst.GetDoubleValueR(data.Resistance, ebrangeR, b_exit);
-                    double v_val = BatteryConst.GetDoubleValueV(data.Voltage, ebrangeV, b_exit);
-                    double t_val = BatteryConst.GetDoubleValueT(data.Temperature, b_exit);
+                    double r_val = BatteryConst.GetDoubleValueR(data.Resistance, ebrangeR, b_exist);
+                    double v_val = BatteryConst.GetDoubleValueV(data.Voltage, ebrangeV, b_exist);
+                    double t_val = BatteryConst.GetDoubleValueT(data.Temperature, b_exist);
                     string r_str = string.IsNullOrEmpty(data.Resistance) ? "" : data.Resistance;
                     string v_str = string.IsNullOrEmpty(data.Voltage) ? "" : data.Voltage;
                     //閾値を取得
                     //Checkが入っていない場合はNanを初期値としてセットする
-                    double r_th_f = threshold != null ? BatteryConst.GetDoubleValueThR(threshold.C_resistance_f, true, true) : BatteryConst.GetDoubleValueThR(data.C_resistance_f, b_exit, b_on_off);
-                    double r_th_w = threshold != null ? BatteryConst.GetDoubleValueThR(threshold.C_resistance_w, true, true) : BatteryConst.GetDoubleValueThR(data.C_resistance_w, b_exit, b_on_off);
-                    double v_th_w = threshold != null ? BatteryConst.GetDoubleValueThV(threshold.C_voltage_w, true, true) : BatteryConst.GetDoubleValueThV(data.C_voltage_w, b_exit, b_on_off);
+                    double r_th_f = threshold != null ? BatteryConst.GetDoubleValueThR(threshold.C_resistance_f, true, true) : BatteryConst.GetDoubleValueThR(data.C_resistance_f, b_exist, b_on_off);
+                    double r_th_w = threshold != null ? BatteryConst.GetDoubleValueThR(threshold.C_resistance_w, true, true) : BatteryConst.GetDoubleValueThR(data.C_resistance_w, b_exist, b_on_off);
+                    double v_th_w = threshold != null ? BatteryConst.GetDoubleValueThV(threshold.C_voltage_w, true, true) : BatteryConst.GetDoubleValueThV(data.C_voltage_w, b_exist, b_on_off);
 
                     //船方時はゼロにしてマキシマムとミニマムから除外しておく
                     bool b_nan_r = double.IsNaN(r_val);
