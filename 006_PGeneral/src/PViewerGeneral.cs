@@ -42,7 +42,7 @@ namespace PGeneral
             try
             {
                 // 第1引数：サブコマンド名，第2引数以降はプラグイン用引数
-                string subCmdLine = string.Format("\"{0}\" \"{1}\"  \"{2}\"", (string)"ipcsrv_dataviewer", _file_common_header, _common_opt.Lang);
+                string subCmdLine = string.Format("\"{0}\" \"{1}\"  \"{2}\"", "ipcsrv_dataviewer", _file_common_header, _common_opt.Lang);
                 string viewerExePath = PGeneralHelper.GetViewerExePath(_exe_path);
                 Process.Start(viewerExePath, subCmdLine);
             }

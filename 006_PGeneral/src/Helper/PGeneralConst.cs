@@ -124,7 +124,7 @@ namespace PGeneral.Helper
 
         public static double GetSiDouble(ESiPrefix si_prefix)
         {
-            double d_result = (double)0;
+            double d_result = 0;
 
             if (!mDicSiPrefixDouble.ContainsKey(si_prefix))
             {
@@ -169,7 +169,7 @@ namespace PGeneral.Helper
         public static string GetDoubleValueString(string str_disp_value, string str_si_prefix)
         {
             string str_result = "";
-            double dValue = (double)0;
+            double dValue = 0;
 
             ESiPrefix si_prefix = GetSiPrefix(str_si_prefix);
             if (si_prefix == ESiPrefix.NONE)
