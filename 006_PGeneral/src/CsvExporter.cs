@@ -384,7 +384,7 @@ namespace PGeneral
             strType = string.Format(strType, (string.IsNullOrEmpty(common_header.Type) ? "" : common_header.Type));
             strDate = string.Format(strDate, (string.IsNullOrEmpty(common_header.Datetime) ? "" : common_header.Datetime));
             strModel = string.Format(strModel, (common_header.Model == null ? "" : CommonUtility.SetSplit(common_header.Model, _separator[0])));
-            strSerial = strSerial = string.Format(strSerial, CommonUtility.SetSplit(serials_trail_none, _separator[0]));
+            strSerial = string.Format(strSerial, CommonUtility.SetSplit(serials_trail_none, _separator[0]));
             strInstrument = string.Format(strInstrument, (common_header.Instrument == null ? "" : CommonUtility.SetSplit(common_header.Instrument, _separator[0])));
             strAdditional = string.Format(strAdditional, (common_header.Additional == null ? "" : CommonUtility.SetSplit(common_header.Additional, _separator[0])));
             strTag = string.Format(strTag, (common_header.Tag == null ? "" : CommonUtility.SetSplit(common_header.Tag, _separator[0])));
