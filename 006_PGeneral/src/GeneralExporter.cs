@@ -109,14 +109,14 @@ namespace PGeneral
         /// </summary>
         /// <param name="list_common_header_in">共通ヘッダー情報</param>
         /// <param name="list_message">メッセージ</param>
-        /// <param name="list_coomon_header_out">取得データの共通ヘッダー情報</param>
+        /// <param name="list_common_header_out">取得データの共通ヘッダー情報</param>
         /// <param name="list_contents_path_out">取得データのパス</param>
         /// <param name="list_info_object_out">取得データ</param>
         /// <returns></returns>
-        private bool GetListContentsPath(List<CommonHeader> list_common_header_in, ref List<PMessagePlugin> list_message, out List<CommonHeader> list_coomon_header_out, out List<string> list_contents_path_out, out List<object> list_info_object_out)
+        private bool GetListContentsPath(List<CommonHeader> list_common_header_in, ref List<PMessagePlugin> list_message, out List<CommonHeader> list_common_header_out, out List<string> list_contents_path_out, out List<object> list_info_object_out)
         {
             bool ret = false;
-            list_coomon_header_out = new List<CommonHeader>();
+            list_common_header_out = new List<CommonHeader>();
             list_contents_path_out = new List<string>();
             list_info_object_out = new List<object>();
 
@@ -183,7 +183,7 @@ namespace PGeneral
                 }
 
                 list_contents_path_out.Add(contents_folder_path);
-                list_coomon_header_out.Add(common_header_in);
+                list_common_header_out.Add(common_header_in);
                 list_info_object_out.Add(info_object);
 
             }

@@ -82,10 +82,10 @@ namespace PImage
         /// <param name="list_info_object_out">データフォルダのうち、共通ヘッダのデータ構造に対応したオブジェクト</param>
         /// <returns>データフォルダのパスの取得結果</returns>
         private bool GetListContentsPath(List<CommonHeader> list_common_header_in, ref List<PMessagePlugin> _list_message,
-                                            out List<CommonHeader> list_coomon_header_out, out List<string> list_contents_path_out, out List<object> list_info_object_out)
+                                            out List<CommonHeader> list_common_header_out, out List<string> list_contents_path_out, out List<object> list_info_object_out)
         {
             bool ret = false;
-            list_coomon_header_out = new List<CommonHeader>();
+            list_common_header_out = new List<CommonHeader>();
             list_contents_path_out = new List<string>();
             list_info_object_out = new List<object>();
 
@@ -145,7 +145,7 @@ namespace PImage
                 }
 
                 list_contents_path_out.Add(contents_folder_path);
-                list_coomon_header_out.Add(hc);
+                list_common_header_out.Add(hc);
                 list_info_object_out.Add(datetime);
             }
 

@@ -84,11 +84,11 @@ namespace PPDF
 		}
 		#endregion
 		#region Private Method
-		private bool GetListContentsPath(List<CommonHeader> list_common_header_in, ref List<PMessagePlugin> _list_message, out List<CommonHeader> list_coomon_header_out, out List<string> list_contents_path_out, out List<object> list_info_object_out)
+		private bool GetListContentsPath(List<CommonHeader> list_common_header_in, ref List<PMessagePlugin> _list_message, out List<CommonHeader> list_common_header_out, out List<string> list_contents_path_out, out List<object> list_info_object_out)
 		{
 			bool bRet = false;
 
-			list_coomon_header_out = new List<CommonHeader>();
+			list_common_header_out = new List<CommonHeader>();
 			list_contents_path_out = new List<string>();
 			list_info_object_out = new List<object>();
 
@@ -142,7 +142,7 @@ namespace PPDF
 					info_object = CommonUtility.GetSimpleDateTimeString(datetime);
 				}
 				list_contents_path_out.Add(data_file_path);
-				list_coomon_header_out.Add(cheader);
+				list_common_header_out.Add(cheader);
 				list_info_object_out.Add(info_object);
 			}
 
