@@ -477,7 +477,7 @@ namespace PPQ3100Importer
                     }
                     else if (ret2 == DialogResult.OK)
                     {
-                        EResult res = (EResult)f.Result;
+                        EResult res = f.Result;
 
                         
                         LogWriter.PutLog("bkworker_DoWork : success retval={0}", res.ToString());
