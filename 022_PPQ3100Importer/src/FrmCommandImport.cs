@@ -90,8 +90,7 @@ namespace PPQ3100Importer
         public FrmCommandImport(string _ip, int _port, string _folderpath, PCommonOpt _opt)
         {
             InitializeComponent();
-            Icon icon = Resources.PQ3100_ICO;
-            this.Icon = icon;
+            this.Icon = Resources.PQ3100_ICO;
             Text = Resources.Lbl_Title;
             btnDisplay.Text = Resources.Btn_Display;
             btnDownLoad.Text = Resources.Btn_Import;
@@ -567,16 +566,14 @@ namespace PPQ3100Importer
             //失敗した場合はエラーメッセージを結果として返す
             if (retval == EResult.Failure)
             {
-                BkWorkerResult resret = new BkWorkerResult(retval, err_msg);
-                e.Result = resret;
+                e.Result = new BkWorkerResult(retval, err_msg);
                 LogWriter.PutLog("bkworker_DoWork : end");
                 return;
             }
 
             //成功した場合
             worker.ReportProgress(100, pi);
-            BkWorkerResult result2 = new BkWorkerResult(retval);
-            e.Result = result2;
+            e.Result = new BkWorkerResult(retval);
             LogWriter.PutLog("bkworker_DoWork : end");
         }
 
@@ -701,8 +698,7 @@ namespace PPQ3100Importer
             {
                 if (_state == EMEAS_STATE.RUN || _state == EMEAS_STATE.WAIT)
                 {
-                    string s = (_state == EMEAS_STATE.RUN) ? Resources.Msg_Error_Dl_Folder_OnRec : Resources.Msg_Error_Dl_Folder_OnWait;
-                    _err_msg = s;
+                    _err_msg = (_state == EMEAS_STATE.RUN) ? Resources.Msg_Error_Dl_Folder_OnRec : Resources.Msg_Error_Dl_Folder_OnWait;
                     return false;
                 }
 
