@@ -239,10 +239,10 @@ namespace PPQ3100Importer
         void CreateChildNode(TreeNodeCollection _parent_node, string _parent_path,EMEDIA _media)    
         {
             //指定フォルダの下のフォルダ取得
-            List<string> filelist = CommWrap.GetChildFolder(_parent_path,_media);
-            if (filelist.Count > 0)
+            List<string> folderlist = CommWrap.GetChildFolder(_parent_path,_media);
+            if (folderlist.Count > 0)
             {
-                foreach (string foldername in filelist)
+                foreach (string foldername in folderlist)
                 {
                     if (!IsPlainEntryName(foldername))
                     {
@@ -261,10 +261,10 @@ namespace PPQ3100Importer
             }
 
             //指定フォルダの下のファイル取得
-            Dictionary<string, int> filelist2 = CommWrap.GetFileList(_parent_path,_media);
-            if (filelist2.Count > 0)
+            Dictionary<string, int> filelist = CommWrap.GetFileList(_parent_path,_media);
+            if (filelist.Count > 0)
             {
-                foreach (KeyValuePair<string, int> pair in filelist2)
+                foreach (KeyValuePair<string, int> pair in filelist)
                 {
                     if (!IsPlainEntryName(pair.Key))
                     {
