@@ -387,7 +387,7 @@ namespace Brilavel.SmartSite.Data
             WaveAlarm = Trigger
         }
 
-        private static string[] ss = new string[] {
+        private static string[] alarmTypeTexts = new string[] {
             "アラーム発生",  // Enum2300Alarm.LoOccur
             "アラーム復旧",  // Enum2300Alarm.LoRecovery
             "アラーム発生",  // Enum2300Alarm.HiOccur
@@ -566,7 +566,7 @@ namespace Brilavel.SmartSite.Data
 
             try
             {
-                ret = ss[(int)AlarmType];
+                ret = alarmTypeTexts[(int)AlarmType];
             }
 
             catch (System.Exception ex)
