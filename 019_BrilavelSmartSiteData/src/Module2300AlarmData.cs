@@ -120,8 +120,8 @@ namespace Brilavel.SmartSite.Data
         public static int CompareTo(ClassAlarmData a, ClassAlarmData other)
         {
             int ret = 0;
-            int backCh;
-            int backKind;
+            int waveMilliSecA;
+            int waveMilliSecOther;
 
             var result = DateTime.Compare(a.AlarmItem.AlarmDate, other.AlarmItem.AlarmDate);
             if (result == 0)
@@ -174,9 +174,9 @@ namespace Brilavel.SmartSite.Data
                                 else
                                 {
                                     //波形付きの発生アラームは波形ファイルの中の波形取り込み時刻ミリ秒を比較する
-                                    backCh = GetWaveOccurTimeMilliSec(a.AlarmItem.AnyData);
-                                    backKind = GetWaveOccurTimeMilliSec(other.AlarmItem.AnyData);
-                                    ret = backCh - backKind;
+                                    waveMilliSecA = GetWaveOccurTimeMilliSec(a.AlarmItem.AnyData);
+                                    waveMilliSecOther = GetWaveOccurTimeMilliSec(other.AlarmItem.AnyData);
+                                    ret = waveMilliSecA - waveMilliSecOther;
                                 }
                             }
                         }
