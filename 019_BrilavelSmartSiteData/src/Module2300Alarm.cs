@@ -572,7 +572,6 @@ namespace Brilavel.SmartSite.Data
             catch (System.Exception ex)
             {
                 ProjectData.SetProjectError(ex);
-                var exception = ex;
                 ProjectData.ClearProjectError();
             }
 
