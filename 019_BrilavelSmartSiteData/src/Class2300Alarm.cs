@@ -81,17 +81,14 @@ namespace Brilavel.SmartSite.Data
 
         public static Class2300Alarm GetAlarmDataVer3Format(byte[] Bytes)
         {
-            Class2300Alarm Ret;
             if (Bytes.Length != 20)
             {
-                Ret = null;
-                return Ret;
+                return null;
             }
             int Kind = Bytes[16];
             if (Kind < 20)
             {
-                Ret = null;
-                return Ret;
+                return null;
             }
             var A = new Class2300Alarm();
             A.AlarmDate = GetDateTime(Bytes, 4);
@@ -112,8 +109,7 @@ namespace Brilavel.SmartSite.Data
                     }
                 case 22:
                     {
-                        Ret = null;
-                        return Ret;
+                        return null;
                     }
                 case 23:
                 case 24:
@@ -175,12 +171,10 @@ namespace Brilavel.SmartSite.Data
                     }
                 default:
                     {
-                        Ret = null;
-                        return Ret;
+                        return null;
                     }
             }
-            Ret = A;
-            return Ret;
+            return A;
         }
 
         static int Conv4ByteEndian(int i)
