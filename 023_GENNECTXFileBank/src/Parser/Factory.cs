@@ -163,12 +163,12 @@ namespace GENNECTXFileBank.Parser
         //移動フォルダのGuid発行
         public static string getUuid(string filePath)
         {
-            string matchCount = "";
+            string matchedFolder = "";
             //----------測定器移動（同期ファイル作成時に移動）対応---------------------------------------------------------------------------
             //ファイルパスがGUID削除済の形となっているかを判定
             if (System.Text.RegularExpressions.Regex.IsMatch(filePath, @"(/|\\)[0-9]{9}(/|\\)[0-9]{8}"))
             {
-                matchCount = System.Text.RegularExpressions.Regex.Match(filePath, @"(/|\\)[0-9]{9}(/|\\)[0-9]{8}").Value;
+                matchedFolder = System.Text.RegularExpressions.Regex.Match(filePath, @"(/|\\)[0-9]{9}(/|\\)[0-9]{8}").Value;
 
                 //移行先のフォルダ情報記載ファイルがなければ作成する
                 string beforeFolderName;
@@ -200,7 +200,7 @@ namespace GENNECTXFileBank.Parser
                         {
                             beforeFolderName = line.Split(',')[0];
                             newFolderName = line.Split(',')[1];
-                            if (beforeFolderName == matchCount)
+                            if (beforeFolderName == matchedFolder)
                             {
                                 break;
                             }
@@ -218,7 +218,7 @@ namespace GENNECTXFileBank.Parser
 
                 uuid = Guid.NewGuid().ToString();
 
-                File.AppendAllText(movedFolderList, matchCount + "," + uuid + Environment.NewLine);
+                File.AppendAllText(movedFolderList, matchedFolder + "," + uuid + Environment.NewLine);
 
                 return uuid;
             }
