@@ -104,26 +104,26 @@ namespace GENNECTXFileBank
             }
 
 
-            String lastLogPath = "";
-            DateTime lastBID = DateTime.MaxValue;
+            String oldestLogPath = "";
+            DateTime oldestWriteTime = DateTime.MaxValue;
 
             setLastCheckDateTime();
 
 
             foreach (var logFile in logFiles)
             {
-                var bid = File.GetLastWriteTimeUtc(logFile);
-                if (bid < lastBID)
+                var writeTime = File.GetLastWriteTimeUtc(logFile);
+                if (writeTime < oldestWriteTime)
                 {
-                    lastLogPath = logFile;
-                    lastBID = bid;
+                    oldestLogPath = logFile;
+                    oldestWriteTime = writeTime;
                 }
             }
 
             //LogFile
-            if (logFile.logFilePath != lastLogPath)
+            if (logFile.logFilePath != oldestLogPath)
             {
-                logFile = new IisLogFile(lastLogPath);
+                logFile = new IisLogFile(oldestLogPath);
             }
 
         }
