@@ -122,20 +122,20 @@ namespace GENNECTXFileBank
                     {
                         string ftpFileName = text.Split(',')[0];
                         string uuid = text.Split(',')[1];
-                        string model_serial = text.Split(',')[2];
-                        string serial_ = text.Split(',')[3];
+                        string retryModel = text.Split(',')[2];
+                        string retrySerial = text.Split(',')[3];
                         string receiveFile = fileReceivePath + ftpFileName;
                         if (!isInsideFolder(fileReceivePath, receiveFile)) continue;
-                        string destIisFileName = getDestIisFileName(ftpFileName, model_serial);
+                        string destIisFileName = getDestIisFileName(ftpFileName, retryModel);
                         if (!isInsideFolder(Path.Combine(destinationPath, uuid), Path.Combine(destinationPath, uuid) + destIisFileName)) continue;
 
-                        if (tryMoveFile(receiveFile, destIisFileName, uuid, model_serial))
+                        if (tryMoveFile(receiveFile, destIisFileName, uuid, retryModel))
                         {
                             //移動の成功後は、リトライファイルを削除する                            
                             File.Delete(retryTextPath);
 
                             CommonHeader commonHeaders = new CommonHeader();
-                            commonHeaders = Factory.createParser(Path.Combine(destinationPath, uuid) + destIisFileName, serial_,model_serial).Parse();
+                            commonHeaders = Factory.createParser(Path.Combine(destinationPath, uuid) + destIisFileName, retrySerial,retryModel).Parse();
                             commonHeaders.Uuid = uuid;
                             commonHeaders.Folder = uuid;
                             if (commonHeaders.Title != "hidden_content")
