@@ -134,8 +134,7 @@ namespace GENNECTXFileBank
                             //移動の成功後は、リトライファイルを削除する                            
                             File.Delete(retryTextPath);
 
-                            CommonHeader commonHeaders = new CommonHeader();
-                            commonHeaders = Factory.createParser(Path.Combine(destinationPath, uuid) + destIisFileName, retrySerial,retryModel).Parse();
+                            CommonHeader commonHeaders = Factory.createParser(Path.Combine(destinationPath, uuid) + destIisFileName, retrySerial,retryModel).Parse();
                             commonHeaders.Uuid = uuid;
                             commonHeaders.Folder = uuid;
                             if (commonHeaders.Title != "hidden_content")
@@ -191,8 +190,7 @@ namespace GENNECTXFileBank
                         }
                         else
                         {
-                            CommonHeader commonHeaders = new CommonHeader();
-                            commonHeaders = Factory.createParser(Path.Combine(destinationPath, uuid) + destIisFileName, serial, model).Parse();
+                            CommonHeader commonHeaders = Factory.createParser(Path.Combine(destinationPath, uuid) + destIisFileName, serial, model).Parse();
                             commonHeaders.Uuid = uuid;
                             commonHeaders.Folder = uuid;
                             if (commonHeaders.Title != "hidden_content")
