@@ -134,13 +134,13 @@ namespace GENNECTXFileBank
                             //移動の成功後は、リトライファイルを削除する                            
                             File.Delete(retryTextPath);
 
-                            CommonHeader commonHeaders = Factory.createParser(Path.Combine(destinationPath, uuid) + destIisFileName, retrySerial,retryModel).Parse();
-                            commonHeaders.Uuid = uuid;
-                            commonHeaders.Folder = uuid;
-                            if (commonHeaders.Title != "hidden_content")
+                            CommonHeader commonHeader = Factory.createParser(Path.Combine(destinationPath, uuid) + destIisFileName, retrySerial,retryModel).Parse();
+                            commonHeader.Uuid = uuid;
+                            commonHeader.Folder = uuid;
+                            if (commonHeader.Title != "hidden_content")
                             {
                                 List<CommonHeader> outCommonHeader = new List<CommonHeader>();
-                                outCommonHeader.Add(commonHeaders);
+                                outCommonHeader.Add(commonHeader);
                                 trySendMessage(outCommonHeader);
                             }
 
@@ -190,13 +190,13 @@ namespace GENNECTXFileBank
                         }
                         else
                         {
-                            CommonHeader commonHeaders = Factory.createParser(Path.Combine(destinationPath, uuid) + destIisFileName, serial, model).Parse();
-                            commonHeaders.Uuid = uuid;
-                            commonHeaders.Folder = uuid;
-                            if (commonHeaders.Title != "hidden_content")
+                            CommonHeader commonHeader = Factory.createParser(Path.Combine(destinationPath, uuid) + destIisFileName, serial, model).Parse();
+                            commonHeader.Uuid = uuid;
+                            commonHeader.Folder = uuid;
+                            if (commonHeader.Title != "hidden_content")
                             {
                                 List<CommonHeader> outCommonHeader = new List<CommonHeader>();
-                                outCommonHeader.Add(commonHeaders);
+                                outCommonHeader.Add(commonHeader);
                                 trySendMessage(outCommonHeader);
                             }
 
