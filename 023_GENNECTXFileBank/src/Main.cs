@@ -345,10 +345,10 @@ namespace GENNECTXFileBank
         {
             try
             {
-                string todayLessThanOneDay;
+                string sevenDaysAgo;
                 DateTime currentDate = DateTime.Now;
                 currentDate = currentDate.AddDays(-7);
-                todayLessThanOneDay = currentDate.ToString("yyyyMMdd");
+                sevenDaysAgo = currentDate.ToString("yyyyMMdd");
 
                 var files = Directory.GetFiles(folder, "*.log");
                 foreach (var file in files)
@@ -356,7 +356,7 @@ namespace GENNECTXFileBank
                     var dateFromEntryFile = Path.GetFileName(file).Replace("u_ex", "").Replace(".log", ""); ;
 
 
-                    int resultOfDelete = ("20" + dateFromEntryFile).CompareTo(todayLessThanOneDay);
+                    int resultOfDelete = ("20" + dateFromEntryFile).CompareTo(sevenDaysAgo);
                     if (resultOfDelete < 0 && File.Exists(file))
                         File.Delete(file);
 
