@@ -43,8 +43,8 @@ namespace GENNECTXFileBank
             #endregion
             //--------------------------------------------
 
-            Main Main = new Main(culture);
-            Main.checkFile();
+            Main main = new Main(culture);
+            main.checkFile();
         }
     }
 }
