@@ -114,13 +114,13 @@ namespace GENNECTXFileBank.Parser
                 //ヘッダ部512byteを取得する
                 byte[] fileHeaderStrByte = new byte[512];
                 //ヘッダ追加部のオフセットの位置を取得
-                int hw000Count = Int32.Parse(initialHeader.Substring(112, 16).Trim('\0'), System.Globalization.NumberStyles.HexNumber);
+                int hwHeaderOffset = Int32.Parse(initialHeader.Substring(112, 16).Trim('\0'), System.Globalization.NumberStyles.HexNumber);
                 //byteデータを文字列変換
-                if (hw000Count < 0 || hw000Count > fs.Length)
+                if (hwHeaderOffset < 0 || hwHeaderOffset > fs.Length)
                 {
-                    throw new InvalidDataException("Header offset is out of range: " + hw000Count);
+                    throw new InvalidDataException("Header offset is out of range: " + hwHeaderOffset);
                 }
-                fs.Position = hw000Count;
+                fs.Position = hwHeaderOffset;
                 fs.Read(fileHeaderStrByte, 0, 512);
                 string fileHeaderStr = Encoding.ASCII.GetString(fileHeaderStrByte);
                 return fileHeaderStr;
