@@ -35,14 +35,14 @@ namespace GENNECTXFileBank.Parser
             }
 
             string time_period = triggerDatetime.ToString("yyyy/MM/dd HH:mm:ss");
-            string anotherTitle;
+            string title;
             string extension = Path.GetExtension(filePath).ToLower();
-            anotherTitle = extension == ".rec" ? Properties.Resources.Txt_Title_RecorderEnvelope : Properties.Resources.Txt_Title_RecorderBinary;
+            title = extension == ".rec" ? Properties.Resources.Txt_Title_RecorderEnvelope : Properties.Resources.Txt_Title_RecorderBinary;
 
             commonHeader.Date = triggerDatetime.ToString("yyyy/MM/dd");
             commonHeader.Time = triggerDatetime.ToString("HH:mm:ss");
             commonHeader.Datetime = commonHeader.Date + " " + commonHeader.Time;
-            commonHeader.Title = anotherTitle;
+            commonHeader.Title = title;
 
             commonHeader.Additional.Add(time_period);
             commonHeader.Comment = time_period;
