@@ -463,7 +463,7 @@ namespace MonitoringLibrary.XAccess
         /// <returns>自動スキャン中の場合、TCP接続が否定されているLAN接続先は存在するか</returns>
         private bool UpdateLanForFtpScan(HLanScanResult result, out List<string> uuids)
         {
-            var result2 = false;
+            var isFtpAvailable = false;
             uuids = new List<string>();
             Dictionary<string, List<string>> mapModelPlugins = this.Repository.GetMapModelImportPlugins(EPluginInterface.LAN);
             Dictionary<string, System.Drawing.Icon> dictModelIcon = this.Repository.GetMapModelDeviceIcon();
@@ -471,7 +471,7 @@ namespace MonitoringLibrary.XAccess
             if (result == null || result.List == null || result.List.Count == 0)
             {
                 this.Repository.ClearScannedLan();
-                return result2;
+                return isFtpAvailable;
             }
 
             this.Repository.ClearScannedLan();
@@ -524,7 +524,7 @@ namespace MonitoringLibrary.XAccess
                     string uuid;
                     if (this.Repository.IsLanFtpAvailable(tmp, out uuid) == true)
                     {
-                        result2 = true;
+                        isFtpAvailable = true;
                         uuids.Add(uuid);
                     }
                 }
@@ -538,7 +538,7 @@ namespace MonitoringLibrary.XAccess
                 this.Repository.UpdateOrAddToTop(tmp);
             }
 
-            return result2;
+            return isFtpAvailable;
         }
 
         /// <summary>
