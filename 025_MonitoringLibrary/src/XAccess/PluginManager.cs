@@ -167,7 +167,6 @@ namespace MonitoringLibrary.XAccess
                 {
                     mPimportValid[ii.Metadata.Name] = ii.Value.Valid;
                 }
-                PluginItem pluginItem = new PluginItem();
                 if (PluginItemCollection.DicDefine.Keys.Contains(ii.Metadata.Name) == true)
                 {
                     PluginItemCollection.DicImport.Add(ii.Metadata.Name, PluginItemCollection.DicDefine[ii.Metadata.Name]);
@@ -193,7 +192,6 @@ namespace MonitoringLibrary.XAccess
                 }
 
                 // 아이템에 플러그인 정보를 담음. 2016.12.08
-                PluginItem pluginItem = new PluginItem();
                 if (PluginItemCollection.DicDefine.Keys.Contains(ii.Metadata.Name) == true)
                 {
                     PluginItemCollection.DicViewer.Add(ii.Metadata.Name, PluginItemCollection.DicDefine[ii.Metadata.Name]);
@@ -215,7 +213,6 @@ namespace MonitoringLibrary.XAccess
             foreach (Lazy<IPDeviceSetting, IPDeviceSettingMetadata> ii in mPdeviceSettingPlugins)
             {
                 // 아이템에 플러그인 정보를 담음. 2016.12.08
-                PluginItem pluginItem = new PluginItem();
                 if (PluginItemCollection.DicDefine.Keys.Contains(ii.Metadata.Name) == true)
                 {
                     PluginItemCollection.DicDeviceSetting.Add(ii.Metadata.Name, PluginItemCollection.DicDefine[ii.Metadata.Name]);
@@ -236,7 +233,6 @@ namespace MonitoringLibrary.XAccess
             foreach (Lazy<IPSetting, IPSettingMetadata> ii in mPsettingPlugins)
             {
                 // 아이템에 플러그인 정보를 담음. 2016.12.08
-                PluginItem pluginItem = new PluginItem();
                 if (PluginItemCollection.DicDefine.Keys.Contains(ii.Metadata.Name) == true)
                 {
                     PluginItemCollection.DicSetting.Add(ii.Metadata.Name, PluginItemCollection.DicDefine[ii.Metadata.Name]);
@@ -256,7 +252,6 @@ namespace MonitoringLibrary.XAccess
             foreach (Lazy<IPExport, IPExportMetadata> ii in mPexportPlugins)
             {
                 // 아이템에 플러그인 정보를 담음. 2016.12.08
-                PluginItem pluginItem = new PluginItem();
                 if (PluginItemCollection.DicDefine.Keys.Contains(ii.Metadata.Name) == true)
                 {
                     PluginItemCollection.DicExport.Add(ii.Metadata.Name, PluginItemCollection.DicDefine[ii.Metadata.Name]);
@@ -267,7 +262,6 @@ namespace MonitoringLibrary.XAccess
 
         private void CreatePluginSubFolders(string strFolderRoot)
         {
-            List<string> listString = new List<string>();
             foreach (string strSubFolder in Properties.Settings.Default.PluginSubFolders.Cast<string>().ToList())
             {
                 string strFullPath = Path.Combine(strFolderRoot, strSubFolder);
