@@ -314,7 +314,7 @@ namespace MonitoringLibrary.XComponents
                 cellBounds2.Height -= imageBounds.Height;
                 cellBounds2.Width -= imageBounds.Width;
 
-                double factor = (double)((double)(cellBounds2.Height - ((_buttonImageOffset * 2) + 2)) / (double)(ButtonImage.Height));
+                double factor = (double)(cellBounds2.Height - ((_buttonImageOffset * 2) + 2)) / ButtonImage.Height;
 
                 int x = cellBounds2.Left + (int)(cellBounds2.Width / 2.0);
                 int y = cellBounds2.Top + (int)(cellBounds2.Height / 2.0);
