@@ -228,7 +228,7 @@ namespace PBatteryViewer
                 case EViewParameter._R:
                     tbxGraphJudgePass.Text = judge_count.PassR.ToString();
                     tbxGraphJudgeWarn.Text = judge_count.WarnR.ToString();
-                    tbxGraphJudgeFail.Text = judge_count.FialR.ToString();
+                    tbxGraphJudgeFail.Text = judge_count.FailR.ToString();
                     break;
                     // V判定のみ表示。記録抽出でカウントしたV判定の値を表示
                 case EViewParameter._V:
@@ -251,7 +251,7 @@ namespace PBatteryViewer
                 case EViewParameter._R_T:
                     tbxGraphJudgePass.Text = judge_count.PassR.ToString();
                     tbxGraphJudgeWarn.Text = judge_count.WarnR.ToString();
-                    tbxGraphJudgeFail.Text = judge_count.FialR.ToString();
+                    tbxGraphJudgeFail.Text = judge_count.FailR.ToString();
                     break;
                 case EViewParameter._V_T:
                     tbxGraphJudgePass.Text = judge_count.PassV.ToString();
@@ -272,7 +272,7 @@ namespace PBatteryViewer
                 case EDataParameter._R:
                     tbxDataJudgePass.Text = judge_count.PassR.ToString();
                     tbxDataJudgeWarn.Text = judge_count.WarnR.ToString();
-                    tbxDataJudgeFail.Text = judge_count.FialR.ToString();
+                    tbxDataJudgeFail.Text = judge_count.FailR.ToString();
                     break;
                     // V表示のときはV判定のみカウント
                 case EDataParameter._V:
@@ -333,7 +333,7 @@ namespace PBatteryViewer
                 var str_r_fail = cell_r_fail == null ? "" : cell_r_fail.Value == null ? "" : cell_r_fail.Value.ToString();
                 Color back_color_r = System.Drawing.SystemColors.Window;
                 Color fore_color_r = System.Drawing.SystemColors.ControlText;
-                GetCellPrppertyR(b_exist, str_judge, str_range_r, str_r, str_r_warn, str_r_fail, out back_color_r, out fore_color_r, out format_r_str);
+                GetCellPropertyR(b_exist, str_judge, str_range_r, str_r, str_r_warn, str_r_fail, out back_color_r, out fore_color_r, out format_r_str);
                 e.Value = format_r_str;
                 e.CellStyle.BackColor = back_color_r;
                 e.CellStyle.ForeColor = fore_color_r;
@@ -434,7 +434,7 @@ namespace PBatteryViewer
                 {
                     // 電圧値がある場合は単位を取得
                     EBRangeV range_v;
-                    if (BatteryConst.GetRangeV(cell_range_v.Value.ToString().ToString(), out range_v))
+                    if (BatteryConst.GetRangeV(cell_range_v.Value.ToString(), out range_v))
                     {
                         str_unit_v = BatteryConst.GetUnitV(range_v);
                     }
@@ -515,7 +515,7 @@ namespace PBatteryViewer
         /// <summary>
         /// 指定されたセルの書式を取得する
         /// </summary>
-        private void GetCellPrppertyR(bool b_exist, string str_judge, string str_range_r, string str_r, string str_r_warn, string str_r_fail, out Color back_color_r, out Color fore_color_r, out string str_format_r)
+        private void GetCellPropertyR(bool b_exist, string str_judge, string str_range_r, string str_r, string str_r_warn, string str_r_fail, out Color back_color_r, out Color fore_color_r, out string str_format_r)
         {
             back_color_r = System.Drawing.SystemColors.Window;
             fore_color_r = System.Drawing.SystemColors.ControlText;
@@ -587,6 +587,7 @@ namespace PBatteryViewer
                     {
                         if (str_r == BatteryConst.GetErrStringR(EErrorR.Over, 0))
                         {
+                            if (mController.Property == null) return;
                             string color = mController.Property.ColorFailR;
                             BatteryColorHelper.GetColor(color, out back_color_r);
                         }

@@ -91,7 +91,7 @@ namespace PBatteryViewer
                 IsPanEnabled = false,
                 MajorGridlineStyle = LineStyle.Solid,
                 MinorGridlineStyle = LineStyle.Dot,
-                LabelFormatter = (y) => string.Format("{0}", (y * GetDoubleComponent(_view_parameter, eMaxRangeR, eMaxRangeV))),
+                LabelFormatter = (y) => string.Format("{0}", (y * ((EViewParameter._R_V == _view_parameter || EViewParameter._R_T == _view_parameter) ? GetDoubleComponentR(eMaxRangeR) : GetDoubleComponent(_view_parameter, eMaxRangeR, eMaxRangeV)))),
                 Key = "Y-Axis-First",
             });
 
@@ -151,11 +151,11 @@ namespace PBatteryViewer
             rModel.Annotations.Add(new LineAnnotation
             {
                 Type = LineAnnotationType.Vertical,
-                X = (double)(0),
-                MinimumX = (double)(0),
-                MaximumX = (double)(500),
-                MinimumY = (double)-10,
-                MaximumY = (double)60,
+                X = 0,
+                MinimumX = 0,
+                MaximumX = 500,
+                MinimumY = -10,
+                MaximumY = 60,
                 StrokeThickness = 2,
                 Color = OxyColors.DarkGray,
                 Text = ""
@@ -224,13 +224,13 @@ namespace PBatteryViewer
 
             switch (max_range_r)
             {
-                case EBRangeR.R50mOhm:
-                case EBRangeR.R350mOhm:
-                case EBRangeR.R3500mOhm:
+                case EBRangeR.mohm_3:
+                case EBRangeR.mohm_30:
+                case EBRangeR.mohm_300:
                     dComponent = 1000.0;
                     break;
 
-                case EBRangeR.R35Ohm:
+                case EBRangeR.ohm_3:
                     dComponent = 1.0;
                     break;
             }
@@ -561,42 +561,42 @@ namespace PBatteryViewer
             switch (_viewparam)
             {
                 case EViewParameter._R:
-                    dRtn = GetMaximunR(_axis_y_parameter, rmaxR, MaxMinR, is_absolute);
+                    dRtn = GetMaximumR(_axis_y_parameter, rmaxR, MaxMinR, is_absolute);
                     break;
                 case EViewParameter._V:
-                    dRtn = GetMaximunV(_axis_y_parameter, rmaxV, MaxMinV, is_absolute);
+                    dRtn = GetMaximumV(_axis_y_parameter, rmaxV, MaxMinV, is_absolute);
                     break;
                 case EViewParameter._T:
-                    dRtn = GetMaximunT(_axis_y_parameter, uT, MaxMinT, bMixuT, is_absolute);
+                    dRtn = GetMaximumT(_axis_y_parameter, uT, MaxMinT, bMixuT, is_absolute);
                     break;
                 case EViewParameter._R_V:
                     if (bFirst)
                     {
-                        dRtn = GetMaximunR(_axis_y_parameter, rmaxR, MaxMinR, is_absolute);
+                        dRtn = GetMaximumR(_axis_y_parameter, rmaxR, MaxMinR, is_absolute);
                     }
                     else
                     {
-                        dRtn = GetMaximunV(_axis_y_parameter, rmaxV, MaxMinV, is_absolute);
+                        dRtn = GetMaximumV(_axis_y_parameter, rmaxV, MaxMinV, is_absolute);
                     }
                     break;
                 case EViewParameter._R_T:
                     if (bFirst)
                     {
-                        dRtn = GetMaximunR(_axis_y_parameter, rmaxR, MaxMinR, is_absolute);
+                        dRtn = GetMaximumR(_axis_y_parameter, rmaxR, MaxMinR, is_absolute);
                     }
                     else
                     {
-                        dRtn = GetMaximunT(_axis_y_parameter, uT, MaxMinT, bMixuT, is_absolute);
+                        dRtn = GetMaximumT(_axis_y_parameter, uT, MaxMinT, bMixuT, is_absolute);
                     }
                     break;
                 case EViewParameter._V_T:
                     if (bFirst)
                     {
-                        dRtn = GetMaximunV(_axis_y_parameter, rmaxV, MaxMinV, is_absolute);
+                        dRtn = GetMaximumV(_axis_y_parameter, rmaxV, MaxMinV, is_absolute);
                     }
                     else
                     {
-                        dRtn = GetMaximunT(_axis_y_parameter, uT, MaxMinT, bMixuT, is_absolute);
+                        dRtn = GetMaximumT(_axis_y_parameter, uT, MaxMinT, bMixuT, is_absolute);
                     }
                     break;
             }
@@ -611,42 +611,42 @@ namespace PBatteryViewer
             switch (_viewparam)
             {
                 case EViewParameter._R:
-                    dRtn = GetMinimunR(_axis_y_parameter, rmaxR, MaxMinR, is_absolute);
+                    dRtn = GetMinimumR(_axis_y_parameter, rmaxR, MaxMinR, is_absolute);
                     break;
                 case EViewParameter._V:
-                    dRtn = GetMinimunV(_axis_y_parameter, rmaxV, MaxMinV, is_absolute);
+                    dRtn = GetMinimumV(_axis_y_parameter, rmaxV, MaxMinV, is_absolute);
                     break;
                 case EViewParameter._T:
-                    dRtn = GetMinimunT(_axis_y_parameter, uT, MaxMinT, bMixuT, is_absolute);
+                    dRtn = GetMinimumT(_axis_y_parameter, uT, MaxMinT, bMixuT, is_absolute);
                     break;
                 case EViewParameter._R_V:
                     if (bFirst)
                     {
-                        dRtn = GetMinimunR(_axis_y_parameter, rmaxR, MaxMinR, is_absolute);
+                        dRtn = GetMinimumR(_axis_y_parameter, rmaxR, MaxMinR, is_absolute);
                     }
                     else
                     {
-                        dRtn = GetMinimunV(_axis_y_parameter, rmaxV, MaxMinV, is_absolute);
+                        dRtn = GetMinimumV(_axis_y_parameter, rmaxV, MaxMinV, is_absolute);
                     }
                     break;
                 case EViewParameter._R_T:
                     if (bFirst)
                     {
-                        dRtn = GetMinimunR(_axis_y_parameter, rmaxR, MaxMinR, is_absolute);
+                        dRtn = GetMinimumR(_axis_y_parameter, rmaxR, MaxMinR, is_absolute);
                     }
                     else
                     {
-                        dRtn = GetMinimunT(_axis_y_parameter, uT, MaxMinT, bMixuT, is_absolute);
+                        dRtn = GetMinimumT(_axis_y_parameter, uT, MaxMinT, bMixuT, is_absolute);
                     }
                     break;
                 case EViewParameter._V_T:
                     if (bFirst)
                     {
-                        dRtn = GetMinimunV(_axis_y_parameter, rmaxV, MaxMinV, is_absolute);
+                        dRtn = GetMinimumV(_axis_y_parameter, rmaxV, MaxMinV, is_absolute);
                     }
                     else
                     {
-                        dRtn = GetMinimunT(_axis_y_parameter, uT, MaxMinT, bMixuT, is_absolute);
+                        dRtn = GetMinimumT(_axis_y_parameter, uT, MaxMinT, bMixuT, is_absolute);
                     }
                     break;
             }
@@ -654,7 +654,7 @@ namespace PBatteryViewer
             return dRtn;
         }
 
-        private static double GetMinimunR(EViewAxisY _axis_y_parameter, EBRangeR max_range_r, BMaxMin maxmin_r, bool is_absolute)
+        private static double GetMinimumR(EViewAxisY _axis_y_parameter, EBRangeR max_range_r, BMaxMin maxmin_r, bool is_absolute)
         {
             double dMin = 0.0;
             if (!is_absolute)
@@ -675,7 +675,7 @@ namespace PBatteryViewer
             return dMin;
         }
 
-        private static double GetMaximunR(EViewAxisY _axis_y_parameter, EBRangeR max_range_r, BMaxMin maxmin_r, bool is_absolute)
+        private static double GetMaximumR(EViewAxisY _axis_y_parameter, EBRangeR max_range_r, BMaxMin maxmin_r, bool is_absolute)
         {
             double dMax = 3.4100000000000006;
             if (!is_absolute)
@@ -696,7 +696,7 @@ namespace PBatteryViewer
             return dMax;
         }
 
-        private static double GetMinimunV(EViewAxisY _axis_y_parameter, EBRangeV max_range_v, BMaxMin maxmin_v, bool is_absolute)
+        private static double GetMinimumV(EViewAxisY _axis_y_parameter, EBRangeV max_range_v, BMaxMin maxmin_v, bool is_absolute)
         {
             double dMin = 0.0;
             if (!is_absolute)
@@ -710,7 +710,7 @@ namespace PBatteryViewer
             return dMin;
         }
 
-        private static double GetMaximunV(EViewAxisY _axis_y_parameter, EBRangeV max_range_v, BMaxMin maxmin_v, bool is_absolute)
+        private static double GetMaximumV(EViewAxisY _axis_y_parameter, EBRangeV max_range_v, BMaxMin maxmin_v, bool is_absolute)
         {
             double dMax = 6.6000000000000005;
             if (!is_absolute)
@@ -731,7 +731,7 @@ namespace PBatteryViewer
             return dMax;
         }
 
-        private static double GetMinimunT(EViewAxisY _axis_y_parameter, EBUnitT unit_t, BMaxMin maxmin_t, bool is_mix_unit, bool is_absolute)
+        private static double GetMinimumT(EViewAxisY _axis_y_parameter, EBUnitT unit_t, BMaxMin maxmin_t, bool is_mix_unit, bool is_absolute)
         {
             double dMin = 0.0;
             if (!is_absolute)
@@ -752,7 +752,7 @@ namespace PBatteryViewer
             return dMin;
         }
 
-        private static double GetMaximunT(EViewAxisY _axis_y_parameter, EBUnitT unit_t, BMaxMin maxmin_t, bool is_mix_unit, bool is_absolute)
+        private static double GetMaximumT(EViewAxisY _axis_y_parameter, EBUnitT unit_t, BMaxMin maxmin_t, bool is_mix_unit, bool is_absolute)
         {
             double dMax = 3.4100000000000006;
 
@@ -888,8 +888,8 @@ namespace PBatteryViewer
 
             iTotal = battery_trend_list.Count;
 
-            EBRangeR rmaxR = EBRangeR.R50mOhm;
-            EBRangeV rmaxV = EBRangeV.R20V;
+            EBRangeR rmaxR = EBRangeR.mohm_3;
+            EBRangeV rmaxV = EBRangeV.V_6;
             EBUnitT uT = EBUnitT.Cels;
             bool bMixuT = false;
 
@@ -963,11 +963,11 @@ namespace PBatteryViewer
             rModel.Annotations.Add(new LineAnnotation
             {
                 Type = LineAnnotationType.Vertical,
-                X = (double)(0),
-                MinimumX = (double)(0),
-                MaximumX = (double)(500),
-                MinimumY = (double)-10,
-                MaximumY = (double)60,
+                X = 0,
+                MinimumX = 0,
+                MaximumX = 500,
+                MinimumY = -10,
+                MaximumY = 60,
                 StrokeThickness = 2,
                 Color = OxyColors.DarkGray,
                 Text = ""
@@ -1170,12 +1170,12 @@ namespace PBatteryViewer
         private static bool GetTrendProperty(List<BatteryTrend> battery_trend_list, out EBRangeR max_range_r, out EBRangeV max_range_v, out EBUnitT unit_t, out bool is_mix_unit_t, out BMaxMin maxmin_r, out BMaxMin maxmin_v, out BMaxMin maxmin_t, out BDateTimeMaxMin maxmin_datetime)
         {
             bool bRtn = false;
-            max_range_r = EBRangeR.R50mOhm;
-            max_range_v = EBRangeV.R20V;
+            max_range_r = EBRangeR.mohm_3;
+            max_range_v = EBRangeV.V_6;
             unit_t = EBUnitT.Cels;
             is_mix_unit_t = false;
-            EBRangeR eRange_r = EBRangeR.R50mOhm;
-            EBRangeV eRange_v = EBRangeV.R20V;
+            EBRangeR eRange_r = EBRangeR.mohm_3;
+            EBRangeV eRange_v = EBRangeV.V_6;
             EBUnitT eUnit_t = EBUnitT.Cels;
             BDateTimeMaxMin datetime_min_max = new BDateTimeMaxMin(DateTime.MaxValue, DateTime.MinValue);
 

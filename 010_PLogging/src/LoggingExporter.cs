@@ -223,12 +223,12 @@ namespace PLogging
 
             CommonHeader commonHeader = (CommonHeader)exportObject["commonHeader"];
             Logging logging = (Logging)exportObject["logging"];
-            string strErrorMeesage = "";
-            if(!loggingCsvExporter.Save(strSaveFilePath,logging,commonHeader,commonOption,ref strErrorMeesage))
+            string strErrorMessage = "";
+            if(!loggingCsvExporter.Save(strSaveFilePath,logging,commonHeader,commonOption,ref strErrorMessage))
             {
                 message = new PMessagePlugin();
-                strErrorMeesage = string.IsNullOrEmpty(strErrorMeesage) ? Resources.Msg_Error_DataFileNotCreated : strErrorMeesage;
-                message.Set(EPMessageType.Alert , Resources.Txt_Plugin_Name, strErrorMeesage);
+                strErrorMessage = string.IsNullOrEmpty(strErrorMessage) ? Resources.Msg_Error_DataFileNotCreated : strErrorMessage;
+                message.Set(EPMessageType.Alert , Resources.Txt_Plugin_Name, strErrorMessage);
                 return ret;
             }
 
@@ -254,10 +254,10 @@ namespace PLogging
 
                 LoggingCsvExporter loggingCsvExporter = new LoggingCsvExporter();
 
-                string strErrorMeesage = "";  
-                if(!loggingCsvExporter.Save(strSaveFilePath,logging,commonHeader,commonOption,ref strErrorMeesage))
+                string strErrorMessage = "";  
+                if(!loggingCsvExporter.Save(strSaveFilePath,logging,commonHeader,commonOption,ref strErrorMessage))
                 {
-                    PMessagePlugin message = string.IsNullOrEmpty(strErrorMeesage) ? new PMessagePlugin(EPMessageType.Alert , Resources.Txt_Plugin_Name, Resources.Msg_Error_DataFileNotCreated) : new PMessagePlugin(EPMessageType.Alert , Resources.Txt_Plugin_Name, strErrorMeesage);
+                    PMessagePlugin message = string.IsNullOrEmpty(strErrorMessage) ? new PMessagePlugin(EPMessageType.Alert , Resources.Txt_Plugin_Name, Resources.Msg_Error_DataFileNotCreated) : new PMessagePlugin(EPMessageType.Alert , Resources.Txt_Plugin_Name, strErrorMessage);
                     messages.Add(message);
                     continue;
                 }
@@ -340,18 +340,18 @@ namespace PLogging
                         {"minDateTime" , ""}
                     }).ToList();
 
-                    DateTime logginginStart;
-                    if(!DateTime.TryParse(string.Format("{0} {1}" , ((Logging)listItem["logging"]).Start.Date , ((Logging)listItem["logging"]).Start.Time) , out logginginStart))
+                    DateTime loggingStart;
+                    if(!DateTime.TryParse(string.Format("{0} {1}" , ((Logging)listItem["logging"]).Start.Date , ((Logging)listItem["logging"]).Start.Time) , out loggingStart))
                     {
-                        logginginStart = stopMax;
+                        loggingStart = stopMax;
                     }
-                    DateTime logginginStop;
-                    if(!DateTime.TryParse(string.Format("{0} {1}" , ((Logging)listItem["logging"]).Stop.Date , ((Logging)listItem["logging"]).Stop.Time) , out logginginStop))
+                    DateTime loggingStop;
+                    if(!DateTime.TryParse(string.Format("{0} {1}" , ((Logging)listItem["logging"]).Stop.Date , ((Logging)listItem["logging"]).Stop.Time) , out loggingStop))
                     {
-                        logginginStop = startMin;
+                        loggingStop = startMin;
                     }
-                    startMin = new DateTime(Math.Min(startMin.Ticks , logginginStart.Ticks));
-                    stopMax = new DateTime(Math.Max(stopMax.Ticks , logginginStop.Ticks));
+                    startMin = new DateTime(Math.Min(startMin.Ticks , loggingStart.Ticks));
+                    stopMax = new DateTime(Math.Max(stopMax.Ticks , loggingStop.Ticks));
 
                     // calc statistics
                     for(int i = 0 ; i < ((Logging)listItem["logging"]).Statistics[0].ChannelList.Count; i ++)

@@ -205,8 +205,8 @@ namespace PBattery
                 }
 
                 //存在状態を確認する
-                bool b_exit = data.Exist;
-                if (b_exit == true)
+                bool b_exist = data.Exist;
+                if (b_exist == true)
                 {
                     //各レンジを取得
                     EBRangeR ebrangeR = BatteryConst.GetRangeR(data.Rrange);
@@ -230,23 +230,25 @@ namespace PBattery
                     bool b_on_off = threshold != null || BatteryConst.GetJudgeOnOff(judge_string);
 
                     //値情報を取得
-                    double r_val = BatteryConst.GetDoubleValueR(data.Resistance, ebrangeR, b_exit);
-                    double v_val = BatteryConst.GetDoubleValueV(data.Voltage, ebrangeV, b_exit);
-                    double t_val = BatteryConst.GetDoubleValueT(data.Temperature, b_exit);
+                    double r_val = BatteryConst.GetDoubleValueR(data.Resistance, ebrangeR, b_exist);
+                    double v_val = BatteryConst.GetDoubleValueV(data.Voltage, ebrangeV, b_exist);
+                    double t_val = BatteryConst.GetDoubleValueT(data.Temperature, b_exist);
                     string r_str = string.IsNullOrEmpty(data.Resistance) ? "" : data.Resistance;
                     string v_str = string.IsNullOrEmpty(data.Voltage) ? "" : data.Voltage;
                     //閾値を取得
                     //Checkが入っていない場合はNanを初期値としてセットする
-                    double r_th_f = threshold != null ? BatteryConst.GetDoubleValueThR(threshold.C_resistance_f, true, true) : BatteryConst.GetDoubleValueThR(data.C_resistance_f, b_exit, b_on_off);
-                    double r_th_w = threshold != null ? BatteryConst.GetDoubleValueThR(threshold.C_resistance_w, true, true) : BatteryConst.GetDoubleValueThR(data.C_resistance_w, b_exit, b_on_off);
-                    double v_th_w = threshold != null ? BatteryConst.GetDoubleValueThV(threshold.C_voltage_w, true, true) : BatteryConst.GetDoubleValueThV(data.C_voltage_w, b_exit, b_on_off);
+                    double r_th_f = threshold != null ? BatteryConst.GetDoubleValueThR(threshold.C_resistance_f, true, true) : BatteryConst.GetDoubleValueThR(data.C_resistance_f, b_exist, b_on_off);
+                    double r_th_w = threshold != null ? BatteryConst.GetDoubleValueThR(threshold.C_resistance_w, true, true) : BatteryConst.GetDoubleValueThR(data.C_resistance_w, b_exist, b_on_off);
+                    double v_th_w = threshold != null ? BatteryConst.GetDoubleValueThV(threshold.C_voltage_w, true, true) : BatteryConst.GetDoubleValueThV(data.C_voltage_w, b_exist, b_on_off);
 
                     //船方時はゼロにしてマキシマムとミニマムから除外しておく
-                    if (double.IsNaN(r_val))
+                    bool b_nan_r = double.IsNaN(r_val);
+                    bool b_nan_v = double.IsNaN(v_val);
+                    if (b_nan_r)
                     {
                         r_val = 0;
                     }
-                    if (double.IsNaN(v_val))
+                    if (b_nan_v)
                     {
                         v_val = 0;
                     }
@@ -256,10 +258,10 @@ namespace PBattery
                     }
 
                     //最大値・最小値を取得する
-                    if (max_min_r.Max < r_val) { max_min_r.Max = r_val; }
-                    if (max_min_r.Min > r_val) { max_min_r.Min = r_val; }
-                    if (max_min_v.Max < v_val) { max_min_v.Max = v_val; }
-                    if (max_min_v.Min > v_val) { max_min_v.Min = v_val; }
+                    if (!b_nan_r && max_min_r.Max < r_val) { max_min_r.Max = r_val; }
+                    if (!b_nan_r && max_min_r.Min > r_val) { max_min_r.Min = r_val; }
+                    if (!b_nan_v && max_min_v.Max < v_val) { max_min_v.Max = v_val; }
+                    if (!b_nan_v && max_min_v.Min > v_val) { max_min_v.Min = v_val; }
                     if (max_min_t.Max < t_val) { max_min_t.Max = t_val; }
                     if (max_min_t.Min > t_val) { max_min_t.Min = t_val; }
 
@@ -275,13 +277,13 @@ namespace PBattery
                         //パス判定を取得する
                         if (BatteryConst.GetErrStringR(EErrorR.P_OVER, EBRangeR.mohm_3) == r_str)
                         {
-                            judge_count.FialR++;
+                            judge_count.FailR++;
                         }
-                        else if (!double.IsNaN(r_val) && !double.IsNaN(r_th_w) && !double.IsNaN(r_th_f))
+                        else if (!b_nan_r && !double.IsNaN(r_th_w) && !double.IsNaN(r_th_f))
                         {
                             if (r_th_f < r_val)
                             {
-                                judge_count.FialR++;
+                                judge_count.FailR++;
                             }
                             else if (r_th_w < r_val)
                             {
@@ -299,9 +301,9 @@ namespace PBattery
                         if (BatteryConst.GetErrStringV(EErrorV.P_OVER, EBRangeV.V_6) == v_str ||
                             BatteryConst.GetErrStringV(EErrorV.N_OVER, EBRangeV.V_6) == v_str)
                         {
-                            judge_count.Pass++;
+                            judge_count.PassV++;
                         }
-                        else if (!double.IsNaN(v_val) && !double.IsNaN(v_th_w))
+                        else if (!b_nan_v && !double.IsNaN(v_th_w))
                         {
                             if (v_th_w > v_val)
                             {
@@ -360,9 +362,9 @@ namespace PBattery
             if (cnt_t[EBUnitT.degF] > 0)            { unit_t = EBUnitT.degF; range_chk_t++; }
             if (cnt_v[EBRangeV.V_6] > 0)            { max_range_v = EBRangeV.V_6; range_chk_v++; }
             if (cnt_v[EBRangeV.V_60] > 0)           { max_range_v = EBRangeV.V_60; range_chk_v++; }
-            b_mix_range_r = range_chk_r == 1;
-            b_mix_range_v = range_chk_v == 1;
-            b_mix_unit_t = range_chk_t == 1;
+            b_mix_range_r = range_chk_r > 1;
+            b_mix_range_v = range_chk_v > 1;
+            b_mix_unit_t = range_chk_t > 1;
         }
 
         #endregion

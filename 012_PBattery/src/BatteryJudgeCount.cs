@@ -29,7 +29,7 @@ namespace PBattery
 
         public int PassR { get { return mPassR; } set { mPassR = value; } }
         public int WarnR { get { return mWarnR; } set { mWarnR = value; } }
-        public int FialR { get { return mFailR; } set { mFailR = value; } }
+        public int FailR { get { return mFailR; } set { mFailR = value; } }
         public int OffR { get { return mOffR; } set { mOffR = value; } }
         public int NoJudgeR { get { return mNoJudgeR; } set { mNoJudgeR = value; } }
 
@@ -61,13 +61,19 @@ namespace PBattery
             mPass = 0;
             mWarn = 0;
             mFail = 0;
+            mOff = 0;
+            mNoJudge = 0;
 
             mPassR = 0;
             mWarnR = 0;
             mFailR = 0;
+            mOffR = 0;
+            mNoJudgeR = 0;
 
             mPassV = 0;
             mWarnV = 0;
+            mOffV = 0;
+            mNoJudgeV = 0;
 
         }
     }

@@ -551,7 +551,7 @@ namespace PBattery {
         /// <returns></returns>
         private static bool GetManageDictionary_3554(out Dictionary<int, bool> thresh_dictionary) {
             thresh_dictionary = new Dictionary<int, bool>();
-            for (int i = 0; i < 200; i++) {
+            for (int i = 0; i < BatteryConst.Thresh_Data_Count; i++) {
                 thresh_dictionary.Add(i + 1, true);
             }
 
@@ -564,58 +564,49 @@ namespace PBattery {
         /// <param name="data_num"></param>
         /// <param name="_bin_source"></param>
         /// <param name="_usb"></param>
-        /// <param name="threshould"></param>
+        /// <param name="threshold"></param>
         /// <returns></returns>
-        private static bool GetThreshData(int data_num, List<Byte> _bin_source, CommInfoUsb _usb, out BatteryThreshTable.BThreshold threshould) {
+        private static bool GetThreshData(int data_num, List<Byte> _bin_source, CommInfoUsb _usb, out BatteryThreshTable.BThreshold threshold) {
             bool rtn_flg = false;
-            threshould = new BatteryThreshTable.BThreshold();
+            threshold = new BatteryThreshTable.BThreshold();
 
             try {
                 if (_bin_source[0] == 0xFF) return rtn_flg;
 
-                int range_r_num_ret;
-                int th_r_num_ret;
+                int th_r_w_num_ret;
+                int th_r_f_num_ret;
 
-                int tmp_shift_num_1 = _bin_source[0] >> 6 & 0x03;
-                int range_r_num1 = tmp_shift_num_1;
-                int tmp_shift_num_2 = _bin_source[0] << 9 & 0x7E00;
-                int tmp_shift_num_3 = _bin_source[1] << 1 & 0x01FE;
-                int tmp_shift_num_4 = _bin_source[2] >> 7 & 0x0001;
-                range_r_num_ret = tmp_shift_num_2 | tmp_shift_num_3 | tmp_shift_num_4;
+                int range_r_num1 = _bin_source[0] >> 6 & 0x03;
+                th_r_w_num_ret = (_bin_source[0] << 9 & 0x7E00) | (_bin_source[1] << 1 & 0x01FE) | (_bin_source[2] >> 7 & 0x0001);
 
-                int tmp_shift_num_5 = _bin_source[2] << 8 & 0x7F00;
-                int tmp_shift_num_6 = _bin_source[3] & 0xFF;
-                th_r_num_ret = tmp_shift_num_5 | tmp_shift_num_6;
+                th_r_f_num_ret = (_bin_source[2] << 8 & 0x7F00) | (_bin_source[3] & 0xFF);
 
-                int tmp_shift_num_7 = _bin_source[4] >> 6 & 0x03;
-                int range_v_num1 = tmp_shift_num_7;
-                int tmp_shift_num_8 = _bin_source[4] << 8 & 0x3F00;
-                int tmp_shift_num_9 = _bin_source[5] & 0xFF;
-                int th_v_num = tmp_shift_num_8 | tmp_shift_num_9;
+                int range_v_num1 = _bin_source[4] >> 6 & 0x03;
+                int th_v_num = (_bin_source[4] << 8 & 0x3F00) | (_bin_source[5] & 0xFF);
 
                 string range_r_ret = BatteryConst.GetRangeR((EBRangeR)range_r_num1);
 
 
                 double r_value_ret;
-                if (!BatteryConst.GetValueR(range_r_num_ret, (EBRangeR)range_r_num1, out r_value_ret)) {
+                if (!BatteryConst.GetValueR(th_r_w_num_ret, (EBRangeR)range_r_num1, out r_value_ret)) {
                     MessageHelper.ShowMsgError(Properties.Resources.Msg_Error_InvalidDataFormat);
                     return rtn_flg;
                 }
 
                 double r_value_f_ret;
-                if (!BatteryConst.GetValueR(th_r_num_ret, (EBRangeR)range_r_num1, out r_value_f_ret)) {
+                if (!BatteryConst.GetValueR(th_r_f_num_ret, (EBRangeR)range_r_num1, out r_value_f_ret)) {
                     MessageHelper.ShowMsgError(Properties.Resources.Msg_Error_InvalidDataFormat);
                     return rtn_flg;
                 }
 
                 string r_value_ret_str;
-                if (!BatteryConst.GetValueR(range_r_num_ret, (EBRangeR)range_r_num1, out r_value_ret_str)) {
+                if (!BatteryConst.GetValueR(th_r_w_num_ret, (EBRangeR)range_r_num1, out r_value_ret_str)) {
                     MessageHelper.ShowMsgError(Properties.Resources.Msg_Error_InvalidDataFormat);
                     return rtn_flg;
                 }
 
                 string r_value_f_ret_str;
-                if (!BatteryConst.GetValueR(th_r_num_ret, (EBRangeR)range_r_num1, out r_value_f_ret_str)) {
+                if (!BatteryConst.GetValueR(th_r_f_num_ret, (EBRangeR)range_r_num1, out r_value_f_ret_str)) {
                     MessageHelper.ShowMsgError(Properties.Resources.Msg_Error_InvalidDataFormat);
                     return rtn_flg;
                 }
@@ -634,14 +625,14 @@ namespace PBattery {
                     return rtn_flg;
                 }
 
-                threshould.Exist = BatteryConst.CheckExistThreshold((EBRangeR)range_r_num1, (EBRangeV)range_v_num1, r_value_ret, r_value_f_ret, v_value_ret);
-                threshould.D_Num = data_num;
-                threshould.Name = "";
-                threshould.Rrange = range_r_ret;
-                threshould.Vrange = range_v_ret;
-                threshould.C_resistance_w = r_value_ret_str;
-                threshould.C_resistance_f = r_value_f_ret_str;
-                threshould.C_voltage_w = v_value_ret_str;
+                threshold.Exist = BatteryConst.CheckExistThreshold((EBRangeR)range_r_num1, (EBRangeV)range_v_num1, r_value_ret, r_value_f_ret, v_value_ret);
+                threshold.D_Num = data_num;
+                threshold.Name = "";
+                threshold.Rrange = range_r_ret;
+                threshold.Vrange = range_v_ret;
+                threshold.C_resistance_w = r_value_ret_str;
+                threshold.C_resistance_f = r_value_f_ret_str;
+                threshold.C_voltage_w = v_value_ret_str;
 
             } catch (Exception e) {
                 MessageHelper.ShowMsgError(e.Message);
@@ -657,11 +648,11 @@ namespace PBattery {
         /// </summary>
         /// <param name="data_num"></param>
         /// <param name="_bin_source"></param>
-        /// <param name="threshould"></param>
+        /// <param name="threshold"></param>
         /// <returns></returns>
-        private static bool GetThreshData_3554(int data_num, List<Byte> _bin_source, out BatteryThreshTable.BThreshold threshould) {
+        private static bool GetThreshData_3554(int data_num, List<Byte> _bin_source, out BatteryThreshTable.BThreshold threshold) {
             bool rtn_flg = false;
-            threshould = new BatteryThreshTable.BThreshold();
+            threshold = new BatteryThreshTable.BThreshold();
 
             try {
                 if (_bin_source[0] == 0xFF) return rtn_flg;
@@ -673,24 +664,14 @@ namespace PBattery {
                 int range_v_num_ret;
                 int th_v_num;
 
-                int tmp_shift_num_1 = _bin_source[0] >> 7 & 0x01;
-                use_flg = tmp_shift_num_1;
-                int tmp_shift_num_2 = _bin_source[0] >> 6 & 0x03;
-                range_r_num_ret = tmp_shift_num_2;
-                int tmp_shift_num_3 = _bin_source[0] << 6 & 0xFC0;
-                int tmp_shift_num_4 = _bin_source[1] >> 2 & 0x3F;
-                th_r_num_ret = tmp_shift_num_3 | tmp_shift_num_4;
+                use_flg = _bin_source[0] >> 7 & 0x01;
+                range_r_num_ret = _bin_source[0] >> 6 & 0x03;
+                th_r_num_ret = (_bin_source[0] << 6 & 0xFC0) | (_bin_source[1] >> 2 & 0x3F);
 
-                int tmp_shift_num_5 = _bin_source[1] << 10 & 0xC00;
-                int tmp_shift_num_6 = _bin_source[2] << 2 & 0x3fc;
-                int tmp_shift_num_7 = _bin_source[3] >> 6 & 0x03;
-                th_v_num = tmp_shift_num_5 | tmp_shift_num_6 | tmp_shift_num_7;
+                th_v_num = (_bin_source[1] << 10 & 0xC00) | (_bin_source[2] << 2 & 0x3fc) | (_bin_source[3] >> 6 & 0x03);
 
-                int tmp_shift_num_8 = _bin_source[3] >> 5 & 0x01;
-                neg_vth_sign_ret = tmp_shift_num_8;
-                int tmp_shift_num_9 = _bin_source[3] << 8 & 0x1F00;
-                int tmp_shift_num_10 = _bin_source[4] & 0xFF;
-                range_v_num_ret = tmp_shift_num_9 | tmp_shift_num_10;
+                neg_vth_sign_ret = _bin_source[3] >> 5 & 0x01;
+                range_v_num_ret = (_bin_source[3] << 8 & 0x1F00) | (_bin_source[4] & 0xFF);
 
 
 
@@ -734,14 +715,14 @@ namespace PBattery {
                     return rtn_flg;
                 }
 
-                threshould.Exist = use_th_ret;
-                threshould.D_Num = data_num;
-                threshould.Name = "";
-                threshould.Rrange = range_r_ret + "Ω";
-                threshould.Vrange = range_v_ret;
-                threshould.C_resistance_w = r_value_ret_str;
-                threshould.C_resistance_f = v_value_ret_str;
-                threshould.C_voltage_w = th_v_ret_str;
+                threshold.Exist = use_th_ret;
+                threshold.D_Num = data_num;
+                threshold.Name = "";
+                threshold.Rrange = range_r_ret + "Ω";
+                threshold.Vrange = range_v_ret;
+                threshold.C_resistance_w = r_value_ret_str;
+                threshold.C_resistance_f = v_value_ret_str;
+                threshold.C_voltage_w = th_v_ret_str;
 
             } catch (Exception e) {
                 MessageHelper.ShowMsgError(e.Message);

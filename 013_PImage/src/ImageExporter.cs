@@ -82,10 +82,10 @@ namespace PImage
         /// <param name="list_info_object_out">データフォルダのうち、共通ヘッダのデータ構造に対応したオブジェクト</param>
         /// <returns>データフォルダのパスの取得結果</returns>
         private bool GetListContentsPath(List<CommonHeader> list_common_header_in, ref List<PMessagePlugin> _list_message,
-                                            out List<CommonHeader> list_coomon_header_out, out List<string> list_contents_path_out, out List<object> list_info_object_out)
+                                            out List<CommonHeader> list_common_header_out, out List<string> list_contents_path_out, out List<object> list_info_object_out)
         {
             bool ret = false;
-            list_coomon_header_out = new List<CommonHeader>();
+            list_common_header_out = new List<CommonHeader>();
             list_contents_path_out = new List<string>();
             list_info_object_out = new List<object>();
 
@@ -145,7 +145,7 @@ namespace PImage
                 }
 
                 list_contents_path_out.Add(contents_folder_path);
-                list_coomon_header_out.Add(hc);
+                list_common_header_out.Add(hc);
                 list_info_object_out.Add(datetime);
             }
 
@@ -261,10 +261,10 @@ namespace PImage
 
             foreach (string folder_path in list_contents_folder_path)
             {
-                if (!System.IO.Directory.Exists(folder_path)) continue;
+                if (!System.IO.Directory.Exists(folder_path)) { list_contents.Add(null); continue; }
                 List<string> list_file_path = System.IO.Directory.GetFiles(folder_path).ToList();
-                if (list_file_path == null) continue;
-                if (list_file_path.Count == 0) continue;
+                if (list_file_path == null) { list_contents.Add(null); continue; }
+                if (list_file_path.Count == 0) { list_contents.Add(null); continue; }
 
                 ImageContent content;
                 string err_message = "";
@@ -273,13 +273,14 @@ namespace PImage
                     PMessagePlugin _message = string.IsNullOrEmpty(err_message) ? new PMessagePlugin(EPMessageType.Error, Resources.Txt_Plugin_DataType_Image, Resources.Msg_Error_DataFileNotCreated, null)
                                                                                 : new PMessagePlugin(EPMessageType.Error, Resources.Txt_Plugin_DataType_Image, err_message, null);
                     _list_message.Add(_message);
+                    list_contents.Add(null);
                     continue;
                 }
 
                 list_contents.Add(content);
             }
 
-            if (list_contents.Count == 0)
+            if (list_contents.All(c => c == null))
             {
                 _list_message.Add(new PMessagePlugin(EPMessageType.Error, Resources.Txt_Plugin_Name_Image, Resources.Msg_Error_DataFileNotCreated, null));
                 return ret;

@@ -120,8 +120,8 @@ namespace Brilavel.SmartSite.Data
         public static int CompareTo(ClassAlarmData a, ClassAlarmData other)
         {
             int ret = 0;
-            int backCh;
-            int backKind;
+            int waveMilliSecA;
+            int waveMilliSecOther;
 
             var result = DateTime.Compare(a.AlarmItem.AlarmDate, other.AlarmItem.AlarmDate);
             if (result == 0)
@@ -144,7 +144,7 @@ namespace Brilavel.SmartSite.Data
                     result = a.AlarmItem.AlarmKind - other.AlarmItem.AlarmKind;
                     if (result != 0)
                     {
-                        if (a.AlarmItem.AlarmKind >= 15) //15以上の異常系はコメントより前に表示するように逆順にしておく
+                        if (a.AlarmItem.AlarmKind >= 15 && other.AlarmItem.AlarmKind >= 15) //15以上の異常系はコメントより前に表示するように逆順にしておく
                             ret = result;
                         else
                             ret = result * -1;
@@ -174,9 +174,9 @@ namespace Brilavel.SmartSite.Data
                                 else
                                 {
                                     //波形付きの発生アラームは波形ファイルの中の波形取り込み時刻ミリ秒を比較する
-                                    backCh = GetWaveOccurTimeMilliSec(a.AlarmItem.AnyData);
-                                    backKind = GetWaveOccurTimeMilliSec(other.AlarmItem.AnyData);
-                                    ret = backCh - backKind;
+                                    waveMilliSecA = GetWaveOccurTimeMilliSec(a.AlarmItem.AnyData);
+                                    waveMilliSecOther = GetWaveOccurTimeMilliSec(other.AlarmItem.AnyData);
+                                    ret = waveMilliSecA - waveMilliSecOther;
                                 }
                             }
                         }

@@ -90,8 +90,7 @@ namespace PPQ3100Importer
         public FrmCommandImport(string _ip, int _port, string _folderpath, PCommonOpt _opt)
         {
             InitializeComponent();
-            Icon icon = Resources.PQ3100_ICO;
-            this.Icon = icon;
+            this.Icon = Resources.PQ3100_ICO;
             Text = Resources.Lbl_Title;
             btnDisplay.Text = Resources.Btn_Display;
             btnDownLoad.Text = Resources.Btn_Import;
@@ -240,10 +239,10 @@ namespace PPQ3100Importer
         void CreateChildNode(TreeNodeCollection _parent_node, string _parent_path,EMEDIA _media)    
         {
             //指定フォルダの下のフォルダ取得
-            List<string> filelist = CommWrap.GetChildFolder(_parent_path,_media);
-            if (filelist.Count > 0)
+            List<string> folderlist = CommWrap.GetChildFolder(_parent_path,_media);
+            if (folderlist.Count > 0)
             {
-                foreach (string foldername in filelist)
+                foreach (string foldername in folderlist)
                 {
                     if (!IsPlainEntryName(foldername))
                     {
@@ -262,10 +261,10 @@ namespace PPQ3100Importer
             }
 
             //指定フォルダの下のファイル取得
-            Dictionary<string, int> filelist2 = CommWrap.GetFileList(_parent_path,_media);
-            if (filelist2.Count > 0)
+            Dictionary<string, int> filelist = CommWrap.GetFileList(_parent_path,_media);
+            if (filelist.Count > 0)
             {
-                foreach (KeyValuePair<string, int> pair in filelist2)
+                foreach (KeyValuePair<string, int> pair in filelist)
                 {
                     if (!IsPlainEntryName(pair.Key))
                     {
@@ -477,7 +476,7 @@ namespace PPQ3100Importer
                     }
                     else if (ret2 == DialogResult.OK)
                     {
-                        EResult res = (EResult)f.Result;
+                        EResult res = f.Result;
 
                         
                         LogWriter.PutLog("bkworker_DoWork : success retval={0}", res.ToString());
@@ -567,16 +566,14 @@ namespace PPQ3100Importer
             //失敗した場合はエラーメッセージを結果として返す
             if (retval == EResult.Failure)
             {
-                BkWorkerResult resret = new BkWorkerResult(retval, err_msg);
-                e.Result = resret;
+                e.Result = new BkWorkerResult(retval, err_msg);
                 LogWriter.PutLog("bkworker_DoWork : end");
                 return;
             }
 
             //成功した場合
             worker.ReportProgress(100, pi);
-            BkWorkerResult result2 = new BkWorkerResult(retval);
-            e.Result = result2;
+            e.Result = new BkWorkerResult(retval);
             LogWriter.PutLog("bkworker_DoWork : end");
         }
 
@@ -701,8 +698,7 @@ namespace PPQ3100Importer
             {
                 if (_state == EMEAS_STATE.RUN || _state == EMEAS_STATE.WAIT)
                 {
-                    string s = (_state == EMEAS_STATE.RUN) ? Resources.Msg_Error_Dl_Folder_OnRec : Resources.Msg_Error_Dl_Folder_OnWait;
-                    _err_msg = s;
+                    _err_msg = (_state == EMEAS_STATE.RUN) ? Resources.Msg_Error_Dl_Folder_OnRec : Resources.Msg_Error_Dl_Folder_OnWait;
                     return false;
                 }
 

@@ -122,26 +122,25 @@ namespace GENNECTXFileBank
                     {
                         string ftpFileName = text.Split(',')[0];
                         string uuid = text.Split(',')[1];
-                        string model_serial = text.Split(',')[2];
-                        string serial_ = text.Split(',')[3];
+                        string retryModel = text.Split(',')[2];
+                        string retrySerial = text.Split(',')[3];
                         string receiveFile = fileReceivePath + ftpFileName;
                         if (!isInsideFolder(fileReceivePath, receiveFile)) continue;
-                        string destIisFileName = getDestIisFileName(ftpFileName, model_serial);
+                        string destIisFileName = getDestIisFileName(ftpFileName, retryModel);
                         if (!isInsideFolder(Path.Combine(destinationPath, uuid), Path.Combine(destinationPath, uuid) + destIisFileName)) continue;
 
-                        if (tryMoveFile(receiveFile, destIisFileName, uuid, model_serial))
+                        if (tryMoveFile(receiveFile, destIisFileName, uuid, retryModel))
                         {
                             //移動の成功後は、リトライファイルを削除する                            
                             File.Delete(retryTextPath);
 
-                            CommonHeader commonHeaders = new CommonHeader();
-                            commonHeaders = Factory.createParser(Path.Combine(destinationPath, uuid) + destIisFileName, serial_,model_serial).Parse();
-                            commonHeaders.Uuid = uuid;
-                            commonHeaders.Folder = uuid;
-                            if (commonHeaders.Title != "hidden_content")
+                            CommonHeader commonHeader = Factory.createParser(Path.Combine(destinationPath, uuid) + destIisFileName, retrySerial,retryModel).Parse();
+                            commonHeader.Uuid = uuid;
+                            commonHeader.Folder = uuid;
+                            if (commonHeader.Title != "hidden_content")
                             {
                                 List<CommonHeader> outCommonHeader = new List<CommonHeader>();
-                                outCommonHeader.Add(commonHeaders);
+                                outCommonHeader.Add(commonHeader);
                                 trySendMessage(outCommonHeader);
                             }
 
@@ -191,14 +190,13 @@ namespace GENNECTXFileBank
                         }
                         else
                         {
-                            CommonHeader commonHeaders = new CommonHeader();
-                            commonHeaders = Factory.createParser(Path.Combine(destinationPath, uuid) + destIisFileName, serial, model).Parse();
-                            commonHeaders.Uuid = uuid;
-                            commonHeaders.Folder = uuid;
-                            if (commonHeaders.Title != "hidden_content")
+                            CommonHeader commonHeader = Factory.createParser(Path.Combine(destinationPath, uuid) + destIisFileName, serial, model).Parse();
+                            commonHeader.Uuid = uuid;
+                            commonHeader.Folder = uuid;
+                            if (commonHeader.Title != "hidden_content")
                             {
                                 List<CommonHeader> outCommonHeader = new List<CommonHeader>();
-                                outCommonHeader.Add(commonHeaders);
+                                outCommonHeader.Add(commonHeader);
                                 trySendMessage(outCommonHeader);
                             }
 
@@ -347,10 +345,10 @@ namespace GENNECTXFileBank
         {
             try
             {
-                string todayLessThanOneDay;
+                string sevenDaysAgo;
                 DateTime currentDate = DateTime.Now;
                 currentDate = currentDate.AddDays(-7);
-                todayLessThanOneDay = currentDate.ToString("yyyyMMdd");
+                sevenDaysAgo = currentDate.ToString("yyyyMMdd");
 
                 var files = Directory.GetFiles(folder, "*.log");
                 foreach (var file in files)
@@ -358,7 +356,7 @@ namespace GENNECTXFileBank
                     var dateFromEntryFile = Path.GetFileName(file).Replace("u_ex", "").Replace(".log", ""); ;
 
 
-                    int resultOfDelete = ("20" + dateFromEntryFile).CompareTo(todayLessThanOneDay);
+                    int resultOfDelete = ("20" + dateFromEntryFile).CompareTo(sevenDaysAgo);
                     if (resultOfDelete < 0 && File.Exists(file))
                         File.Delete(file);
 

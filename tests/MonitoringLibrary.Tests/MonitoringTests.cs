@@ -113,6 +113,27 @@ namespace MonitoringLibrary.Tests
         }
 
         [Fact]
+        public void LanScan_ReplacesTheListedEntryOfTheInstrumentItFindsAgain()
+        {
+            MainViewController controller = CreateMainController();
+            // Added by address in an earlier pass; its last check did not reach it.
+            controller.Model.RepositoryInterface.AddToTop(new LanInterface
+            {
+                Instrument = "LR8450", Serial = "250101001", Ip = "127.0.0.1", Port = mInstrument.Port.ToString(),
+                Mac = mInstrument.Mac, IsManualTcp = true, Ready = false, ReadyState = ELanReadyState.Unchecked,
+            });
+            bool updated = false;
+            controller.Model.RepositoryInterface.LanUpdator.LanRepositoryUpdated += (s, e) => updated = true;
+
+            controller.Execute(controller.CommandStartLanScan, new Dictionary<string, object> { { "isConsoleCall", false } }, null);
+            WaitFor(() => updated);
+
+            LanInterface lan = controller.Model.RepositoryInterface.LanRepository.Single(l => !l.IsEmpty);
+            Assert.True(lan.Ready);
+            Assert.Equal(ELanReadyState.Discovered, lan.ReadyState);
+        }
+
+        [Fact]
         public void Monitor_DeliversTheValueOfTheSelectedChannel()
         {
             MainViewController main = CreateMainController();
@@ -206,6 +227,59 @@ namespace MonitoringLibrary.Tests
             finally
             {
                 Directory.Delete(manager.GetConfigurationPath(false), true);
+            }
+        }
+    }
+}
+
+namespace MonitoringLibrary.Tests
+{
+    using BRILAVEL.GENNECT.One.Common.Utilities;
+    using Brilavel.SmartSite.MainObject;
+
+    public class MonitorBufferTests
+    {
+        private static Dictionary<string, object> Measured(string ch, string value)
+        {
+            return new Dictionary<string, object>
+            {
+                { "sensor", new Dictionary<string, string> { { "model", "LR8450" }, { "serial", "250101001" }, { "ch", ch } } },
+                { "datetime", "" }, { "value", value }, { "exp", "E+00" }, { "unit", "V" }, { "si", "" },
+            };
+        }
+
+        [Fact]
+        public void Alarm_FilesTheBufferedValuesOfAChannelMissingFromTheFirstSample()
+        {
+            string root = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"));
+            var buffer = new ClassFuncMonitorBuffer(root, "MonitoringLibrary.Tests", null, null);
+            buffer.StartWatchAlarm(buffer.Interval, 8, 0);
+            try
+            {
+                // CH2 gave no answer in the first round.
+                DateTime time = new DateTime(2024, 5, 1, 10, 0, 0);
+                buffer.AddBuffer(new QmeasCompletedEventArgs(time, new List<Dictionary<string, object>> { Measured("CH1", "+1.5000E+00") }),
+                                 CommonUtility.TimeResolutionAbs.Time0_1Sec);
+                buffer.AddBuffer(new QmeasCompletedEventArgs(time.AddSeconds(1), new List<Dictionary<string, object>> { Measured("CH1", "+1.5100E+00"), Measured("CH2", "+2.5000E+00") }),
+                                 CommonUtility.TimeResolutionAbs.Time0_1Sec);
+
+                buffer.TriggerBuffer(new[] { new ClassAlarmData() });
+                DateTime limit = DateTime.Now.AddSeconds(10);
+                while (!(Directory.Exists(root) && Directory.GetFiles(root, "logging.json", SearchOption.AllDirectories).Any()) && DateTime.Now < limit)
+                {
+                    Thread.Sleep(20);
+                }
+
+                string file = Assert.Single(Directory.Exists(root) ? Directory.GetFiles(root, "logging.json", SearchOption.AllDirectories) : new string[0]);
+                Assert.Contains("LR8450#250101001#CH2", File.ReadAllText(file));
+            }
+            finally
+            {
+                buffer.StopWatchAlarm();
+                if (Directory.Exists(root))
+                {
+                    Directory.Delete(root, true);
+                }
             }
         }
     }

@@ -141,6 +141,17 @@ namespace PBattery.Tests
         }
 
         [Fact]
+        public void BT3554CsvInFahrenheitKeepsItsTemperatureUnit()
+        {
+            using (var bank = new BatteryBank())
+            {
+                Battery.BData d1 = ReadBattery(ImportCsv(bank, CsvBT3554.Replace("23.5;\u00b0C", "74.3;\u00b0F")).Single()).DataList.Single();
+                Assert.Equal("74.3E+00", d1.Temperature);
+                Assert.Equal((int)EBUnitT.degF, d1.TempUnit);
+            }
+        }
+
+        [Fact]
         public void ExportedCsvImportsBackIntoHeadersAndData()
         {
             using (var bank = new BatteryBank())
@@ -232,6 +243,25 @@ namespace PBattery.Tests
                 {
                     var model = viewer.DataMgr.DgvDataMgr;
                     Assert.Equal(2, model.Rows.Cast<PBatteryViewer.XComponents.OutlookGridRow>().Count(r => !r.IsGroupRow));
+                }
+            }
+        }
+
+        [Fact]
+        public void ViewerCountsAnOverRangeVoltageAsAVoltagePassAndShowsOneTemperatureUnit()
+        {
+            using (var bank = new BatteryBank())
+            {
+                string over = "2;2024/06/01;08:11:00;300m\u03a9;120.0;m\u03a9;150.0;m\u03a9;200.0;m\u03a9;60V;+OVER;V;11.00;V;23.6;\u00b0C;PASS;\r\n";
+                string header_file = Path.Combine(bank.Dir, "headers.json");
+                File.WriteAllText(header_file, JsonSerializer.Serialize(ImportCsv(bank, CsvBT3554 + over)), Encoding.UTF8);
+                using (var viewer = new PBatteryViewer.FrmBatteryViewer("ipcsrv_dataviewer", header_file))
+                {
+                    PBatteryViewer.FrmDataViewer data = viewer.DataViewer;
+                    data.CbxParameterGraph.SelectedIndex = (int)PBatteryViewer.EViewParameter._V;
+                    Assert.Equal(new[] { "2", "0" }, new[] { "tbxGraphJudgePass", "tbxGraphJudgeWarn" }.Select(n => data.Controls.Find(n, true)[0].Text).ToArray());
+                    data.CbxParameterGraph.SelectedIndex = (int)PBatteryViewer.EViewParameter._T;
+                    Assert.Equal("\u00b0C", data.PltvGraph.Model.Axes[1].Unit);
                 }
             }
         }

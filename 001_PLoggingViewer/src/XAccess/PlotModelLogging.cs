@@ -8,6 +8,7 @@ using OxyPlot.Series;
 using OxyPlot.Annotations;
 using System.Globalization;
 using PLogging;
+using PLoggingViewer.XController;
 using PLoggingViewer.XViews;
 using BRILAVEL.GENNECT.One.Common.LogInfo.PLogging;
 
@@ -141,10 +142,10 @@ namespace PLoggingViewer.XAccess
 
                     if (intervalSeconds > 0)
                     {
-                        if ((int)(mDateTimeMaxMinAbsolute.Max - mDateTimeMaxMinAbsolute.Min).TotalSeconds / intervalSeconds >= 1024)
+                        if ((int)(mDateTimeMaxMinAbsolute.Max - mDateTimeMaxMinAbsolute.Min).TotalSeconds / intervalSeconds >= RealTimeLoggingMainController.DISPLAY_DATAPOINT)
                         {
                             mDateTimeMaxMinDisplay.Max = mDateTimeMaxMinAbsolute.Max;
-                            mDateTimeMaxMinDisplay.Min = mDateTimeMaxMinAbsolute.Max.Subtract(TimeSpan.FromSeconds(intervalSeconds * 1024));
+                            mDateTimeMaxMinDisplay.Min = mDateTimeMaxMinAbsolute.Max.Subtract(TimeSpan.FromSeconds(intervalSeconds * RealTimeLoggingMainController.DISPLAY_DATAPOINT));
                         }
                         else
                         {
@@ -223,6 +224,10 @@ namespace PLoggingViewer.XAccess
                         {
                             mValueMaxMinDisplay = mValueMaxMinAbsolute;
                         }
+                    }
+                    else
+                    {
+                        mValueMaxMinDisplay = mValueMaxMinAbsolute;
                     }
 
                     #endregion
@@ -314,7 +319,7 @@ namespace PLoggingViewer.XAccess
             #region Calculate X max min
             if (loggingEx.Channels.Count > 0)
             {
-                var loggingChannel = loggingEx.Channels[0];
+                var loggingChannel = loggingEx.Channels.FirstOrDefault(c => c != null && c.ListMeas != null && c.ListMeas.Count > 0) ?? loggingEx.Channels[0];
                 if (loggingChannel.ListMeas.Count > 1)
                 {
                     absoluteRange_X.Min = loggingChannel.ListMeas[0].Datetime;

@@ -137,7 +137,7 @@ namespace PLoggingViewer.XHelper
                 chComment = logging.Comment.Count;
             }
 
-            if (logging.Statistics != null)
+            if (logging.Statistics != null && logging.Statistics.Any())
             {
                 if (logging.Statistics[0].ChannelList != null)
                 {
@@ -171,7 +171,7 @@ namespace PLoggingViewer.XHelper
                 logging_ex.Channels[ch].ChannelDisplayName = RealTimeLoggingHelper.GetChannelName(logging, ch, chMax);
                 logging_ex.Channels[ch].Comment = RealTimeLoggingHelper.GetChannelName(logging, ch, chMax);
                 logging_ex.Channels[ch].ChannelIdName = string.Format("{0}#{1}", GetInstrument(logging, ch, chMax), GetChannelName(logging, ch, chMax));
-                logging_ex.Channels[ch].Statistic = logging.Statistics[0].ChannelList[ch];
+                logging_ex.Channels[ch].Statistic = (ch < chStatistics ? logging.Statistics[0].ChannelList[ch] : null) ?? new Logging.LStatistic.LSChannel() { Ave = new Logging.LStatistic.LSChannel.LAverage(), Max = new Logging.LStatistic.LSChannel.LMaxMin(), Min = new Logging.LStatistic.LSChannel.LMaxMin() };
                 logging_ex.Channels[ch].Unit = dicSIList.ContainsKey(ch) ? dicSIList[ch] : "";
                 logging_ex.Channels[ch].ListMeas = new List<LoggingEx.LMChannel>();
 
@@ -199,11 +199,14 @@ namespace PLoggingViewer.XHelper
                         m.Date = l.Date;
                         m.Time = l.Time;
                         m.Datetime = DateTime.Parse(string.Format("{0} {1}", l.Date, l.Time));
-                        m.Value = l.ChannelList[ch].Value;
-                        m.Exp = l.ChannelList[ch].Exp;
+                        if (l.ChannelList != null && ch < l.ChannelList.Count)
+                        {
+                            m.Value = l.ChannelList[ch].Value;
+                            m.Exp = l.ChannelList[ch].Exp;
+                            m.Unit = string.Format("{0}{1}", l.ChannelList[ch].Si, l.ChannelList[ch].Unit);
+                        }
                         //基数単位が入ったデータを数値データとして扱えるようにする。
                         m.DoubleValue = RealTimeLoggingHelper.GetDoubleValue(m.Value);
-                        m.Unit = string.Format("{0}{1}", l.ChannelList[ch].Si, l.ChannelList[ch].Unit);
 
                         // MAX  MIN を取得する。
                         double max_min_value = GetDoubleValueForMaxMin(m.Value);
@@ -268,8 +271,7 @@ namespace PLoggingViewer.XHelper
         public static double GetDoubleValue(string value)
         {
             //基数単位が入ったデータを数値データとして扱えるようにする。
-            double ret = PLoggingHelper.GetDoubleValue(value);
-            return ret;
+            return PLoggingHelper.GetDoubleValue(value);
         }
 
         /// <summary>
@@ -279,8 +281,7 @@ namespace PLoggingViewer.XHelper
         /// <returns></returns>
         public static double GetDoubleValueForMaxMin(string value)
         {
-            double ret = PLoggingHelper.GetDoubleValueForMaxMin(value);
-            return ret;
+            return PLoggingHelper.GetDoubleValueForMaxMin(value);
         }
 
         /// <summary>
