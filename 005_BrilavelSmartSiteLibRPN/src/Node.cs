@@ -43,73 +43,63 @@ namespace Brilavel.SmartSite.LibRPN
 
         private static string RemoveBracket(string str)
         {
-            string result;
             if (!str.StartsWith("(") || !str.EndsWith(")"))
             {
-                result = str;
-                return result;
+                return str;
             }
-            int num = 1;
-            int num2 = str.Length - 2;
-            for (int i = 1; i <= num2; i++)
+            int depth = 1;
+            for (int i = 1; i <= str.Length - 2; i++)
             {
                 if (string.Compare(Conversions.ToString(str[i]), "(", false) == 0)
                 {
-                    num++;
+                    depth++;
                 }
                 else
                 {
                     if (string.Compare(Conversions.ToString(str[i]), ")", false) == 0)
                     {
-                        num--;
+                        depth--;
                     }
                 }
-                if (num == 0)
+                if (depth == 0)
                 {
-                    result = str;
-                    return result;
+                    return str;
                 }
             }
-            if (num != 1)
+            if (depth != 1)
             {
                 throw new Exception(string.Format("unbalanced bracket: {0}", str));
             }
             str = str.Substring(1, str.Length - 2);
             if (str.StartsWith("("))
             {
-                result = Node.RemoveBracket(str);
-                return result;
+                return Node.RemoveBracket(str);
             }
-            result = str;
-            return result;
+            return str;
         }
 
         private static int GetOperatorPos(string expression)
         {
-            int result;
             if (string.IsNullOrEmpty(expression))
             {
-                result = -1;
-                return result;
+                return -1;
             }
-            int num = -1;
-            int num2 = 0;
-            int num3 = 0;
-            int num4 = 4;
-            int num5 = expression.Length;
-            for (int i = 0; i < num5; i++)
+            int pos = -1;
+            int depth = 0;
+            int priority = 0;
+            int lowestPriority = 4;
+            for (int i = 0; i < expression.Length; i++)
             {
-                char at = expression[i];
-                switch (at)
+                switch (expression[i])
                 {
                 case '+':
                 case '-':
-                    num3 = 1;
+                    priority = 1;
                     break;
                 case '*':
                 case '/':
                 case '%':
-                    num3 = 2;
+                    priority = 2;
                     break;
                 case '^':
                 case 's':
@@ -121,126 +111,100 @@ namespace Brilavel.SmartSite.LibRPN
                 case 'b':
                 case 'l':
                 case 'i':
-                    num3 = 3;
+                    priority = 3;
                     break;
                 case '(':
-                    num2++;
+                    depth++;
                     continue;
                 case ')':
-                    num2--;
+                    depth--;
                     continue;
                 default:
                     continue;
                 }
-                if (num2 == 0 && num3 <= num4)
+                if (depth == 0 && priority <= lowestPriority)
                 {
-                    num4 = num3;
-                    num = i;
+                    lowestPriority = priority;
+                    pos = i;
                 }
             }
-            result = num;
-            return result;
+            return pos;
         }
 
         public double? Calculate()
         {
-            double? result;
             if (this.Left != null && this.Right != null)
             {
-                double? num = this.Left.Calculate();
-                if (num == null)
+                double? left = this.Left.Calculate();
+                if (left == null)
                 {
-                    result = default(double?);
-                    return result;
+                    return null;
                 }
-                double? num2 = this.Right.Calculate();
-                if (num2 == null)
+                double? right = this.Right.Calculate();
+                if (right == null)
                 {
-                    result = default(double?);
-                    return result;
+                    return null;
                 }
                 switch (this.Expression)
                 {
                 case "+":
-                    result = num.Value + num2.Value;
-                    return result;
+                    return left.Value + right.Value;
                 case "-":
-                    result = num.Value - num2.Value;
-                    return result;
+                    return left.Value - right.Value;
                 case "*":
-                    result = num.Value * num2.Value;
-                    return result;
+                    return left.Value * right.Value;
                 case "/":
-                    result = num.Value / num2.Value;
-                    return result;
+                    return left.Value / right.Value;
                 case "%":
-                    result = num.Value % num2.Value;
-                    return result;
+                    return left.Value % right.Value;
                 case "^":
-                    result = Math.Pow(num.Value, num2.Value);
-                    return result;
+                    return Math.Pow(left.Value, right.Value);
                 default:
-                    result = 0.0;
-                    return result;
+                    return 0.0;
                 }
             }
             if (this.Right != null)
             {
-                double? num3 = this.Right.Calculate();
-                if (num3 == null)
+                double? operand = this.Right.Calculate();
+                if (operand == null)
                 {
-                    result = default(double?);
-                    return result;
+                    return null;
                 }
                 switch (this.Expression)
                 {
                 case "-":
-                    result = -num3.Value;
-                    return result;
+                    return -operand.Value;
                 case "s":
-                    result = Math.Sin(num3.Value);
-                    return result;
+                    return Math.Sin(operand.Value);
                 case "c":
-                    result = Math.Cos(num3.Value);
-                    return result;
+                    return Math.Cos(operand.Value);
                 case "t":
-                    result = Math.Tan(num3.Value);
-                    return result;
+                    return Math.Tan(operand.Value);
                 case "a":
-                    result = Math.Abs(num3.Value);
-                    return result;
+                    return Math.Abs(operand.Value);
                 case "r":
-                    result = Math.Sqrt(num3.Value);
-                    return result;
+                    return Math.Sqrt(operand.Value);
                 case "e":
-                    result = Math.Exp(num3.Value);
-                    return result;
+                    return Math.Exp(operand.Value);
                 case "b":
-                    result = Math.Log10(num3.Value);
-                    return result;
+                    return Math.Log10(operand.Value);
                 case "l":
-                    result = Math.Log(num3.Value);
-                    return result;
+                    return Math.Log(operand.Value);
                 case "i":
-                    result = Math.Truncate(num3.Value);
-                    return result;
+                    return Math.Truncate(operand.Value);
                 default:
-                    result = 0.0;
-                    return result;
+                    return 0.0;
                 }
             }
             if (this.Expression.Equals("p"))
             {
-                result = Math.PI;
-                return result;
+                return Math.PI;
             }
             try{
-                result = double.Parse(this.Expression, CultureInfo.InvariantCulture);
-                return result;
+                return double.Parse(this.Expression, CultureInfo.InvariantCulture);
             }
             catch (Exception){
-                result = default(double?);
-                return result;
+                return null;
             }
         }
     }

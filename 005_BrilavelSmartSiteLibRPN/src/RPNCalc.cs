@@ -14,7 +14,6 @@ namespace Brilavel.SmartSite.LibRPN
 
         public float? DoCalc(string exp, List<float> MeasValues, ref string ErrMsg, bool fTest = false)
         {
-            float? result;
             exp = ReplaceStr(exp, MeasValues, fTest);
             Node node = new Node(exp);
             node.Parse();
@@ -25,16 +24,13 @@ namespace Brilavel.SmartSite.LibRPN
             }
             catch (Exception){
                 ErrMsg = "演算出来ません。\r\n式を確認してください";
-                result = default(float?);
-                return result;
+                return null;
             }
-            if (Math.Abs((float)(d)) < 1E-12)
+            if (Math.Abs(d) < 1E-12)
             {
-                result = 0f;
-                return result;
+                return 0f;
             }
-            result = d;
-            return result;
+            return d;
         }
 
         private string ReplaceStr(string str, List<float> values, bool fTest = false)
@@ -56,8 +52,7 @@ namespace Brilavel.SmartSite.LibRPN
             }
             else
             {
-                int num = values.Count;
-                for (int i = 0; i < num; i++)
+                for (int i = 0; i < values.Count; i++)
                 {
                     str = Regex.Replace(str, "M" + (i + 1).ToString() + "(?![0-9])", Conversions.ToString(values[i]));
                 }
@@ -78,55 +73,40 @@ namespace Brilavel.SmartSite.LibRPN
 
         public bool CheckExpression(string exp, ref string ErrMsg)
         {
-            bool result;
             if (!this.CheckBracketCount(exp))
             {
                 ErrMsg = "演算式の括弧の数が一致しません";
-                result = false;
-                return result;
+                return false;
             }
             else
             {
                 if (!this.CheckChar(exp))
                 {
                     ErrMsg = "解釈できない文字があります";
-                    result = false;
-                    return result;
+                    return false;
                 }
-                float? num = this.DoCalc(exp, default(List<float>), ref ErrMsg, true);
-                result = (num != null);
+                return this.DoCalc(exp, default(List<float>), ref ErrMsg, true) != null;
             }
-            return result;
         }
 
         private bool CheckBracketCount(string str)
         {
-            bool result;
-            int num = 0;
-            int num2 = str.Length;
-            for (int i = 0; i < num2; i++)
+            int depth = 0;
+            for (int i = 0; i < str.Length; i++)
             {
                 if (string.Compare(Conversions.ToString(str[i]), "(", false) == 0)
                 {
-                    num++;
+                    depth++;
                 }
                 else
                 {
                     if (string.Compare(Conversions.ToString(str[i]), ")", false) == 0)
                     {
-                        num--;
+                        depth--;
                     }
                 }
             }
-            if (num != 0)
-            {
-                result = false;
-            }
-            else
-            {
-                result = true;
-            }
-            return result;
+            return depth == 0;
         }
 
         private bool CheckChar(string str)
@@ -142,22 +122,12 @@ namespace Brilavel.SmartSite.LibRPN
             str = str.Replace("EXP", "e");
             str = str.Replace("PI", "p");
             str = str.Replace("INT", "i");
-            bool result;
-            if (Regex.IsMatch(str, "[^0-9sctarlepibM\\+\\-\\*\\/\\%\\.\\^\\(\\)]"))
-            {
-                result = false;
-            }
-            else
-            {
-                result = true;
-            }
-            return result;
+            return !Regex.IsMatch(str, "[^0-9sctarlepibM\\+\\-\\*\\/\\%\\.\\^\\(\\)]");
         }
 
         public string TestExpression(string exp)
         {
-            exp = this.ReplaceStr(exp, null, true);
-            return exp;
+            return this.ReplaceStr(exp, null, true);
         }
     }
 }
