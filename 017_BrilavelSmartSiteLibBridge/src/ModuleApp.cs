@@ -50,8 +50,7 @@ namespace Brilavel.SmartSite.LibBridge
                 buf.Append('"');
                 if (!(Opt is null))
                 {
-                    int num = Opt.Count - 1;
-                    for (int i = 0; i <= num; i++)
+                    for (int i = 0; i < Opt.Count; i++)
                     {
                         buf.Append(' ');
                         buf.Append(Opt[i]);
@@ -65,8 +64,7 @@ namespace Brilavel.SmartSite.LibBridge
             }
             catch (Exception ex)
             {
-                string b = ex.Message;
-                Interaction.MsgBox(b, MsgBoxStyle.Exclamation);
+                Interaction.MsgBox(ex.Message, MsgBoxStyle.Exclamation);
             }
         }
 
