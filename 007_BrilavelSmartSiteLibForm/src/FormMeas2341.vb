@@ -80,7 +80,7 @@ Partial Public Class FormMeas2341
     ''' </summary>
     Private Sub OpeTime_Changed(ByVal sender As Object, ByVal e As System.EventArgs)
         ComboOpeTimeUnit.Enabled = RadioOpeTimeOn.Checked
-        Dim NewCount As Integer = CInt(IIf(OpeTimeMode = Module2341.EnumOpeTimeMode.Off, 8, 40))
+        Dim NewCount As Integer = CInt(IIf(OpeTimeMode = Module2341.EnumOpeTimeMode.Off, Module2341.CH_COUNT_2341, 40))
         If NewCount <> Member.Length Then
             Dim m() As ClassMeasMemberSetting = MeasModule.CreateMeasMemberSetting(OpeTimeMode)
             For i As Integer = 0 To Module2341.CH_COUNT_2341 - 1
