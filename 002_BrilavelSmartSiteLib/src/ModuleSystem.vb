@@ -653,9 +653,7 @@ Public Module ModuleSystem
         Dim bf As New BinaryFormatter()
         bf.Serialize(st, Obj)
         st.Position = 0
-        Dim objA As Object
-        objA = (DirectCast(bf.Deserialize(st), Object))
-        Return objA
+        Return bf.Deserialize(st)
     End Function
 #End Region
 
