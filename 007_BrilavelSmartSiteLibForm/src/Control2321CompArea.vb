@@ -63,8 +63,7 @@ Partial Friend Class Control2321CompArea
     End Sub
 
     Public Function CheckSetting() As Boolean
-        Dim ret As Boolean = True
-        Return ret
+        Return True
     End Function
 
     Public Sub SaveSetting(ByRef AreaFile() As String, ByVal Area As ClassCompArea)

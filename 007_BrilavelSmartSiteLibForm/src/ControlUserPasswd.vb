@@ -22,8 +22,7 @@ Public Class ControlUserPasswd
     '****************************************************************
     Public Property ShowPassword() As Boolean
         Get
-            ShowPassword = Not (TextUserPasswd.UseSystemPasswordChar)
-            Return ShowPassword
+            Return Not (TextUserPasswd.UseSystemPasswordChar)
         End Get
         Set(ByVal value As Boolean)
             ' True shows plain text, and False masks it with the system password character.
@@ -36,8 +35,7 @@ Public Class ControlUserPasswd
     '****************************************************************
     Public Overrides Property Text() As String
         Get
-            Text = TextUserPasswd.Text
-            Return Text
+            Return TextUserPasswd.Text
         End Get
         Set(ByVal value As String)
             ' This sets the inner box, not the UserControl's own Text. MaxLength limits typing
@@ -52,8 +50,7 @@ Public Class ControlUserPasswd
     '****************************************************************
     Public Property SizeWidth() As Integer
         Get
-            SizeWidth = TextUserPasswd.Width
-            Return SizeWidth
+            Return TextUserPasswd.Width
         End Get
         Set(ByVal value As Integer)
             ' Only the inner box changes. The control keeps its designer Size of 120 by 19, so a
@@ -63,8 +60,7 @@ Public Class ControlUserPasswd
     End Property
     Public Property MaxLength() As Integer
         Get
-            MaxLength = TextUserPasswd.MaxLength
-            Return MaxLength
+            Return TextUserPasswd.MaxLength
         End Get
         Set(ByVal value As Integer)
             ' The designer default is 12.
