@@ -39,7 +39,6 @@ Friend Class DialogGraph
         Dim Result As New List(Of MeasMemberItem)
         Dim newitem As MeasMemberItem
         Dim buf As ClassMeasMember = Nothing
-        Dim Redunt As ClassMeasMember
         Dim Enabled As Boolean
         ' The upper bound is inclusive, so TG_GetMaxChNum is the highest channel index, not a
         ' count.
@@ -47,13 +46,12 @@ Friend Class DialogGraph
             If Me.TrendGraph.TG_GetChInfo(i, Enabled, buf) Then
                 If Enabled Then
                     For Each buf2 As ClassMeasMember In Me.SystemManager.GetAllMeasMember
-                        Redunt = buf2
                         ' Each enabled channel is matched by Equals against all members. Only the
                         ' first match is taken, and a channel with no matching member is left out
                         ' of the result.
-                        If Redunt.Equals(buf) Then
+                        If buf2.Equals(buf) Then
                             newitem = New MeasMemberItem
-                            With Redunt
+                            With buf2
                                 newitem.ComID = .Parent.ComID
                                 newitem.GraphCH = i
                                 ' MaxMemberIndex holds an upper bound, not a count. For example, a
