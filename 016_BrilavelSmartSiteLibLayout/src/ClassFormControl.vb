@@ -469,9 +469,9 @@ Public MustInherit Class ClassFormControl
                 MenuMemberSetting.Enabled = False
                 MenuMemberSetting.Visible = False
             Else
-                Dim moddd As ClassMeasMember = TryCast(Me.MeasMemberList.Item(0), ClassMeasMember)
-                If (num = 1) AndAlso (moddd IsNot Nothing) Then
-                    MenuMemberSetting.Text = String.Format(Res_ClassLayout.Res_Setting, moddd.Parent.ModuleComment)
+                Dim member As ClassMeasMember = TryCast(Me.MeasMemberList.Item(0), ClassMeasMember)
+                If (num = 1) AndAlso (member IsNot Nothing) Then
+                    MenuMemberSetting.Text = String.Format(Res_ClassLayout.Res_Setting, member.Parent.ModuleComment)
                     MenuMemberSettingDash.Visible = False
                     MenuMemberSetting.Enabled = False
                     MenuMemberSetting.Visible = False
