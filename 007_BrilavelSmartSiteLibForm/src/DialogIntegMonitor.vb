@@ -11,9 +11,8 @@ Imports SmartSiteUtility.My.Resources
 Public Class DialogIntegMonitor
 
     ''' <summary>moni_mode of each ComboMode entry (2: reset at the upper limit, 4: daily at a time).</summary>
-    Private Shared ModeValue() As Integer = {0, 1, 2, 4, 5, 6}
-    Private Const MODE_MAX_INTEG As Integer = 2
-    Private Const MODE_RESET_TIME As Integer = 4
+    Private Shared ModeValue() As Integer = {H2300.MONI_MODE_INST, H2300.MONI_MODE_INTEG, H2300.MONI_MODE_MAXRESET, _
+                                             H2300.MONI_MODE_DAYRESET, H2300.MONI_MODE_MONTHRESET, H2300.MONI_MODE_MANUALRESET}
 
     Private MaxCount As Integer
 
@@ -63,12 +62,12 @@ Public Class DialogIntegMonitor
 
     Private Sub ComboMode_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboMode.SelectedIndexChanged
         ' Visible of a control reads False until its form is shown, so the flags are kept locally.
-        Dim MaxVisible As Boolean = (Mode = MODE_MAX_INTEG)
+        Dim MaxVisible As Boolean = (Mode = H2300.MONI_MODE_MAXRESET)
         LabelMax1.Visible = MaxVisible
         TextMax1.Visible = MaxVisible
         LabelMax2.Visible = MaxVisible AndAlso MaxCount > 1
         TextMax2.Visible = MaxVisible AndAlso MaxCount > 1
-        DateResetTime.Visible = (Mode = MODE_RESET_TIME)
+        DateResetTime.Visible = (Mode = H2300.MONI_MODE_DAYRESET)
     End Sub
 
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
@@ -76,7 +75,7 @@ Public Class DialogIntegMonitor
             ComboMode.Focus()
             Return
         End If
-        If Mode = MODE_MAX_INTEG Then
+        If Mode = H2300.MONI_MODE_MAXRESET Then
             Dim ErrMsg As String = Nothing
             Dim t() As TextBox = {TextMax1, TextMax2}
             For i As Integer = 0 To MaxCount - 1
@@ -98,12 +97,12 @@ Public Class DialogIntegMonitor
                            ByRef IntegResetTime As Date)
         moni_mode = Mode
         RecUseMoniMode = CheckRecUse.Checked
-        If Mode = MODE_MAX_INTEG Then
+        If Mode = H2300.MONI_MODE_MAXRESET Then
             Dim t() As TextBox = {TextMax1, TextMax2}
             For i As Integer = 0 To MaxCount - 1
                 MaxInteg(i) = CSng(t(i).Text)
             Next
-        ElseIf Mode = MODE_RESET_TIME Then
+        ElseIf Mode = H2300.MONI_MODE_DAYRESET Then
             IntegResetTime = DateResetTime.Value
         End If
     End Sub
