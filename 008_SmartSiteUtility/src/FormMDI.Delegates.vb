@@ -1,3 +1,3 @@
-' Delegates of FormMDI's events and callbacks (FormMDI.vb, FormMDI.5.vb, FormRoundCollect.vb).
+' Delegates of FormMDI's events and callbacks (FormMDI.vb, FormMDI.Lifecycle.vb, FormRoundCollect.vb).
 Public Delegate Sub ModuleListChangedEventHandler(ByVal sender As FormMDI)
 Public Delegate Sub DelegateCompletedCallBack(ByVal IsRecording As Boolean)
