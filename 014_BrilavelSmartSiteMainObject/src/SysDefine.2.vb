@@ -63,7 +63,7 @@ Partial Public Module SysDefine
     End Enum
 
     ''' <summary>
-    ''' 他社系列機の種別。GL900 は 2343 として扱われる(Class235x.5 の CheckCollectionIsOK)。
+    ''' 他社系列機の種別。GL900 は 2343 として扱われる(Class235x の CheckCollectionIsOK)。
     ''' 他はこのシステムに種別番号がないため、どのモジュール種別とも一致しない値にしている。
     ''' </summary>
     Public Enum E_ModuleType As Integer
