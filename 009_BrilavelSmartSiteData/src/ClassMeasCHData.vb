@@ -214,7 +214,7 @@ Public Class ClassMeasCHData
         If i >= 0 Then
             Do While i < _CHMeasData.Count AndAlso _CHMeasData(i).MeasDate <= b
                 Dim p As ClassPlotData = _CHMeasData(i)
-                If Math.Abs(p.Value) < 3.4E+38F Then
+                If Math.Abs(p.Value) < Class2300Alarm.FLT_MAX Then
                     If r.DataCount = 0 OrElse p.Value < r.Min Then
                         r.Min = p.Value
                         r.MinDate = p.MeasDate

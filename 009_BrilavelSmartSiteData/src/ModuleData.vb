@@ -10,7 +10,7 @@ Public Module ModuleData
     ''' それ以外（OVER 等の 1.001E+14 のようなコード値を含む）はそのまま保存する。
     ''' </summary>
     Public Function ToSavedValue(ByVal v As Single) As Single
-        If Single.IsNaN(v) OrElse Math.Abs(v) >= 3.4E+38F Then
+        If Single.IsNaN(v) OrElse Math.Abs(v) >= Class2300Alarm.FLT_MAX Then
             Return Single.NaN
         End If
         Return v
