@@ -50,7 +50,7 @@ Public Class MainWindow
         End Get
     End Property
 
-    ''' <summary>Runs the message loop until the condition holds or 10 s pass.</summary>
+    ''' <summary>Runs the message loop until the condition holds or 30 s pass.</summary>
     Public Sub Pump(ByVal Done As Func(Of Boolean))
         Dim Until As Date = Now.AddSeconds(30)
         Do While Now < Until AndAlso Not Done()
