@@ -657,15 +657,15 @@ Partial Public Class FormMDI
 
     ''' <summary>
     ''' Only in management mode. The 2354 items are shown only when some communication module is of
-    ''' type _6566.
+    ''' type 2354.
     ''' </summary>
     Private Sub Menu2354VisibleControl()
 
         If ModuleAppSetting.IsManageMode = False Then Exit Sub ' 試験系で運用する場合のvisible
 
         Dim fUse2354 As Boolean = False
-        For Each Module6566 As ClassComModule In SystemManager.GetAllComModule
-            If Module6566.ModuleType = MODULE_2354 Then
+        For Each ComModule As ClassComModule In SystemManager.GetAllComModule
+            If ComModule.ModuleType = MODULE_2354 Then
                 fUse2354 = True
                 Exit For
             End If
