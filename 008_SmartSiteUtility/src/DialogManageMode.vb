@@ -110,7 +110,7 @@ Partial Friend Class DialogManageMode
 
             Dim AdminExist As Boolean = False
             For Each u As ClassLoginUser In CurrentLoginUserList
-                ' Any user whose mode is not DeviceOperator counts; an empty list blocks login
+                ' Any user whose mode is not User counts; an empty list blocks login
                 ' mode.
                 If u.Mode <> ClassLoginUser.EnumLoginMode.User Then
                     AdminExist = True

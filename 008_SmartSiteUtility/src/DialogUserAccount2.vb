@@ -82,7 +82,7 @@ Public Class DialogUserAccount2
         InitializeComponent()
         ModuleFormTool.DefaultFontSetting(Me)
         With ComboMode
-            ' Item order fixes the Mode values: index 0 is OPERATER and 1 is ADMINISTRATOR, so
+            ' Item order fixes the Mode values: index 0 is User and 1 is Admin, so
             ' keep this order.
             .Items.Add(ClassLoginUser.ModeString(ClassLoginUser.EnumLoginMode.User))
             .Items.Add(ClassLoginUser.ModeString(ClassLoginUser.EnumLoginMode.Admin))

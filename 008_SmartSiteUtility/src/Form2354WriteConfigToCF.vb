@@ -74,7 +74,7 @@ Class Form2354WriteConfigToCF
         End If
 
         For i As Integer = 0 To CMList.Count - 1
-            ' Every entry is cast to Class2354. When listing all units, only Registered2354
+            ' Every entry is cast to Class2354. When listing all units, only MODULE_2354
             ' modules are added.
             Dim FileSize As ULong = CType(CMList(i), Class2354).GetFileSizeOfOneDay(True, CType(CMList(i), Class2354).Get2354RecordSetting.CsvSave, -1, -1)
             FileSizeList.Add(FileSize)

@@ -122,7 +122,7 @@ Friend Class FormComCheck
 		RemoveHandler ModuleListCheckObject.CheckCompleted, AddressOf ModuleListCheckObject_CheckCompleted
 
 		' Each module's result is a set of bit flags, and all modules are ORed together, not only
-		' the checked ones. For example, if A reports AddListFailed and B reports DeleteListError,
+		' the checked ones. For example, if A reports Found and B reports NotFound,
 		' the message lists both errors once each.
 		ListCheckTotalResult = 0
 		For Each ComModule As ClassComModule In Me.SystemManager.GetAllComModule

@@ -310,7 +310,7 @@ Partial Public Class FormMDI
             End If
         Next
 
-        ' The wave button shows only when at least one module is of type Module8870.
+        ' The wave button shows only when at least one module is of type MODULE_2321.
         ToolBar1.Buttons("BUTTON_WAVE").Visible = bVal
         LabelRecord.Left = CType(IIf(bVal = True, BaseLeft + 70, BaseLeft), Integer)
 

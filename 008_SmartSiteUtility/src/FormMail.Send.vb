@@ -325,7 +325,7 @@ Partial Friend Class FormMail
             ' Alarm slot i + 1 matches mail info slot i + 1 for the same member.
             AlarmStatus = ComModule.To2300LanAlarm(MailMemberList(i))
             RetStatus = ComModule.SetAttributeAll(CommRes, AlarmStatus, 0, i + 1)
-            ' COMM_NG only shows a message and ends this loop. The write, save and reboot below
+            ' COMM_ERROR only shows a message and ends this loop. The write, save and reboot below
             ' still run. Any other non-OK status aborts at once.
             If RetStatus = CommStatus.COMM_ERROR Then
                 MsgBox(My.Resources.FormMail_Res.Res_COMM_ERROR)
@@ -340,7 +340,7 @@ Partial Friend Class FormMail
         '   手前にある全てのLANメール応答アラームの設定を上書きクリアする。
         '----------------------------------------------------------------
         If Not fCommError Then
-            ' i again continues from where the loop above ended. After a COMM_NG break it would
+            ' i again continues from where the loop above ended. After a COMM_ERROR break it would
             ' point at the failed member, so clearing is skipped in that case.
             For i = i To 79
                 AlarmStatus = New Class2300LanAlarm

@@ -167,7 +167,7 @@ Partial Friend Class FormModuleListCombine
         System.IO.Directory.CreateDirectory(s_path)
         Dim measmodules As Brilavel.SmartSite.MainObject.ClassMeasModule() = SystemManager.GetAllMeasModule
         For lcnt As Integer = 0 To measmodules.GetUpperBound(0)
-            ' Only modules of type eModuleType8014 are cast to Class2331 and exported; other
+            ' Only modules of type MODULE_2331 are cast to Class2331 and exported; other
             ' measurement modules are skipped.
             If measmodules(lcnt).ModuleType = Brilavel.SmartSite.MainObject.MODULE_2331 Then
                 CType(measmodules(lcnt), Brilavel.SmartSite.MainObject.Class2331).WriteVB6File(s_path)

@@ -6,7 +6,7 @@ Imports Brilavel.SmartSite.Lib
 Imports Brilavel.SmartSite.LibForm
 
 ''' <summary>
-''' This alarm list is limited to ALARM_TYPE_ELECGR alarms; it opens their waves in SSWv and sends a
+''' This alarm list is limited to TRIGGER alarms; it opens their waves in SSWv and sends a
 ''' soft trigger to every 2321 unit.
 ''' </summary>
 Friend Class FormWaveList
@@ -175,7 +175,7 @@ Friend Class FormWaveList
     Protected Overrides Sub UpdateAddAlarmData(ByVal al As List(Of ClassAlarmData))
         Me.WarningView.SuspendLayout()
         For Each ad As ClassAlarmData In al
-            ' This form lists only alarms of type ALARM_TYPE_ELECGR; all other alarms are ignored.
+            ' This form lists only alarms of type TRIGGER; all other alarms are ignored.
             If ad.AlarmType = ClassAlarmData.AlarmTypeItem.TRIGGER Then
                 Dim r As ClassRelationData = AlarmDataToTableData(ad)
                 Dim i As Integer = Me.WarningList.BinarySearch(r)

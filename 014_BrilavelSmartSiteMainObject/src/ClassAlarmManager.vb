@@ -1570,7 +1570,7 @@ Public Class ClassAlarmManager
     End Function
 
     Private Sub ExecuteAlarmOptionSoltetia(ByVal l As List(Of ClassAlarmData), ByVal fOccur As Boolean)
-        ' Without settings or events nothing is written. Only Measure_Hi_Lo alarms create event
+        ' Without settings or events nothing is written. Only MEAS alarms create event
         ' files.
         If (Me.AlarmOptionData Is Nothing) OrElse (Me.AlarmOptionData.EventList Is Nothing) OrElse (Me.AlarmOptionData.EventList.Count = 0) Then Exit Sub
         If Not System.IO.Directory.Exists(Me.AlarmOptionData.OutputFolder) Then
