@@ -1027,7 +1027,7 @@ ExitTryReadCif:
             If a.AlarmType = Data.Module2300Alarm.Enum2300Alarm.WaveTriggered Then
                 ' Wave-triggered alarms are expected only from Class2321 modules; on any other
                 ' type this cast throws.
-                TempTriggerFactor = CType(Me, Class2321).GetTriggerTypeString(a.WaveTriggerType, True, Member.MeasMemberIndex, 3.4E+38F)
+                TempTriggerFactor = CType(Me, Class2321).GetTriggerTypeString(a.WaveTriggerType, True, Member.MeasMemberIndex, FLT_MAX)
                 CSVData &= "," & TempTriggerFactor
             Else
                 CSVData &= ","

@@ -595,10 +595,10 @@ confirm:
     Private Function CheckSingleValue(ByVal value As Single) As Single
         ' Values beyond ±3.4E+38, including infinities, are clamped to that bound. NaN fails
         ' both comparisons and is returned unchanged.
-        If value > 3.4E+38F Then
-            Return 3.4E+38F
-        ElseIf value < -3.4E+38F Then
-            Return -3.4E+38F
+        If value > FLT_MAX Then
+            Return FLT_MAX
+        ElseIf value < -FLT_MAX Then
+            Return -FLT_MAX
         Else
             Return value
         End If

@@ -421,8 +421,8 @@ LoadError:
                     Else
                         ' A disabled alarm gets the widest Single limits, so half-edited bounds
                         ' are not carried over.
-                        Member(Ch).IntAlarm.LoValue = -3.4E+38F
-                        Member(Ch).IntAlarm.HiValue = 3.4E+38F
+                        Member(Ch).IntAlarm.LoValue = -FLT_MAX
+                        Member(Ch).IntAlarm.HiValue = FLT_MAX
                     End If
                 End If
 

@@ -354,7 +354,7 @@ ErrPart:
     Public Function GetTriggerTypeString(ByVal TriggerType As Single, ByVal fHeader As Boolean, ByVal MemberIndex As Integer, ByVal HiValue As Single) As String
         Dim s As String = CStr(IIf(IsTriggerTypeArea(CUShort(Math.Max(0, TriggerType))), Res_Class2321.Res_Area, Res_Class2321.Res_Level))
         If fHeader Then s = Res_Class2321.Res_TriggerFactor & ": " & s
-        If HiValue <> ModuleMeasMember.FLT_MAX Then s &= " " & MeasMember(MemberIndex).FormatNoExpAndUnit(HiValue)
+        If HiValue <> FLT_MAX Then s &= " " & MeasMember(MemberIndex).FormatNoExpAndUnit(HiValue)
         Return s
     End Function
 #End Region

@@ -634,8 +634,8 @@ Error_Exit:
         For m = 0 To Member.GetUpperBound(0) Step 1
             With Member(m).IntAlarm
                 .Enabled = False
-                .LoValue = -3.4E+38F
-                .HiValue = 3.4E+38F
+                .LoValue = -FLT_MAX
+                .HiValue = FLT_MAX
                 .FilterWidth = 1
                 .AlarmOut = Source.alarm_out
             End With
@@ -680,7 +680,7 @@ Error_Exit:
                             .HiValue = ks.Alarm(i).HiValue
                             ' Both limits at the ±3.4E+38 sentinel mean the slot holds no
                             ' alarm, so the member stays disabled.
-                            .Enabled = Not ((.LoValue <= -3.4E+38F) And (.HiValue >= 3.4E+38F))
+                            .Enabled = Not ((.LoValue <= -FLT_MAX) And (.HiValue >= FLT_MAX))
                             .FilterWidth = ks.FilterWidth(i) + (CInt(ks.FilterWidthUpper(i)) << 8)
                         End With
                     Next i
@@ -689,7 +689,7 @@ Error_Exit:
                         With Member(mind(i)).IntAlarm
                             .LoValue = ks.Alarm(i + 3).LoValue
                             .HiValue = ks.Alarm(i + 3).HiValue
-                            .Enabled = Not ((.LoValue <= -3.4E+38F) And (.HiValue >= 3.4E+38F))
+                            .Enabled = Not ((.LoValue <= -FLT_MAX) And (.HiValue >= FLT_MAX))
                             .FilterWidth = ks.FilterWidth(i + 3) + (CInt(ks.FilterWidthUpper(i + 3)) << 8)
                         End With
                     Next i
@@ -729,8 +729,8 @@ Error_Exit:
         P2300.alarm_out = CByte(Member(0).IntAlarm.AlarmOut)
         P2300.alarm_para = 0
         For i = 0 To P2300.Alarm.GetUpperBound(0) Step 1
-            P2300.Alarm(i).LoValue = -3.4E+38F
-            P2300.Alarm(i).HiValue = 3.4E+38F
+            P2300.Alarm(i).LoValue = -FLT_MAX
+            P2300.Alarm(i).HiValue = FLT_MAX
         Next i
 
         ' AlarmIandU takes precedence. Otherwise the version decides between the extended

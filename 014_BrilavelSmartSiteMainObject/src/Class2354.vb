@@ -2630,7 +2630,7 @@ END_SUB:
                 r.DemandLevel(1) = .DemandValue(1) * 1000
             Else
                 'C#側Convert(Single)で以下がNANが入っていると判断
-                r.DemandLevel(1) = 3.4E+38F
+                r.DemandLevel(1) = FLT_MAX
             End If
             ' Any Interval other than 0 maps to 300, and 0 maps to 60.
             r.Interval = IIf(.Interval = 0, 60, 300)

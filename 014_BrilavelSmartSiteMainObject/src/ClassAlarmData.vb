@@ -505,7 +505,7 @@ Public Class ClassAlarmData
 
             ' Limits at or beyond about ±3.4E+38, close to the Single range, mean "no limit"
             ' and are shown as "---".
-            If LoValue <= -3.4E+38F Then
+            If LoValue <= -FLT_MAX Then
                 retstr = retstr & "---"
             Else
                 retstr = retstr & AlarmMem.Format(LoValue)
@@ -517,7 +517,7 @@ Public Class ClassAlarmData
                 retstr = retstr & Res_ClassFuncAlarm.Res_HiValue
             End If
 
-            If HiValue >= 3.4E+38F Then
+            If HiValue >= FLT_MAX Then
                 retstr = retstr & "---)"
             Else
                 retstr = retstr & AlarmMem.Format(HiValue) + ")"
@@ -533,12 +533,12 @@ Public Class ClassAlarmData
     Private Function RealAlarmMemberOn2342() As MainObject.ClassMeasMember
         Dim reti As MainObject.ClassMeasMember
         '上下限がある場合→Value≠1、LoValueにそこそこの値があり、HiValue=0.5
-        If Not (LoValue <= -3.4E+38F) OrElse Not (HiValue >= 3.4E+38F) Then
+        If Not (LoValue <= -FLT_MAX) OrElse Not (HiValue >= FLT_MAX) Then
             Dim chkmem As MainObject.ClassMeasMember = CType(AlarmMember.Parent, Class2342).GetAnalogMemberInWatchModule(AlarmMember.MeasMemberIndex)
             ' The watched analog member replaces AlarmMember unless all of these hold: the
             ' lookup found nothing, or the alarm time has nonzero milliseconds, Value is
             ' exactly 1, LoValue is unset and HiValue is exactly 0.5.
-            If chkmem IsNot Nothing AndAlso (AlarmDate.Millisecond = 0 OrElse (Value <> 1.0F OrElse (Not (LoValue <= -3.4E+38F) OrElse HiValue <> 0.5))) Then
+            If chkmem IsNot Nothing AndAlso (AlarmDate.Millisecond = 0 OrElse (Value <> 1.0F OrElse (Not (LoValue <= -FLT_MAX) OrElse HiValue <> 0.5))) Then
                 reti = chkmem
             Else
                 reti = AlarmMember

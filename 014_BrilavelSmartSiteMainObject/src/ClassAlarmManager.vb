@@ -980,8 +980,8 @@ Public Class ClassAlarmManager
 
             ElseIf IsAlarmTypeOccur(a) Then
                 'アラームの書き込み
-                Dim LoValue As Single = -3.4E+38F
-                Dim HiValue As Single = 3.4E+38F
+                Dim LoValue As Single = -FLT_MAX
+                Dim HiValue As Single = FLT_MAX
                 If a.AlarmType = Data.Module2300Alarm.Enum2300Alarm.HiAlarmOccur Then
                     LoValue = a.AlarmLevel
                 End If
@@ -1024,7 +1024,7 @@ Public Class ClassAlarmManager
                               ByVal AlarmType As ClassAlarmData.AlarmTypeItem,
                               ByVal Value As Single, ByVal HiValue As Single)
         ' The lower bound is left open, and only HiValue is checked for demand alarms.
-        AlarmOccurMeas(Member, Value, "", -3.4E+38F, HiValue, OccurDate, AlarmType)
+        AlarmOccurMeas(Member, Value, "", -FLT_MAX, HiValue, OccurDate, AlarmType)
     End Sub
 
     '復帰　其の２
@@ -1368,12 +1368,12 @@ Public Class ClassAlarmManager
                     If (a.AlarmType = ClassAlarmData.AlarmTypeItem.MEAS) _
                         OrElse (a.AlarmType = ClassAlarmData.AlarmTypeItem.NEAR_MEAS) Then
                         ' A logic member whose value is 3.4E+38F is written as "1".
-                        If a.Value = 3.4E+38F AndAlso a.AlarmMember.IsLogic Then
+                        If a.Value = FLT_MAX AndAlso a.AlarmMember.IsLogic Then
                             tw.Write(",1")
                         Else
                             tw.Write("," + a.rpAlarmValueString)
                         End If
-                    ElseIf (a.AlarmType = ClassAlarmData.AlarmTypeItem.TRIGGER) AndAlso (a.HiValue <> 3.4E+38F) Then
+                    ElseIf (a.AlarmType = ClassAlarmData.AlarmTypeItem.TRIGGER) AndAlso (a.HiValue <> FLT_MAX) Then
                         '2300/2320
                         Dim s1 As String = ""
                         Dim s2 As String = ""

@@ -88,7 +88,7 @@ Public Class ClassFileMapTG
             FlagAttr = 0
             For i As Integer = 0 To MAX_POINT
                 DataTime(i) = 0
-                Me.Data(i) = 3.4E+38F
+                Me.Data(i) = FLT_MAX
             Next i
             lngTemp1 = 0
             lngTemp2 = 0

@@ -368,7 +368,7 @@ Partial Public MustInherit Class ClassMeasModule
         For i As Integer = 0 To MeasMember.GetUpperBound(0)
             If m Is MeasMember(i) Then
                 With MeasMemberSetting(i).Alarm
-                    .Enabled = Not (Lo <= -3.4E+38F AndAlso Hi >= 3.4E+38F)
+                    .Enabled = Not (Lo <= -FLT_MAX AndAlso Hi >= FLT_MAX)
                     .LoValue = Lo
                     .HiValue = Hi
                 End With

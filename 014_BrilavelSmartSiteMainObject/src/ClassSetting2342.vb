@@ -45,8 +45,8 @@ Partial Module Module2342
                     .AlarmModuleType = -1
                     ' The limits default to nearly the full Single range and the full Integer
                     ' range, so a new channel has no effective alarm band.
-                    .AlarmLoValueS = -3.4E+38F
-                    .AlarmHiValueS = 3.4E+38F
+                    .AlarmLoValueS = -FLT_MAX
+                    .AlarmHiValueS = FLT_MAX
                     .AlarmLoValueI = Integer.MinValue
                     .AlarmHiValueI = Integer.MaxValue
 

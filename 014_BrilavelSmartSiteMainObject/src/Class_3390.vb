@@ -482,8 +482,8 @@ Err:
                     Else
                         ' The device may hold undefined limits while the alarm is off, so the full
                         ' Single range is used instead.
-                        Member(ch).IntAlarm.LoValue = -3.4E+38F
-                        Member(ch).IntAlarm.HiValue = 3.4E+38F
+                        Member(ch).IntAlarm.LoValue = -FLT_MAX
+                        Member(ch).IntAlarm.HiValue = FLT_MAX
                     End If
                 End If
 
@@ -744,8 +744,8 @@ Err:
 
             Me.MeasMemberSetting(ch).Alarm.Enabled = False
             ' New modules start with the alarm off and limits at the full Single range.
-            Me.MeasMemberSetting(ch).Alarm.HiValue = 3.4E+38F
-            Me.MeasMemberSetting(ch).Alarm.LoValue = -3.4E+38F
+            Me.MeasMemberSetting(ch).Alarm.HiValue = FLT_MAX
+            Me.MeasMemberSetting(ch).Alarm.LoValue = -FLT_MAX
         Next
     End Sub
 

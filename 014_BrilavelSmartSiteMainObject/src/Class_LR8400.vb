@@ -454,8 +454,8 @@ FILE_ERROR:
                     Else
                         ' A disabled alarm gets limits close to the Single range, about
                         ' -3.4E+38 to 3.4E+38, so it can never trip.
-                        Member(i).IntAlarm.LoValue = -3.4E+38F
-                        Member(i).IntAlarm.HiValue = 3.4E+38F
+                        Member(i).IntAlarm.LoValue = -FLT_MAX
+                        Member(i).IntAlarm.HiValue = FLT_MAX
                     End If
                 End If
 
@@ -688,8 +688,8 @@ FILE_ERROR:
             MeasMemberSetting(i).Disp.DgtNum = 1
             MeasMemberSetting(i).Disp.DgtExpIndex = SmartSite.Lib.ModuleValue.ToExpIndex(0)
             MeasMemberSetting(i).Alarm.Enabled = False
-            MeasMemberSetting(i).Alarm.HiValue = 3.4E+38F
-            MeasMemberSetting(i).Alarm.LoValue = -3.4E+38F
+            MeasMemberSetting(i).Alarm.HiValue = FLT_MAX
+            MeasMemberSetting(i).Alarm.LoValue = -FLT_MAX
         Next
     End Sub
 

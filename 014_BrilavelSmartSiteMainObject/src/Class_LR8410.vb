@@ -495,8 +495,8 @@ Public Class Class_LR8410
                     Member(i).IntAlarm.HiValue = s.Alarm(i).HiValue
                 Else
                     ' A disabled alarm gets limits near the Single range, so no value can trip it.
-                    Member(i).IntAlarm.LoValue = -3.4E+38F
-                    Member(i).IntAlarm.HiValue = 3.4E+38F
+                    Member(i).IntAlarm.LoValue = -FLT_MAX
+                    Member(i).IntAlarm.HiValue = FLT_MAX
                 End If
 
             End If
@@ -751,8 +751,8 @@ Public Class Class_LR8410
             MeasMemberSetting(i).Disp.DgtNum = 1
             MeasMemberSetting(i).Disp.DgtExpIndex = ModuleValue.ToExpIndex(0)
             MeasMemberSetting(i).Alarm.Enabled = False
-            MeasMemberSetting(i).Alarm.HiValue = 3.4E+38F
-            MeasMemberSetting(i).Alarm.LoValue = -3.4E+38F
+            MeasMemberSetting(i).Alarm.HiValue = FLT_MAX
+            MeasMemberSetting(i).Alarm.LoValue = -FLT_MAX
         Next
     End Sub
 

@@ -600,8 +600,8 @@ Public Class Class_MR6000
                         Member(i).IntAlarm.LoValue = .Alarm(i).LoValue
                         Member(i).IntAlarm.HiValue = .Alarm(i).HiValue
                     Else
-                        Member(i).IntAlarm.LoValue = -3.4E+38F
-                        Member(i).IntAlarm.HiValue = 3.4E+38F
+                        Member(i).IntAlarm.LoValue = -FLT_MAX
+                        Member(i).IntAlarm.HiValue = FLT_MAX
                     End If
                 End If
 
@@ -885,8 +885,8 @@ Public Class Class_MR6000
             Me.MeasMemberSetting(i).Disp.DgtNum = 1
             Me.MeasMemberSetting(i).Disp.DgtExpIndex = ModuleValue.ToExpIndex(0)
             Me.MeasMemberSetting(i).Alarm.Enabled = False
-            Me.MeasMemberSetting(i).Alarm.HiValue = 3.4E+38F
-            Me.MeasMemberSetting(i).Alarm.LoValue = -3.4E+38F
+            Me.MeasMemberSetting(i).Alarm.HiValue = FLT_MAX
+            Me.MeasMemberSetting(i).Alarm.LoValue = -FLT_MAX
         Next
     End Sub
 #End Region

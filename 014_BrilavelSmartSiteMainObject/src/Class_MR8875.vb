@@ -521,8 +521,8 @@ LoadError:
                     Else
                         ' A disabled alarm gets the widest single-precision limits, so it never
                         ' trips.
-                        Member(i).IntAlarm.LoValue = -3.4E+38F
-                        Member(i).IntAlarm.HiValue = 3.4E+38F
+                        Member(i).IntAlarm.LoValue = -FLT_MAX
+                        Member(i).IntAlarm.HiValue = FLT_MAX
                     End If
                 End If
 
@@ -763,8 +763,8 @@ LoadError:
 
             ' Alarm, not IntAlarm, is reset here to disabled with fully open limits.
             MeasMemberSetting(j).Alarm.Enabled = False
-            MeasMemberSetting(j).Alarm.HiValue = 3.4E+38F
-            MeasMemberSetting(j).Alarm.LoValue = -3.4E+38F
+            MeasMemberSetting(j).Alarm.HiValue = FLT_MAX
+            MeasMemberSetting(j).Alarm.LoValue = -FLT_MAX
         Next
     End Sub
 

@@ -449,8 +449,8 @@ LoadError:
                     Member(ch).IntAlarm.HiValue = l.Alarm(ch).HiValue
                 Else
                     ' A disabled alarm gets the widest Single range so it can never trip.
-                    Member(ch).IntAlarm.LoValue = -3.4E+38F
-                    Member(ch).IntAlarm.HiValue = 3.4E+38F
+                    Member(ch).IntAlarm.LoValue = -FLT_MAX
+                    Member(ch).IntAlarm.HiValue = FLT_MAX
                 End If
 
 
@@ -701,8 +701,8 @@ LoadError:
             End With
             With Me.MeasMemberSetting(ch).Alarm
                 .Enabled = False
-                .HiValue = 3.4E+38F
-                .LoValue = -3.4E+38F
+                .HiValue = FLT_MAX
+                .LoValue = -FLT_MAX
             End With
         Next
     End Sub

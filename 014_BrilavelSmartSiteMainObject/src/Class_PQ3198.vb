@@ -501,8 +501,8 @@ LoadError:
                     Else
                         ' A disabled alarm gets limits near the Single range (about ±3.4E38), so
                         ' no reading can cross them.
-                        Member(iCh).IntAlarm.LoValue = -3.4E+38F ' Low Alarm  Value
-                        Member(iCh).IntAlarm.HiValue = 3.4E+38F ' High Alarm Value
+                        Member(iCh).IntAlarm.LoValue = -FLT_MAX ' Low Alarm  Value
+                        Member(iCh).IntAlarm.HiValue = FLT_MAX ' High Alarm Value
                     End If
                 End If
                 ' Scale
@@ -759,8 +759,8 @@ LoadError:
             MeasMemberSetting(i).Disp.DgtNum = 1
             MeasMemberSetting(i).Disp.DgtExpIndex = ModuleValue.ToExpIndex(0)
             MeasMemberSetting(i).Alarm.Enabled = False
-            MeasMemberSetting(i).Alarm.HiValue = 3.4E+38F
-            MeasMemberSetting(i).Alarm.LoValue = -3.4E+38F
+            MeasMemberSetting(i).Alarm.HiValue = FLT_MAX
+            MeasMemberSetting(i).Alarm.LoValue = -FLT_MAX
         Next
 
     End Sub

@@ -486,8 +486,8 @@ Public Class Class_PW3360
                     Else
                         ' A disabled alarm gets limits at about the Single range (±3.4E+38), so no
                         ' measured value crosses them.
-                        Member(i).IntAlarm.LoValue = -3.4E+38F
-                        Member(i).IntAlarm.HiValue = 3.4E+38F
+                        Member(i).IntAlarm.LoValue = -FLT_MAX
+                        Member(i).IntAlarm.HiValue = FLT_MAX
                     End If
                 End If
 
@@ -749,8 +749,8 @@ Public Class Class_PW3360
             Me.MeasMemberSetting(i).Disp.DgtNum = 1
             Me.MeasMemberSetting(i).Disp.DgtExpIndex = ModuleValue.ToExpIndex(0)
             Me.MeasMemberSetting(i).Alarm.Enabled = False
-            Me.MeasMemberSetting(i).Alarm.HiValue = 3.4E+38F
-            Me.MeasMemberSetting(i).Alarm.LoValue = -3.4E+38F
+            Me.MeasMemberSetting(i).Alarm.HiValue = FLT_MAX
+            Me.MeasMemberSetting(i).Alarm.LoValue = -FLT_MAX
         Next
 
     End Sub

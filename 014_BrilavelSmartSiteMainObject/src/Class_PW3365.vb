@@ -426,8 +426,8 @@ Public Class Class_PW3365
             Member(ch).IntAlarm.HiValue = .Alarm(ch).HiValue
           Else
             ' A disabled alarm gets fully open limits.
-            Member(ch).IntAlarm.LoValue = -3.4E+38F
-            Member(ch).IntAlarm.HiValue = 3.4E+38F
+            Member(ch).IntAlarm.LoValue = -FLT_MAX
+            Member(ch).IntAlarm.HiValue = FLT_MAX
           End If
         End If
 
@@ -647,8 +647,8 @@ Public Class Class_PW3365
 
       Me.MeasMemberSetting(ch).Alarm.Enabled = False
       ' Alarms start disabled with fully open limits.
-      Me.MeasMemberSetting(ch).Alarm.HiValue = 3.4E+38F
-      Me.MeasMemberSetting(ch).Alarm.LoValue = -3.4E+38F
+      Me.MeasMemberSetting(ch).Alarm.HiValue = FLT_MAX
+      Me.MeasMemberSetting(ch).Alarm.LoValue = -FLT_MAX
 
     Next
   End Sub

@@ -440,8 +440,8 @@ LoadError:
                     Member(i).IntAlarm.HiValue = l.Alarm(i).HiValue
                 Else
                     ' A disabled alarm gets limits at the edge of the Single range.
-                    Member(i).IntAlarm.LoValue = -3.4E+38F
-                    Member(i).IntAlarm.HiValue = 3.4E+38F
+                    Member(i).IntAlarm.LoValue = -FLT_MAX
+                    Member(i).IntAlarm.HiValue = FLT_MAX
                 End If
             End If
             ' A default scale clears the PC scale, a different scale is adopted and marked
@@ -678,8 +678,8 @@ LoadError:
             MeasMemberSetting(i).Disp.DgtNum = 1
             MeasMemberSetting(i).Disp.DgtExpIndex = ModuleValue.ToExpIndex(0)
             MeasMemberSetting(i).Alarm.Enabled = False
-            MeasMemberSetting(i).Alarm.HiValue = 3.4E+38F
-            MeasMemberSetting(i).Alarm.LoValue = -3.4E+38F
+            MeasMemberSetting(i).Alarm.HiValue = FLT_MAX
+            MeasMemberSetting(i).Alarm.LoValue = -FLT_MAX
         Next
     End Sub
 End Class

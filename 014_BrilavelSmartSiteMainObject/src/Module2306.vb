@@ -151,8 +151,8 @@ Public Module Module2306
         Dim ch As New Class2300MultiCH With {.Comment = "CH" & (CHIndex + 1).ToString}
         With ch
             ' The alarm limits sit near the Single range limits.
-            .Alarm.HiValue = 3.4E+38F
-            .Alarm.LoValue = -3.4E+38F
+            .Alarm.HiValue = FLT_MAX
+            .Alarm.LoValue = -FLT_MAX
             .scale_ON = 0
             .scale.A = 1.0F
             .scale.B = 0.0F

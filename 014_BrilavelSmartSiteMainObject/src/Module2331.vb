@@ -448,8 +448,8 @@ Public Module Module2331
                 ReDim Alarm(ALARM_PARA_VALMAX - 4)
                 For i As Integer = 0 To Alarm.GetUpperBound(0)
                     ' Limits start near the full Single range, -3.4E+38 to 3.4E+38.
-                    Alarm(i).LoValue = -3.4E+38F
-                    Alarm(i).HiValue = 3.4E+38F
+                    Alarm(i).LoValue = -FLT_MAX
+                    Alarm(i).HiValue = FLT_MAX
                 Next
 
                 '初期値1ms,上位バイト0
@@ -513,7 +513,7 @@ Public Module Module2331
 
             moni_mode = 0           ' 平均化モード
 
-            MaxInteg = 3.4E+38F     ' 積算上限
+            MaxInteg = FLT_MAX     ' 積算上限
 
             FixedU = 100 ' 定電力の電圧値
             FixedPF = 1.0F ' 定電力の力率

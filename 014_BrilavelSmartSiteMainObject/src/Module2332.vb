@@ -486,7 +486,7 @@ Public Module Module2332
             ZeroSuppressOff = False
             moni_mode = 0
             ' 3.4E+38 is just below Single.MaxValue, which is about 3.40282E+38.
-            MaxInteg = 3.4E+38
+            MaxInteg = FLT_MAX
             LeakModel = False
             I_Mode = False
             CtDecimal = 0

@@ -316,7 +316,7 @@ Public Module Module2354
             For i As Integer = 0 To DemandLevel.GetUpperBound(0)
                 ' 3.4E+38 is just below Single.MaxValue (3.4028235E+38), the largest value the
                 ' 4-byte float can hold.
-                DemandLevel(i) = 3.4E+38F
+                DemandLevel(i) = FLT_MAX
             Next
             ModelComment = "2354"
             Comment = "Demand"

@@ -550,8 +550,8 @@ ErrorPoint:
                         Member(i).IntAlarm.HiValue = .Alarm(i).HiValue
                     Else
                         '分解能設定が異なるため、アラーム値の初期値で問題ないが、安全のためにセットする　2007/04/04
-                        Member(i).IntAlarm.LoValue = -3.4E+38
-                        Member(i).IntAlarm.HiValue = 3.4E+38
+                        Member(i).IntAlarm.LoValue = -FLT_MAX
+                        Member(i).IntAlarm.HiValue = FLT_MAX
                     End If
                 End If
                 If Me.IsScaleOff(i, Source) Then
@@ -796,8 +796,8 @@ ErrorPoint:
             Me.MeasMemberSetting(i).Disp.DgtNum = 1
             Me.MeasMemberSetting(i).Disp.DgtExpIndex = Brilavel.SmartSite.Lib.ModuleValue.ToExpIndex(0)
             Me.MeasMemberSetting(i).Alarm.Enabled = False
-            Me.MeasMemberSetting(i).Alarm.HiValue = 3.4E+38
-            Me.MeasMemberSetting(i).Alarm.LoValue = -3.4E+38
+            Me.MeasMemberSetting(i).Alarm.HiValue = FLT_MAX
+            Me.MeasMemberSetting(i).Alarm.LoValue = -FLT_MAX
         Next
     End Sub
 #End Region
