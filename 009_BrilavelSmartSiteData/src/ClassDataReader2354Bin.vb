@@ -1417,14 +1417,14 @@ Public Class ClassDataReader2354Bin
                 OrElse Module2300Alarm.IsAlarmType2354Demand(myalm.AlarmType) Then
                     ' A level whose magnitude reaches 3.4E+38, close to Single.MaxValue,
                     ' counts as no threshold and leaves UpperData unset.
-                    If Math.Abs(myalm.AlarmLevel) < 3.4E+38F Then
+                    If Math.Abs(myalm.AlarmLevel) < Class2300Alarm.FLT_MAX Then
                         .UpperData = FormatMeasValue(myalm.AlarmLevel, RecModule, myalm.AlarmMemberIndex)
                     End If
                 End If
 
                 If myalm.AlarmType = Module2300Alarm.Enum2300Alarm.Watt_L OrElse myalm.AlarmType = Module2300Alarm.Enum2300Alarm.Lower OrElse myalm.AlarmType = Module2300Alarm.Enum2300Alarm.Watt_L2 _
                 OrElse myalm.AlarmType = Module2300Alarm.Enum2300Alarm.Lower2 OrElse myalm.AlarmType = Module2300Alarm.Enum2300Alarm.Velocity_L1 OrElse myalm.AlarmType = Module2300Alarm.Enum2300Alarm.Velocity_L2 Then
-                    If Math.Abs(myalm.AlarmLevel) < 3.4E+38F Then
+                    If Math.Abs(myalm.AlarmLevel) < Class2300Alarm.FLT_MAX Then
                         .LowerData = FormatMeasValue(myalm.AlarmLevel, RecModule, myalm.AlarmMemberIndex)
                     End If
                 End If

@@ -167,7 +167,7 @@ out2:
 
     Public Function FormatMeasValue(ByVal s As Single, ByVal DgtExpValue As Integer, ByVal DgtNum As Integer) As Single
         ' Infinity and magnitudes of at least 3.4E+38 are returned as NaN.
-        If Single.IsNaN(s) OrElse Math.Abs(s) >= 3.4E+38F Then
+        If Single.IsNaN(s) OrElse Math.Abs(s) >= Class2300Alarm.FLT_MAX Then
             Return Single.NaN
         Else
             Return FormatValue(s, DgtExpValue, DgtNum)
