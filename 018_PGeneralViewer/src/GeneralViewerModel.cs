@@ -186,11 +186,11 @@ namespace PGeneralViewer
         }
 
         /// <summary>
-        /// 【#WF-060】データ管理表・種別列のデータ日本語化
+        /// データ管理表・種別列のデータ日本語化
         /// 引数の種別データ(データ転送制御XMLに記載された種別名文字列)を日本語化して返却する
         /// 日本語化対応していない場合は引数をそのまま返却する
         /// </summary>
-        /// <returns>【#WF-060】種別の日本語文字列</returns>
+        /// <returns>種別の日本語文字列</returns>
         /// <param name="_str_type_key">種別識別子</param>
         public string GetTypeString( string _str_type_key )
         {
@@ -214,7 +214,7 @@ namespace PGeneralViewer
         }
 
         /// <summary>
-        /// 【#WF-043】【#WF-060】データ種別の日本語辞書
+        /// データ種別の日本語辞書
         /// </summary>
         private static Dictionary<string, string> mDicTypeString = new Dictionary<string, string>()
         {
