@@ -30,17 +30,17 @@ void EndDLL(void) { initialized = 0; memset(entered, 0, sizeof entered); udpDriv
 int EntryCommModule(short MacID, short SendMacID, short CommDevice, int PortNo, const char *Server)
 {
     (void)SendMacID; (void)CommDevice; (void)PortNo; (void)Server;
-    if (!initialized || !valid(MacID)) return 0;
+    if (!initialized || !valid(MacID)) return COMM_ERROR;
     entered[MacID] = 1;
-    return 1;
+    return COMM_OK;
 }
 
 int EntryCommModuleUDP(short MacID, short SendMacID, int PortNo, const char *Server)
 {
     (void)SendMacID; (void)PortNo; (void)Server;
-    if (!initialized || !valid(MacID)) return 0;
+    if (!initialized || !valid(MacID)) return COMM_ERROR;
     entered[MacID] = 2;
-    return 1;
+    return COMM_OK;
 }
 
 /* The device does not answer: wait out the first timeout (capped) and report a timeout. */
@@ -72,9 +72,9 @@ int VBSendPacketEx(short MacID, unsigned char *SendBuf, int SendSize, unsigned c
 
 int Set1PacketAppSizeMode(short MacID, int Mode)
 {
-    if (!valid(MacID) || !entered[MacID]) return 0;
+    if (!valid(MacID) || !entered[MacID]) return COMM_ERROR;
     packetAppSizeMode[MacID] = Mode;
-    return 1;
+    return COMM_OK;
 }
 
 void SetRetryOnConnectError(int OnOff) { retryOnConnectError = OnOff; }
