@@ -99,7 +99,7 @@ namespace PImpulse
 		/// </summary>
 		public Dictionary<string, string> PluginSpecificData
 		{
-			get { return mPlaginSpecificData; }
+			get { return mPluginSpecificData; }
 		}
 
 		//--------------------------------------------------
@@ -175,6 +175,6 @@ namespace PImpulse
 		/// <summary>
 		/// プラグイン固有情報(キーと値)を保持した辞書
 		/// </summary>
-		private Dictionary<string, string> mPlaginSpecificData = new Dictionary<string, string>();
+		private Dictionary<string, string> mPluginSpecificData = new Dictionary<string, string>();
 	}
 }

@@ -30,7 +30,7 @@ namespace PPowerAnalyzer
             {"3390", Properties.Resources._3390},
             {"PW6001", Properties.Resources.PW6001},
         };
-        private Dictionary<string, string> mPlaginSpecificData = new Dictionary<string, string>
+        private Dictionary<string, string> mPluginSpecificData = new Dictionary<string, string>
         {
 
         };
@@ -123,7 +123,7 @@ namespace PPowerAnalyzer
         /// </summary>
         public Dictionary<string, string> PluginSpecificData
         {
-            get { return mPlaginSpecificData; }
+            get { return mPluginSpecificData; }
         }
 
         /// <summary>

@@ -62,7 +62,7 @@ namespace PLogger
 
 		public Dictionary<string, string> PluginSpecificData
 		{
-			get { return this.mPlaginSpecificData; }
+			get { return this.mPluginSpecificData; }
 		}
 
 
@@ -102,7 +102,7 @@ namespace PLogger
 			{@"LR8416", Properties.Resources.LR8416},
 			{@"LR8450", Properties.Resources.LR8450}
 		};
-		private Dictionary<string, string> mPlaginSpecificData = new Dictionary<string, string>
+		private Dictionary<string, string> mPluginSpecificData = new Dictionary<string, string>
 		{
 		};
 	}
