@@ -286,12 +286,13 @@ Public Class ClassCompress
     Public Shared Function LhaArchive(ByVal BaseDir As String, ByVal archiveFiles As List(Of String)) As Boolean
         ' The list must hold at least one entry, because the archive name is taken from the folder
         ' of the first file.
-        If archiveFiles Is Nothing Then
+        If archiveFiles Is Nothing OrElse archiveFiles.Count = 0 Then
             Return False
         End If
 
         If Not CopytoWorkFolder(BaseDir, archiveFiles) Then
             _CompressErrMessage = CommonResource.My.Resources.Res_ClassCompress.Res_Messages70
+            Return False
         End If
 
         Dim strZipFileName As String
@@ -328,6 +329,7 @@ Public Class ClassCompress
         If String.IsNullOrEmpty(arcFolder) Then Return False
         If Not CopytoWorkFolder(BaseDir, arcFolder) Then
             _CompressErrMessage = CommonResource.My.Resources.Res_ClassCompress.Res_Messages72
+            Return False
         End If
 
         ' The trailing separator is dropped so "C:\x\" becomes "C:\x.lzh" rather than "C:\x\.lzh".
