@@ -247,7 +247,7 @@ Public Class ControlSetTime
         For index As Integer = 0 To 86399 Step 60
             Dim date1 As Date = DebugTime.AddSeconds(CDbl(index))
             Times.Add(date1)
-            TimeList.Items.Add(String.Format(My.Resources.Res_ControlSetTime.Res_TimeList, date1.Hour.ToString("00"), date1.Minute.ToString("00")))
+            TimeList.Items.Add(String.Format(My.Resources.Res_ControlSetTime.Res_TimeList, date1.Hour.ToString, date1.Minute.ToString("00")))
         Next
         SelectList()
     End Sub
