@@ -129,8 +129,10 @@ Public Module ModuleFormTool
     ''' <remarks></remarks>
     Public Function TwipsToPixelsY(frm As Form, Twips As Integer) As Integer
         ' With no form given, a new Form supplies the device context.
+        Dim tempForm As Form = Nothing
         If IsNothing(frm) Then
-            frm = New Form
+            tempForm = New Form
+            frm = tempForm
         End If
 
         Dim PINCH As Integer = 0
@@ -140,6 +142,7 @@ Public Module ModuleFormTool
             ' The HDC is released before the Using block disposes the Graphics.
             g.ReleaseHdc(hDC)
         End Using
+        If tempForm IsNot Nothing Then tempForm.Dispose()
         ' There are 1440 twips per inch. For example, 720 twips at 96 DPI gives 48 px.
         Return CInt(Twips * PINCH / 1440.0!)
     End Function
@@ -151,8 +154,10 @@ Public Module ModuleFormTool
     ''' <returns></returns>
     ''' <remarks></remarks>
     Public Function TwipsToPixelsX(frm As Form, Twips As Integer) As Integer
+        Dim tempForm As Form = Nothing
         If IsNothing(frm) Then
-            frm = New Form
+            tempForm = New Form
+            frm = tempForm
         End If
 
         Dim PINCH As Integer = 0
@@ -161,6 +166,7 @@ Public Module ModuleFormTool
             PINCH = GetDeviceCaps(hDC, 88)
             g.ReleaseHdc(hDC)
         End Using
+        If tempForm IsNot Nothing Then tempForm.Dispose()
         Return CInt(Twips * PINCH / 1440.0!)
     End Function
 
