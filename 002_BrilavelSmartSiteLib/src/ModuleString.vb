@@ -550,7 +550,7 @@ Error_Renamed:
             Dim s As String = psv(i)
             ' The String overload of IsDigit requires only ASCII digits, so empty parts, signs and
             ' spaces fail. Leading zeros are allowed ("010" is 10).
-            If Not IsDigit(s) OrElse CInt(s) > 255 Then
+            If Not IsDigit(s) OrElse s.TrimStart("0"c).Length > 3 OrElse CInt(s) > 255 Then
                 Return False
             End If
         Next
@@ -855,12 +855,12 @@ Error_Renamed:
         Try
             Dim c As System.Globalization.CultureInfo
             ' The parsing culture follows the configured date order. en-US reads month first,
-            ' th-TH day first and ja-JP year first.
+            ' en-GB day first and ja-JP year first.
             Select Case DateFormat
                 Case DateString.MMddyyyy
                     c = New System.Globalization.CultureInfo("en-US")
                 Case DateString.ddMMyyyy
-                    c = New System.Globalization.CultureInfo("th-TH")
+                    c = New System.Globalization.CultureInfo("en-GB")
                 Case Else
                     c = New System.Globalization.CultureInfo("ja-JP")
             End Select
