@@ -514,7 +514,9 @@ Public Module ModuleSystem
 
         Dim BackupName As String = FileName.Replace(BaseName, BackupBaseName)
 
-        If which = 3 Then
+        If which = 4 Then
+            Return BackupName.ToLower.Replace(HomePathYen.ToLower, HomePathYen & "ErrorSettings\initial\")
+        ElseIf which = 3 Then
             Return BackupName.ToLower.Replace(HomePathYen.ToLower, HomePathYen & "ErrorSettings\prev\")
         ElseIf which = 2 Then
             Return BackupName.ToLower.Replace(HomePathYen.ToLower, HomePathYen & "ErrorSettings\same\")
@@ -683,7 +685,7 @@ Public Module ModuleSystem
                 ' dropped and a single marker line is left in its place.
                 If LogList.Count > 10000 Then
                     LogList.Clear()
-                    LogList.Add(FileWriteDate.ToString("HH:mm:ss, 900, Log Buffer Full. Cleared."))
+                    LogList.Add(FileWriteDate.ToString("HH:mm:ss") & ", 900, Log Buffer Full. Cleared.")
                 End If
                 LogList.Add(LogString)
                 LogDate = FileWriteDate
