@@ -171,10 +171,11 @@ Partial Friend Class Control2321CompArea
                     ' changes.
                     If File <> String.Empty AndAlso MsgBox(My.Resources.Res_Control2321CompValue.Res_YesNo, MsgBoxStyle.YesNo Or MsgBoxStyle.Question) = MsgBoxResult.Yes Then
                         Try
-                            ' A failed delete is ignored, and the row is still cleared.
+                            ' A failed delete is reported, and the row is left as it was.
                             System.IO.File.Delete(Path.Combine(RootDir, File))
                         Catch ex As Exception
-
+                            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+                            Exit Sub
                         End Try
                         File = String.Empty
                     Else
