@@ -146,6 +146,8 @@ Friend Class Control2321MeasCH
 
         If MeasModule.IsRecording = True Then
             CheckUse.Enabled = False
+        Else
+            CheckUse.Enabled = True
         End If
     End Sub
 
