@@ -123,14 +123,13 @@ Friend Class Control2331MeasTab
             ' The group stays visible whenever fixed mode is already on, even if the high-level
             ' display setting is off.
             GroupCurrOnly.Visible = .TokuCurrOnly Or MainObject.ModuleAppSetting.HighLevelSetting.fDispIntegMonitor
-            ' Setting a Value outside its Minimum/Maximum throws. The rest of the block is then
-            ' skipped, and those controls keep their earlier values. For example, a Vt of 0 leaves
-            ' all four unchanged.
+            ' Setting a Value outside its Minimum/Maximum throws, so each stored value is first
+            ' limited to its control's Minimum/Maximum.
             Try
-                NumVT.Value = CDec(.Vt)
-                NumCT.Value = CDec(.Ct)
-                NumFixedU.Value = CDec(.FixedU)
-                NumFixedPF.Value = CDec(.FixedPF)
+                NumVT.Value = Math.Min(NumVT.Maximum, Math.Max(NumVT.Minimum, CDec(.Vt)))
+                NumCT.Value = Math.Min(NumCT.Maximum, Math.Max(NumCT.Minimum, CDec(.Ct)))
+                NumFixedU.Value = Math.Min(NumFixedU.Maximum, Math.Max(NumFixedU.Minimum, CDec(.FixedU)))
+                NumFixedPF.Value = Math.Min(NumFixedPF.Maximum, Math.Max(NumFixedPF.Minimum, CDec(.FixedPF)))
             Catch ex As Exception
             End Try
 
@@ -156,9 +155,9 @@ Friend Class Control2331MeasTab
             .Wiring = ComboWiring.SelectedIndex
             .ZeroSuppressOff = RadioSuppressOff.Checked
             .Volt = ComboVolt.SelectedIndex
-            ' Needs a clamp selection. The index reads Clamp2331Value directly, so Clamp2331String
+            ' Without a clamp selection the stored clamp is kept. The index reads Clamp2331Value directly, so Clamp2331String
             ' and Clamp2331Value must stay in the same order.
-            .Clamp = MainObject.Module2331.Clamp2331Value(ComboClamp.SelectedIndex)
+            If ComboClamp.SelectedIndex >= 0 Then .Clamp = MainObject.Module2331.Clamp2331Value(ComboClamp.SelectedIndex)
             ' NumVT and NumCT allow 1 to 10000 with no decimals, which fits in Int16.
             .Vt = Convert.ToInt16(NumVT.Value)
             .Ct = Convert.ToInt16(NumCT.Value)
