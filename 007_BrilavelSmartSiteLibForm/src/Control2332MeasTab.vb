@@ -363,7 +363,14 @@ Friend Class Control2332MeasTab
     ''' forces x1.
     ''' </summary>
     Private Sub SetCTForLeakModel(ByVal ClampIndex As Integer, ByVal Num As NumericUpDown)
-        If ComboModel.SelectedIndex <> 1 Then Exit Sub
+        If ComboModel.SelectedIndex <> 1 Then
+            Num.Enabled = True
+            RadioDecimal1.Enabled = True
+            RadioDecimal2.Enabled = True
+            RadioDecimal3.Enabled = True
+            RadioDecimal4.Enabled = True
+            Exit Sub
+        End If
 
         Num.Value = Module2332.Clamp2332LeakCt(ClampIndex)
         Num.Enabled = (ClampIndex <> 2)
