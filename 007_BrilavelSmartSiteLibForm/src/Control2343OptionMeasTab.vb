@@ -458,7 +458,7 @@ Public Class Control2343OptionMeasTab
 
         ' 測定項目数制限 (5 Mewtocol)
         If cboAnalyze.SelectedIndex = 5 AndAlso _
-           30 < (GridRecv.Rows.Count - 2) Then
+           30 < (GridRecv.Rows.Count - 1) Then
 
             MsgBox("設定可能な測定項目数は " & 30.ToString & " までです", MsgBoxStyle.Exclamation)
 
