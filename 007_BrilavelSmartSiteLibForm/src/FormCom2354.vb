@@ -204,6 +204,8 @@ lbl_ErrorOccurred:
                 ' the test.
                 Call ModuleFormTool.ControlEnabled(Me, False, controlEnable_wk)
 
+                ' The wait cursor is set for the duration of the test.
+                System.Windows.Forms.Application.UseWaitCursor = True
                 Dim t As New System.Threading.Thread(AddressOf ThreadTest)
                 t.Start()
                 ' The UI thread polls with DoEvents so the form keeps painting until the worker
@@ -214,6 +216,7 @@ lbl_ErrorOccurred:
                     End If
                     System.Windows.Forms.Application.DoEvents()
                 Loop
+                System.Windows.Forms.Application.UseWaitCursor = False
 
                 If Result Then
                     MsgBox(FtpClientTestMsg, MsgBoxStyle.OkOnly)
@@ -227,9 +230,11 @@ lbl_ErrorOccurred:
     End Sub
 
     Private Sub ThreadTest()
-        ' The wait cursor is set for the duration of the test.
-        System.Windows.Forms.Application.UseWaitCursor = True
-        Result = CType(ComModule, Class2354).FtpClientTest(FtpClientTestMsg)
-        System.Windows.Forms.Application.UseWaitCursor = False
+        Try
+            Result = CType(ComModule, Class2354).FtpClientTest(FtpClientTestMsg)
+        Catch ex As Exception
+            Result = False
+            FtpClientTestMsg = ex.Message
+        End Try
     End Sub
 End Class
