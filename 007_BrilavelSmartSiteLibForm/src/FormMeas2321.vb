@@ -715,6 +715,11 @@ Public Class FormMeas2321
         RemoveHandler MeasModule.SendSoftTrigger_Step1Completed, AddressOf Event_SoftTrigger_Step1Completed
         ' Here any status other than 1 counts as failure, which differs from the Step2 rules.
         If CommStatus <> 1 Then
+            'wait dispose
+            If frmWait Is Nothing = False Then
+                frmWait.Dispose()
+                frmWait = Nothing
+            End If
             MeasModule.LoadFile()
             MsgBox(CommDriver.GetCommStatusMessage(CommStatus), MsgBoxStyle.Exclamation)
             ControlEnabled(True, False)
