@@ -259,7 +259,7 @@ Public Class FormMeas2343
                                 DispMsg2 = " "
                             End If
                         Next
-                        If DispMsg2 <> "" Then
+                        If DispMsg2 <> " " Then
                             ' A full row is 7 + 10 * 3 = 37 characters, so a short last row is
                             ' padded to 37 to keep the '|' column aligned.
                             DispMsg1 = DispMsg1 & Space(37 - Len(DispMsg1))
@@ -393,6 +393,7 @@ Public Class FormMeas2343
     Dim SendCount As Integer
     Dim CommRes As Object
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+        If CommRes IsNot Nothing Then Exit Sub
         SendStr = Trim(InputBox(FormMeas2343_Res.Res_SendCommand))
         If SendStr <> String.Empty Then
             CommRes = CType(CType(Me.MeasModule, ClassMeasModule).Parent, Class235x).OpenComm(AddressOf SendCompleted)
@@ -428,6 +429,7 @@ Public Class FormMeas2343
         ' Sending repeats until an error or 500 sends, and the link is closed only at that point.
         If Status <> 1 OrElse SendCount >= 500 Then
             CType(CType(Me.MeasModule, ClassMeasModule).Parent, Class235x).CloseComm(CommRes)
+            CommRes = Nothing
         Else
             Send()
         End If
