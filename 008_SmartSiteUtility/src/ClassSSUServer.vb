@@ -376,8 +376,10 @@ Public Class ClassSSUServer
 
     Private Sub Server_Closed(ByVal sender As ClassServer)
         If fEnd <> 0 Then Exit Sub
-        SyncLock ServerList
-            ServerList.Remove(sender)
+        Dim list As List(Of ClassServer) = ServerList
+        If list Is Nothing Then Exit Sub
+        SyncLock list
+            list.Remove(sender)
         End SyncLock
     End Sub
 End Class
