@@ -3,6 +3,7 @@ Imports MonitoringLibrary.XViews
 
 Public Class ClassSplash
     Private mProgressIndicator As ProgressIndicatorFrm
+    Private mIndicatorReady As New Threading.ManualResetEvent(False)
 
 
     ''' <summary>
@@ -50,6 +51,7 @@ Public Class ClassSplash
         End If
         mProgressIndicator = New MonitoringLibrary.XViews.ProgressIndicatorFrm(My.Resources.Res_ClassSplash.Txt_Indicator)
         mProgressIndicator.StartPosition = FormStartPosition.CenterScreen
+        AddHandler mProgressIndicator.HandleCreated, AddressOf Indicator_HandleCreated
         ' Application.Run blocks this thread until the indicator form closes.
         Application.Run(mProgressIndicator)
     End Sub
@@ -59,7 +61,12 @@ Public Class ClassSplash
     ''' Splashウィンドウ終了
     ''' </summary>
     Private Sub CloseWindow()
-        mProgressIndicator.Close()
+        mIndicatorReady.WaitOne()
+        mProgressIndicator.Invoke(New MethodInvoker(AddressOf mProgressIndicator.Close))
         mProgressIndicator = Nothing
+    End Sub
+
+    Private Sub Indicator_HandleCreated(ByVal sender As Object, ByVal e As EventArgs)
+        mIndicatorReady.Set()
     End Sub
 End Class
