@@ -114,6 +114,7 @@ Friend Class ClassVersionUp
             End If
         End If
 
+        Try
         Dim Identity As Class2300ModuleIdentity = Nothing
         If RecvFrom2300_ModuleIdentity(VerupModule, CommRes, Identity) = 1 Then
             Dim binInfo As Class2300BinInfo = SearchBinInfo(Identity, NoVersionCheck)
@@ -236,15 +237,22 @@ Friend Class ClassVersionUp
         Else
             MsgToUser = My.Resources.Res_ClassVersionUp.Res_ModuleIdentityError
         End If
+        Catch ex As Exception
+            MsgToUser &= ex.Message
+        End Try
 EndVersionUp:
         ' A reboot is sent only after a failure that happens once the module was stopped. On
         ' success, and on failures before the stop, no reboot is sent.
-        If Not blnSuccess AndAlso fModuleStop Then
-            If SendReBoot(CommRes, PhysicalID) <> 1 Then
-                ' Appended so the user still sees the original failure reason.
-                MsgToUser &= My.Resources.Res_ClassVersionUp.Res_SendReBootError
+        Try
+            If Not blnSuccess AndAlso fModuleStop Then
+                If SendReBoot(CommRes, PhysicalID) <> 1 Then
+                    ' Appended so the user still sees the original failure reason.
+                    MsgToUser &= My.Resources.Res_ClassVersionUp.Res_SendReBootError
+                End If
             End If
-        End If
+        Catch ex As Exception
+            MsgToUser &= My.Resources.Res_ClassVersionUp.Res_SendReBootError
+        End Try
         ComModule.RetryCount = organaryRetry
         RaiseEventVersionUpCompleted(MsgToUser, blnSuccess)
         If strm IsNot Nothing Then
