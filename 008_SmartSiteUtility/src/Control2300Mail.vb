@@ -339,7 +339,7 @@ Partial Friend Class Control2300Mail
     '　　ClassDragDrop.vb 参照
     '----------------------------------------------------------------------------
     Private Sub TreeViewMember_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TreeView1.MouseMove
-        If (TreeViewMouseDownPoint.IsEmpty Or TreeView1.SelectedNode Is Nothing) Then
+        If (TreeViewMouseDownPoint.IsEmpty Or TreeView1.SelectedNode Is Nothing Or e.Button <> Windows.Forms.MouseButtons.Left) Then
             TreeViewMouseDownPoint = System.Drawing.Point.Empty
             Return
         End If
@@ -356,8 +356,8 @@ Partial Friend Class Control2300Mail
             TreeView1.DoDragDrop(TreeView1.SelectedNode.Tag, Windows.Forms.DragDropEffects.All)
 
             System.Windows.Forms.Cursor.Current = Windows.Forms.Cursors.Default
+            TreeViewMouseDownPoint = System.Drawing.Point.Empty
         End If
-        TreeViewMouseDownPoint = System.Drawing.Point.Empty
     End Sub
     '----------------------------------------------------------------------------
     '  カーソル設定　　TreeViewMember_QueryContinueDrag でも動作可能
