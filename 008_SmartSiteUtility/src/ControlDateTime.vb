@@ -135,11 +135,11 @@ Public Class ControlDateTime
 
 
     ''' <summary>
-    ''' If setting the text throws, that list is left unset.
+    ''' If the value has no entry, or selecting it throws, that list is left unset.
     ''' </summary>
     Private Sub SetData(ByVal Combo As ComboBox, ByVal Data As Integer)
         Try
-            Combo.Text = Data.ToString
+            Combo.SelectedIndex = Combo.FindStringExact(Data.ToString)
 
         Catch ex As Exception
             Combo.SelectedIndex = -1
