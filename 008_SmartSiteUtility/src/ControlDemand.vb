@@ -216,6 +216,7 @@ Public Class ControlDemand
         ' Setting entry r goes to grid row r, so Setting must not hold more entries than the grid
         ' has rows.
         For r = 0 To Setting.Count - 1
+            fCombo = False
             If fMode = 0 Then
                 DemandGridView.Rows(r).Cells(DGV_MAIL).Value = Setting(r).MailAdr
                 DemandGridView.Rows(r).Cells(DGV_GENERATION).Value = Setting(r).Generation
@@ -405,7 +406,7 @@ Public Class ControlDemand
                                 GoTo isError
                             End If
                         Next
-                        If ErrCheck Then dm.Add(CType(.Rows(r).Cells(fMode).Value, Integer))
+                        dm.Add(CType(.Rows(r).Cells(fMode).Value, Integer))
                     End If
                 End If
 
