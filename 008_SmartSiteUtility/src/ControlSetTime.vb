@@ -205,7 +205,7 @@ Public Class ControlSetTime
 
                 Times.Add(dt)
 
-                TimeList.Items.Add(String.Format(My.Resources.ControlSetTime_Res.Res_TimeList, dt.Hour.ToString("00"), dt.Minute.ToString("00")))
+                TimeList.Items.Add(String.Format(My.Resources.ControlSetTime_Res.Res_TimeList, dt.Hour.ToString, dt.Minute.ToString("00")))
 
             Next
             SelectList()
