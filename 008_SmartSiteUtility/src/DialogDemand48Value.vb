@@ -30,7 +30,7 @@ Public Class DialogDemand48Value
             ' Every row is checked before any is written, so a rejected or emptied cell leaves the
             ' list unchanged.
             For i As Integer = 0 To .Rows.Count - 1
-                If (Integer.TryParse(.Rows(i).Cells(1).Value, val) = False) Then
+                If (Integer.TryParse(Convert.ToString(.Rows(i).Cells(1).Value), val) = False) Then
                     .Rows(i).Cells(1).Selected = True
                     MsgBox("0より大きい整数を設定してください", MsgBoxStyle.Exclamation)
                     Exit Sub
