@@ -229,7 +229,7 @@ Friend Class DialogMaintenance
             Try
                 ' Intervals 1 to 3 map to indexes 0 to 2; for example, 2 selects index 1. A value
                 ' above 3 throws and falls back to the first entry.
-                ComboMonInterval.SelectedIndex = CanMonInterval - 1
+                ComboMonInterval.SelectedIndex = Math.Max(CanMonInterval - 1, 0)
             Catch ex As Exception
                 ComboMonInterval.SelectedIndex = 0
             End Try
