@@ -211,7 +211,8 @@ Partial Friend Class Form2354CfExplorer
 
                 ' Protects A:\SET and everything under it, ignoring case. "a:\set\x.cfg" is
                 ' blocked, but "A:\SETTINGS" is not.
-                If (InStr(FileInfo.FullName, "A:\SET\", CompareMethod.Text) <> 0) OrElse (String.Compare(FileInfo.FullName, "A:\SET", True) = 0) Then
+                If (InStr(FileInfo.FullName, "A:\SET\", CompareMethod.Text) <> 0) OrElse (String.Compare(FileInfo.FullName, "A:\SET", True) = 0) OrElse
+                    ((Not FileInfo.IsFile) AndAlso "A:\SET\".StartsWith(FileInfo.FullName.TrimEnd("\"c) & "\", StringComparison.OrdinalIgnoreCase)) Then
                     ' 削除禁止ファイルの場合は、その旨を表示して処理を終了
                     MsgBox(My.Resources.Form2354CfExplorer_Res.Res_ErrMsg2, MsgBoxStyle.Exclamation)
                     Exit Sub
@@ -240,10 +241,11 @@ Partial Friend Class Form2354CfExplorer
     End Sub
 
     Private Sub GetFile()
+        Dim FullName As String = FileInfo.FullName
         Dim CommRes As Object = c2354.OpenComm(Nothing)
 
         Dim bytIn() As Byte = Nothing
-        Dim ret As Integer = c2354.RecvFrom2300_File(CommRes, FileInfo.FullName, bytIn)
+        Dim ret As Integer = c2354.RecvFrom2300_File(CommRes, FullName, bytIn)
 
         c2354.CloseComm(CommRes)
         CommRes = Nothing
@@ -255,7 +257,7 @@ Partial Friend Class Form2354CfExplorer
 
         ' Only the file name is used. "A:\LOG\DATA.TXT" becomes %TEMP%\DATA.TXT and overwrites any
         ' earlier file with that name.
-        Dim TempFile As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), System.IO.Path.GetFileName(FileInfo.FullName))
+        Dim TempFile As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), System.IO.Path.GetFileName(FullName))
 
         Try
             My.Computer.FileSystem.WriteAllBytes(TempFile, bytIn, False)
