@@ -40,7 +40,7 @@ Friend Class Form2354ReadCF
     Private Sub Form2354ReadCF_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Closes a wait form that is still showing if the dialog is closed during a job.
         If frmWait IsNot Nothing Then frmWait.Dispose() : frmWait = Nothing
-        If cls2354Bin IsNot Nothing Then cls2354Bin = Nothing
+        If cls2354Bin IsNot Nothing Then RemoveHandler cls2354Bin.JobCompleted, AddressOf Event_JobCompleted : cls2354Bin = Nothing
     End Sub
 
     Private Sub Form2354ReadCF_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -77,7 +77,7 @@ Friend Class Form2354ReadCF
 
         If Me.chkOption.Checked = True Then
             Dim dtStop As Date = Me.DateTimePickerStop.Value
-            dtStop.AddSeconds(1) ' 1秒加算する
+            dtStop = dtStop.AddSeconds(1) ' 1秒加算する
             ' When the range option is on, a start later than the stop is rejected. The full
             ' picker values are compared.
             If Me.DateTimePickerStart.Value > dtStop Then
@@ -311,6 +311,7 @@ Friend Class Form2354ReadCF
                 Me.txtHrpPath.Text = beforePath
                 Me.txtHrpFile.Text = beforeFname
                 Dim msg As String = My.Resources.Form2354ReadCF_Res.Res_RefSaveError
+                MsgBox(msg, MsgBoxStyle.Exclamation)
             End If
         End If
     End Sub
