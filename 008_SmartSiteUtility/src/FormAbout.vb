@@ -143,8 +143,8 @@ Friend Class FormAbout
             optionStr &= CStr(IIf(optionStr = "", "", vbNewLine)) & "  アラーム一括操作オプション"
         End If
 
-        lblOption.Text = ""
-        lblOption.Visible = False
+        lblOption.Text = optionStr
+        lblOption.Visible = (optionStr <> "")
 
     End Sub
 
