@@ -164,7 +164,7 @@ Class ClassAlarmSettingForBind
             Return Setting.Alarm.Enabled
         End Get
         Set(value As Boolean)
-            Setting.Alarm.Enabled = False
+            Setting.Alarm.Enabled = value
         End Set
     End Property
 
