@@ -127,13 +127,13 @@ Partial Class FormAllModuleList
     Private Sub ViewMeasModule_CellDoubleClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles ViewMeasModule.CellDoubleClick
         Try
             ' Double-clicking the header gives RowIndex -1; the exception this raises is caught
-            ' and ignored below.
+            ' and ignored below, while other failures are reported.
             ModelSerialList(e.RowIndex).MeasModule.ShowSettingForm()
             ' Repaints the rows so the getters re-read the module, showing a comment changed in
             ' the settings form.
             ViewMeasModule.Refresh()
         Catch ex As Exception
-
+            If e.RowIndex >= 0 Then MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try
     End Sub
 #Region "Excel出力"
@@ -168,17 +168,21 @@ Partial Class FormAllModuleList
 
     Private Sub OutCSV_ModelSerial(ByVal tw As StreamWriter)
         For Each Info As ClassModelSerialProperty In Me.ModelSerialList
-            ' Values are written unquoted, so a row keeps three fields only while no value
-            ' contains a comma or line break.
+            ' A comment with a comma, quote or line break is quoted, so it stays inside its field.
             tw.Write(Info.MeasModule.ToStringID.ToString)
             tw.Write(",")
             tw.Write(Info.ModuleType)
             tw.Write(",")
-            tw.WriteLine(Info.Comment)
+            tw.WriteLine(CsvQuote(Info.Comment))
 
         Next
 
     End Sub
+
+    Private Function CsvQuote(ByVal value As String) As String
+        If value Is Nothing OrElse value.IndexOfAny(New Char() {","c, """"c, ControlChars.Cr, ControlChars.Lf}) < 0 Then Return value
+        Return """" & value.Replace("""", """""") & """"
+    End Function
     Private Function OutCSV(ByVal FileName As String) As Boolean
         Dim Ret As Boolean = False
         Try
