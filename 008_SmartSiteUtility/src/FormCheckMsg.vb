@@ -69,7 +69,9 @@ Friend Class FormCheckMsg
                 End If
             Next
             ' Raises SelectedIndexChanged, which loads the first row's history into TextBox1.
-            ComboBox1.SelectedIndex = 0
+            If (ComboBox1.Items.Count > 0) Then
+                ComboBox1.SelectedIndex = 0
+            End If
 
             For Each column As ColumnHeader In ListView1.Columns
                 ' A width of -2 sizes each column to fit its header and contents.
