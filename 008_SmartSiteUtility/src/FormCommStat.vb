@@ -284,7 +284,7 @@ Friend Class FormCommStat
 		Dim ccm() As Brilavel.SmartSite.MainObject.ClassComModule = ComModule.GetSystemManager.GetAllComModule
 		Dim var(10) As Integer
 
-        ' Any error skips the completion message and goes straight to closing the file.
+        ' Any error skips the completion message, shows the error text and then closes the file.
         On Error GoTo CmdFileOut_Cancel ' ファイルはあるはずを仮定
 		sf = FreeFile()
 
@@ -312,6 +312,7 @@ Friend Class FormCommStat
 		AppMsgBox(String.Format(My.Resources.FormCommStat_Res.Res_FileOutMsg, AppPathYen), MsgBoxStyle.OkOnly)
 
 CmdFileOut_Cancel:
+		If Err.Number <> 0 Then AppMsgBox(Err.Description, MsgBoxStyle.OkOnly)
 		FileClose(sf)
 
 	End Sub
