@@ -32,9 +32,10 @@ Friend Class FormDemandOption
             Dim MsgText As String
             Dim Index As Object = ComModule.OpenComm(Nothing)
             Stat = ComModule.SendDemandSetting(Index)
-            ' Stat is overwritten here. From this line on it holds only the status of the LAN
-            ' parameter send, and both the test mail and the completion event go by it.
-            Stat = ComModule.SendTo2300_LanParameter(Index)
+            ' The LAN parameters are sent either way, but Stat keeps the first failing status, and
+            ' both the test mail and the completion event go by it.
+            Dim StatLan As Integer = ComModule.SendTo2300_LanParameter(Index)
+            If Stat = 1 Then Stat = StatLan
             ' A DNS change makes the module reboot. The thread then sleeps 12 s before it sends
             ' any further command on the same connection.
             If fNeedReboot Then
@@ -233,7 +234,7 @@ Friend Class FormDemandOption
             If .IsDemand2Value48 Then Me.Radio30min.Checked = True
             If .DemandTimeSpan Then Me.RadioTimeSpan.Checked = True
             ' If assigning the stored start throws, 00:00 is selected instead. The end falls back
-            ' to 24:00 the same way.
+            ' to 24:00 the same way, and also when the stored end is not in the list.
             Try
                 Me.ComboTimeSpan1.SelectedValue = .Demand1TimeSpanStart
             Catch ex As Exception
@@ -241,6 +242,7 @@ Friend Class FormDemandOption
             End Try
             Try
                 Me.ComboTimeSpan2.SelectedValue = .Demand1TimeSpanEnd
+                If Me.ComboTimeSpan2.SelectedIndex = -1 Then Me.ComboTimeSpan2.SelectedValue = 86400
             Catch ex As Exception
                 Me.ComboTimeSpan2.SelectedValue = 86400 '86400秒は 24:00のこと
             End Try
@@ -336,6 +338,7 @@ Friend Class FormDemandOption
         If MsgBox("メール送信テストを行いますか", MsgBoxStyle.YesNo) = MsgBoxResult.No Then Exit Sub
         fSendTest = True
         Call ButtOK_Click(Nothing, Nothing)
+        fSendTest = False
     End Sub
     ''' <summary>
     ''' PanelSMTP sits inside PanelNothing. With no auth, user, password and POP fields are all
