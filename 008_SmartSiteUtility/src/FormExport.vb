@@ -62,13 +62,14 @@ Friend Class FormExport
 				If UBound(strPath) > 2 And strPath(0) = "" And strPath(1) = "" Then
 					'UNCパス対応
 					strDefPath = "\\"
-					For i = 2 To UBound(strPath)
+					For i = 2 To UBound(strPath) - 1
 						strDefPath = strDefPath & strPath(i) & "\"
 					Next i
 					strDefFile = txtFileName.Text
 				ElseIf strPath(0) <> "" Then
 					'ドライブ指定の場合
-					For i = 0 To UBound(strPath)
+					strDefPath = ""
+					For i = 0 To UBound(strPath) - 1
 						strDefPath = strDefPath & strPath(i) & "\"
 					Next i
 					strDefFile = txtFileName.Text
