@@ -154,7 +154,9 @@ Friend Class FormFileOut
                 Try
                     ' The "OPEN" verb opens the file in its associated program, and 1 is
                     ' SW_SHOWNORMAL.
-                    DLLDeclare.ShellExecute(Me.Handle.ToInt32, "OPEN", filePath, vbNullString, vbNullString, 1)
+                    If DLLDeclare.ShellExecute(Me.Handle.ToInt32, "OPEN", filePath, vbNullString, vbNullString, 1) <= 32 Then
+                        Throw New Exception()
+                    End If
                 Catch ex As Exception
                     'メッセージを表示して終了
                     MsgBox(filePath & My.Resources.FormFileOut_Res.Res_OpenFileError1 & vbCrLf & My.Resources.FormFileOut_Res.Res_OpenFileError2, MsgBoxStyle.OkOnly Or MsgBoxStyle.Information)
