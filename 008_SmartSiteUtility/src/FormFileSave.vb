@@ -233,7 +233,7 @@ Friend Class FormFileSave
 			End If
 
 			' Goto Output Mode.
-			Me.Panel1.Visible = False
+			Me.Panel2.Visible = False
 			Me.Panel3.Visible = True
 			Call Me.StartTimer()
 			Try
@@ -412,6 +412,7 @@ CloseOut:
 			End With
 
 			'タイマーの追加
+			RemoveHandler EventTimer.Tick, AddressOf EventTimer_Tick
 			AddHandler EventTimer.Tick, AddressOf EventTimer_Tick
 
 			'タイマー スタート時刻の設定
@@ -656,13 +657,18 @@ CloseOut:
 
 				' Deploy it if normal data.
 				If (qMemPartsList.Count > 0) Then
-					Dim qParser As New Brilavel.SmartSite.MainObject.Class2300MemoryBlockParser(Me.MeasModule, qMemPartsList)
+					Try
+						Dim qParser As New Brilavel.SmartSite.MainObject.Class2300MemoryBlockParser(Me.MeasModule, qMemPartsList)
 
-					Call qParser.OutCSV(Me.FileName)
-
-					For iIndex As Integer = 0 To qMemPartsList.Count - 1
-						Call qMemPartsList(iIndex).Dispose()
-					Next
+						Call qParser.OutCSV(Me.FileName)
+					Catch eX As Exception
+						Call System.Diagnostics.Debug.WriteLine(eX.Message)
+						iCommStatus = 0
+					Finally
+						For iIndex As Integer = 0 To qMemPartsList.Count - 1
+							Call qMemPartsList(iIndex).Dispose()
+						Next
+					End Try
 				End If
 
 				' The completion event is raised on the main thread, because CollectCompleted
