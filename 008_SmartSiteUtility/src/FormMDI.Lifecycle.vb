@@ -124,7 +124,7 @@ Partial Public Class FormMDI
 
 		If Brilavel.SmartSite.Lib.Module9768Option.IsDemandFuncEnabled Then
 			Dim demand9688List As New List(Of ClassComModule)
-			If SystemManager.GetAllComModule Is Nothing Or SystemManager.GetAllComModule.Length = 0 Then
+			If SystemManager.GetAllComModule Is Nothing OrElse SystemManager.GetAllComModule.Length = 0 Then
 
 
 			Else
@@ -351,7 +351,7 @@ searchComID:
 		' 各モジュールにモデル型式、製造番号名を併記するためGennectOneからモデル/製造番号を取得し保存
 		' 登録順がバラバラだったらマズイので（何故か順序が整形されて返ってくる）一度ソートしておく。
 		Dim unsort As ClassMeasModule() = (SystemManager.GetAllMeasModule())
-		Dim measModules As ClassMeasModule() = unsort.OrderBy(Function(mo) mo.ComID).ToArray()
+		Dim measModules As ClassMeasModule() = If(unsort Is Nothing, Nothing, unsort.OrderBy(Function(mo) mo.ComID).ToArray())
 
 		Dim isComplete As Boolean = True
 		If measModules Is Nothing Then
