@@ -638,6 +638,11 @@ Partial Public Class FormMDI
         Dim E9772 As String = "{0} はファイル読み込みエラーが発生したため復元できません。"
         If currLayout Is Nothing Then
             MsgBox(String.Format(E9772, currLayoutName), MsgBoxStyle.Exclamation)
+            SystemManager.LayoutOwnerControl = New ScrollableControl()
+            SystemManager.LayoutPictureBox = New PictureBox()
+            RemoveHandler LayoutManager.LoadLayoutEvent, AddressOf LayoutManager_LoadLayoutEvent
+            LayoutManager.Close()
+            LayoutManager = Nothing
             Return
         End If
 
@@ -661,13 +666,14 @@ Partial Public Class FormMDI
                     Next
                 End If
             Next
-            'SystemManagerにLayoutPictureBoxを渡す
-            SystemManager.LayoutOwnerControl = New ScrollableControl()
-            SystemManager.LayoutPictureBox = New PictureBox()
             ObjectSerialize(SystemManager.GetLayoutSettingPath(True) & currLayoutName & ".xml", currLayout, True)
-            LayoutManager.Close()
-            LayoutManager = Nothing
         End If
+        'SystemManagerにLayoutPictureBoxを渡す
+        SystemManager.LayoutOwnerControl = New ScrollableControl()
+        SystemManager.LayoutPictureBox = New PictureBox()
+        RemoveHandler LayoutManager.LoadLayoutEvent, AddressOf LayoutManager_LoadLayoutEvent
+        LayoutManager.Close()
+        LayoutManager = Nothing
     End Sub
 
     ''' <summary>
