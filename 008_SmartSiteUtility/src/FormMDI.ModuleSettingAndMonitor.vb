@@ -418,9 +418,9 @@ Partial Public Class FormMDI
         ' module.
         Dim dic_unit As New Dictionary(Of String, String)
         For Each item As MonitoringLibrary.XAccess.MeasItemCombineTable In mMainController.RTMainController.GENNECTXSSU_Combine.MeasItemCombineList
-            ' The match uses StartsWith, so a model or serial that begins with another one also
-            ' matches, e.g. model "AB" matches an entry for "ABC".
-            If (item.Model.StartsWith(model) = True) And (item.Serial.StartsWith(serial) = True) Then
+            ' The match needs the same model and serial, so model "AB" does not match an entry
+            ' for "ABC".
+            If (item.Model = model) AndAlso (item.Serial = serial) Then
                 ' A missing module or member yields an empty string instead of Nothing.
                 dic_unit(item.ChId) = If(SystemManager?.GetMeasModule(item.ComID, item.ModID)?.MeasMember(item.MeasMemberIndex)?.UnitWithoutExp, String.Empty)
             End If
@@ -643,7 +643,7 @@ Partial Public Class FormMDI
             Exit Sub
         End If
 
-        If Not (listM Is Nothing) OrElse (listM.Count > 0) Then
+        If Not (listM Is Nothing) Then
 
             For index As Integer = 0 To listM.Count - 1
                 Dim sens As Dictionary(Of String, String) = DirectCast(listM(index)("sensor"), Dictionary(Of String, String))
