@@ -593,6 +593,7 @@ Partial Public Class FormMDI
         SystemManager.SetBackGroundFunction(False)
         Dim formComCheck As New FormComCheck(SystemManager)
         formComCheck.ShowDialog()
+        formComCheck.Dispose()
         SystemManager.SetBackGroundFunction(True)
         Call WaveButtonVisibleControl()
 
@@ -623,6 +624,7 @@ Partial Public Class FormMDI
 
         Dim Dialog As New FormCollect(SystemManager)
         Dialog.ShowDialog()
+        Dialog.Dispose()
         Call SetAllControlProperty()
 
     End Sub
@@ -632,6 +634,7 @@ Partial Public Class FormMDI
 
         Dim Dialog As New FormTimeAdjust(SystemManager)
         Dialog.ShowDialog()
+        Dialog.Dispose()
     End Sub
 
     ' [记录]-[写入2354设定]
