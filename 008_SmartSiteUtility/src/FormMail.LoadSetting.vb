@@ -454,7 +454,6 @@ Partial Class FormMail
                     lsi.Text = m.MailAdrList(j)
                 End If
             Next
-            .SubItems.AddRange(m.MailAdrList.ToArray)
             ' The Tag holds the setting object itself, which RemoveMember uses to remove it from
             ' MailMemberList.
             .Tag = m
