@@ -386,7 +386,7 @@ Friend Class FormMail2
       Handles ListViewAdr.MouseMove
 
         ' An empty point means the press did not land on an item, so no drag starts.
-        If Me.ListViewMouseDownPoint.IsEmpty Or Me.ListViewAdr.SelectedItems Is Nothing Then
+        If Me.ListViewMouseDownPoint.IsEmpty Or e.Button <> Windows.Forms.MouseButtons.Left Or Me.ListViewAdr.SelectedItems Is Nothing Then
             '押されていなければ終了
             Me.ListViewMouseDownPoint = Point.Empty
             Exit Sub
@@ -411,10 +411,10 @@ Friend Class FormMail2
 
             'Cursor変更
             Cursor.Current = Cursors.Default
-        End If
 
-        'マウスが押されていることを忘れる
-        Me.ListViewMouseDownPoint = Point.Empty
+            'マウスが押されていることを忘れる
+            Me.ListViewMouseDownPoint = Point.Empty
+        End If
     End Sub
     Private ListViewMouseDownPoint As Point = Point.Empty
 
@@ -888,6 +888,10 @@ NextAddress:
         Else
             Me.TestMailAdr = Me.ListViewAdr.Items(0).Text
         End If
+        Me.TestMailAdr = InputBox(My.Resources.FormMail_Res.Res_MailTestAdrMsg _
+                                  , My.Resources.FormMail_Res.Res_MailTestAdrTitle _
+                                  , Me.TestMailAdr)
+        If Me.TestMailAdr = "" Then Exit Sub
 
         ' The test runs on a worker thread while this loop pumps messages with DoEvents. The
         ' controls stay disabled until the thread ends.
@@ -903,9 +907,7 @@ NextAddress:
     Private TestMailAdr As String
 
     Private Sub ThreadMailTest()
-        Dim mailAdr As String = InputBox(My.Resources.FormMail_Res.Res_MailTestAdrMsg _
-                                         , My.Resources.FormMail_Res.Res_MailTestAdrTitle _
-                                         , TestMailAdr)
+        Dim mailAdr As String = TestMailAdr
         If mailAdr = "" Then Exit Sub
         mailAdr = ":TESTMAIL """ + mailAdr + """"
 
@@ -917,7 +919,7 @@ NextAddress:
         Dim wInfo As String = ""
         Dim wData As String = Nothing
 
-        Application.UseWaitCursor = True
+        Me.Invoke(New MethodInvoker(Sub() Application.UseWaitCursor = True))
 
         Dim WaitResult As Integer
 
@@ -930,7 +932,7 @@ NextAddress:
         WaitResult = Me.ComModule.GetAsciiCommand(CommObject _
           , mailAdr, wData, 0, 92000, 0, True)
 
-        Application.UseWaitCursor = False
+        Me.Invoke(New MethodInvoker(Sub() Application.UseWaitCursor = False))
 
         Call Me.ComModule.CloseComm(CommObject)
         ' Only the reply text is replaced in simulation. A WaitResult other than 1 still reports
@@ -940,12 +942,12 @@ NextAddress:
         End If
         ' 1 is the only status treated as a completed exchange.
         If WaitResult <> 1 Then
-            ModuleSystem.AppMsgBox(CommDriver.GetCommStatusMessage(WaitResult), MsgBoxStyle.Exclamation)
+            Me.Invoke(New MethodInvoker(Sub() ModuleSystem.AppMsgBox(CommDriver.GetCommStatusMessage(WaitResult), MsgBoxStyle.Exclamation)))
             Exit Sub
         End If
 
         If wData = "SERVER_ACCESS_OK" Then
-            ModuleSystem.AppMsgBox(My.Resources.FormMail_Res.Res_SERVER_ACCESS_OK, MsgBoxStyle.OkOnly)
+            Me.Invoke(New MethodInvoker(Sub() ModuleSystem.AppMsgBox(My.Resources.FormMail_Res.Res_SERVER_ACCESS_OK, MsgBoxStyle.OkOnly)))
             Exit Sub
         End If
 
@@ -975,7 +977,7 @@ NextAddress:
         If MailServerStatus <> "" Then
             wInfo = wInfo + vbCrLf + vbCrLf + MailServerStatus
         End If
-        ModuleSystem.AppMsgBox(wInfo, MsgBoxStyle.Exclamation)
+        Me.Invoke(New MethodInvoker(Sub() ModuleSystem.AppMsgBox(wInfo, MsgBoxStyle.Exclamation)))
 
     End Sub
 
