@@ -178,16 +178,19 @@ Partial Friend Class FormModuleListCombine
         Dim Fnum As Integer = FreeFile()
         ' Output mode replaces any earlier tree.ini.
         FileOpen(Fnum, path, OpenMode.Output)
-        ' 計測モジュールから書き込む
-        Dim commodules As Brilavel.SmartSite.MainObject.ClassComModule() = SystemManager.GetAllComModule
-        For lcnt As Integer = 0 To commodules.GetUpperBound(0)
-            ' Every com module is cast to Class235x, so the cast throws for any other type.
-            CType(commodules(lcnt), Brilavel.SmartSite.MainObject.Class235x).WriteVB6File(s_path)
-            ' The tree entry is built from ComID minus one in two digits. For example, ComID 1
-            ' gives "pc_","wir1100" and ComID 12 gives "pc_","wir1111".
-            PrintLine(Fnum, """pc_"",""wir11" & (commodules(lcnt).ComID - 1).ToString("00") & """")
-        Next lcnt
-        FileClose(Fnum)
+        Try
+            ' 計測モジュールから書き込む
+            Dim commodules As Brilavel.SmartSite.MainObject.ClassComModule() = SystemManager.GetAllComModule
+            For lcnt As Integer = 0 To commodules.GetUpperBound(0)
+                ' Every com module is cast to Class235x, so the cast throws for any other type.
+                CType(commodules(lcnt), Brilavel.SmartSite.MainObject.Class235x).WriteVB6File(s_path)
+                ' The tree entry is built from ComID minus one in two digits. For example, ComID 1
+                ' gives "pc_","wir1100" and ComID 12 gives "pc_","wir1111".
+                PrintLine(Fnum, """pc_"",""wir11" & (commodules(lcnt).ComID - 1).ToString("00") & """")
+            Next lcnt
+        Finally
+            FileClose(Fnum)
+        End Try
         Try
             ' A failure to write the version marker is ignored and does not stop the export.
             My.Computer.FileSystem.WriteAllText(s_path + "\ver002.ver", "Ver002.ver", False)
