@@ -126,6 +126,13 @@ Friend Class FormMonitorList
                     row.Visible = (MeasMember.Parent.MonitorFormCount > 0) And MeasMember.Enabled
                 ElseIf AllAlarm.Checked Then
                     row.Visible = MeasMember.AlarmEnabled
+                ElseIf All2331.Checked Then
+                    If MeasMember.Parent.ModuleType <> MODULE_2331 Then
+                        row.Visible = False
+                    Else
+                        Dim Class2331 As Class2331 = CType(MeasMember.Parent, Class2331)
+                        row.Visible = (MeasMember.MeasMemberIndex = Class2331.GetMemberIndex_P(Class2331.Wiring)(0))
+                    End If
                 End If
                 row.Tag = MeasMember
                 RowHashTable.Add(MeasMember, row)
