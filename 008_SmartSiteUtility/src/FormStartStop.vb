@@ -244,6 +244,7 @@ Friend Class FormStartStop
                     'アラーム履歴が追加されていないバージョンの場合の容量確認
                     Dim IN1DaySize_B As UInt64 = cm.CalsSettingFileSize
                     Dim Day As Integer
+                    Dim TotalError As Boolean = False
                     Try
                         ' Any failure in the capacity calculation or the CInt conversion yields 0
                         ' days, which then counts as a shortfall below.
@@ -278,6 +279,7 @@ Friend Class FormStartStop
 
                         If Day < 2 Then
                             Ret.CFTotalError = True
+                            TotalError = True
                         End If
                     Else
                         item.ForeColor = System.Drawing.Color.Black
@@ -289,9 +291,9 @@ Friend Class FormStartStop
                     Else
                         State = My.Resources.FormStartStop_Res.Res_RecStateStopping
                     End If
-                    ' Ret accumulates over all modules in the loop. Once an earlier module has set
-                    ' CFTotalError, this row also gets the suffix.
-                    If Ret.CFTotalError Then
+                    ' Ret accumulates over all modules in the loop. Only a module whose own card
+                    ' fails the total-capacity check gets the suffix.
+                    If TotalError Then
                         State &= My.Resources.FormStartStop_Res.Res_RecCFError1
                     End If
                     item.SubItems.Add(State)
@@ -758,7 +760,7 @@ Friend Class FormStartStop
     End Sub
 
     Private Sub Recv2354Status_Completed2(ByVal sender As ClassThreadRecv2354Status, ByVal CommStatus As Integer, ByVal SuccessList As List(Of Class2354))
-        RemoveHandler sender.RecvCompleted, AddressOf Recv2354Status_Completed
+        RemoveHandler sender.RecvCompleted, AddressOf Recv2354Status_Completed2
 
         '一覧クリア
         List2354Status.Items.Clear()
@@ -893,6 +895,11 @@ Friend Class FormStartStop
     End Sub
     Private Sub RecordStopCompleted(ByVal sender As ClassRecordManager, ByVal fResult As Boolean)
         RemoveHandler sender.RecordStartStopCompleted, AddressOf RecordStopCompleted
+
+        If Not fResult Then
+            ModuleFormTool.ControlEnabled(Me, True, EnabledBackup)
+            Return
+        End If
 
         '完了メッセージを表示
         MsgBox(My.Resources.FormStartStop_Res.Res_RecordStop)
