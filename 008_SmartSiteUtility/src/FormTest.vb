@@ -235,7 +235,7 @@ Friend Class FormTest
             Dim Module2300 As ClassMeasModule
             TabControl1.Enabled = False
             For Each Module2300 In Me.MeasModule
-                If Not SysDefine.Is2300MeasModule(Module2300.ModuleType) Then Exit For
+                If Not SysDefine.Is2300MeasModule(Module2300.ModuleType) Then Continue For
                 Dim Setting As New Module2300MeasModule.ClassAlarmCollectSetting
                 ' A fresh setting object replaces the module's existing one. Every field other
                 ' than CollectedAlarmNo takes its default.
