@@ -114,6 +114,7 @@ Friend Class FormTimeAdjust
         For Each o As Control In Me.Controls
             o.Enabled = True
         Next
+        SetTimeEnabled()
         Application.UseWaitCursor = False
         DoTimeAdjust = False
     End Sub
