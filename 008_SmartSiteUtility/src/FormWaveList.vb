@@ -290,7 +290,7 @@ Friend Class FormWaveList
         Dim mF As New Rectangle(Me.Location, Me.Size)
         Dim r As Rectangle = Rectangle.Union(mW, mF)
         If Not mW.Equals(r) Then
-            Me.Location = New Point((mW.Width - Me.Width) \ 2, (mW.Height - Me.Height) \ 2)
+            Me.Location = New Point(mW.X + (mW.Width - Me.Width) \ 2, mW.Y + (mW.Height - Me.Height) \ 2)
         End If
 
         Me.Visible = True
@@ -723,7 +723,9 @@ Friend Class FormWaveList
         Dim c As ClassRelationData = TableDataToAlarmData(r)
         If c Is Nothing Then Exit Sub
         Dim m As Class2321 = CType(c.AlarmData.AlarmModule, Class2321)
-        Dim wvFile As String = Me.AlarmManager.GetWaveFileName(c.AlarmData, True)(0)
+        Dim wvFiles As List(Of String) = Me.AlarmManager.GetWaveFileName(c.AlarmData, True)
+        If wvFiles Is Nothing OrElse wvFiles.Count < 1 Then Exit Sub
+        Dim wvFile As String = wvFiles(0)
         If wvFile Is Nothing Then Exit Sub
         Dim bin2321 As Class2321ReadData = Class2321WvData.ReadWvData(wvFile)
         If bin2321 Is Nothing Then Exit Sub
@@ -831,8 +833,11 @@ Friend Class FormWaveList
                             Exit Sub
                         End If
                         ' Only the first wave file of each alarm is opened here.
-                        FileName(i) = Me.AlarmManager.GetWaveFileName(c.AlarmData, True).Item(0)
-                        i = i + 1
+                        Dim wvFiles As List(Of String) = Me.AlarmManager.GetWaveFileName(c.AlarmData, True)
+                        If wvFiles IsNot Nothing AndAlso wvFiles.Count > 0 Then
+                            FileName(i) = wvFiles.Item(0)
+                            i = i + 1
+                        End If
                     End If
                 Next
                 Me.DispWave(FileName)
