@@ -457,7 +457,7 @@ Module SysMain
 				lang = "en-US"
 		End Select
 
-		If lang = "jp-JP" Then
+		If lang = "ja-JP" Then
 			System.Threading.Thread.CurrentThread.CurrentCulture = New System.Globalization.CultureInfo(lang)
 		Else
 			System.Threading.Thread.CurrentThread.CurrentCulture = New System.Globalization.CultureInfo(Settings.Default.DefaultLanguage)
