@@ -564,6 +564,7 @@ L0:
                 Exit Sub
             End If
             Do Until sr.EndOfStream
+                Try
                 Dim AlarmBuffer As New List(Of String)(ReadLine(sr))
                 Dim Date_ As DateTime = CDate(AlarmBuffer(0))
                 Dim AlarmItem As New ClassAlarmDataItem
@@ -619,6 +620,9 @@ L0:
                 If Index < 0 Then
                     RecModule.AlarmList.Insert(-(Index + 1), data)
                 End If
+                Catch
+                    ClassLog.OutLog(AlarmFileName & " has a line that could not be read.", 900)
+                End Try
             Loop
         Catch ex As Exception
         Finally
