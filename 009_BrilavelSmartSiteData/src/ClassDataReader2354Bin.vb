@@ -986,7 +986,7 @@ Public Class ClassDataReader2354Bin
                     ' file is not tried again until ClearData empties ReadDateList. Not
                     ' posDate turns the negative BinarySearch result into the insertion index,
                     ' which keeps the list sorted for later searches.
-                    RecModule.ReadDateList.Insert(Not posDate, d)
+                    If ReadMode <> IDataReader.idrReadMode.The0HourIsPrevDay OrElse d < StopDate Then RecModule.ReadDateList.Insert(Not posDate, d)
 
                     ' This gives the position of this step in the whole job, counted down from
                     ' the end so that the event receives an ascending number. Example:
@@ -1749,7 +1749,7 @@ Public Class ClassDataReader2354Bin
                                 If BinInfo.ClassID = CLASSID_VARIABLE_DATA Then
                                     If SearchStopTime2343(br, BinInfo.MeasEndTime2300, BinInfo.RecordCount) = False Then
                                         rtn = READ_INFO_ERROR.ERR_ANY
-                                        Exit Try
+                                        Return rtn
                                     End If
                                 End If
                             End With
