@@ -255,6 +255,8 @@ Exit_:
         Dim RecCount As Integer
         Dim i As Integer
 
+        Try
+
         sr.ReadLine()                                       ' 1行目はFORM 
 
         t = Split(sr.ReadLine, ",")                         ' 2行目はSERIAL 
@@ -350,6 +352,7 @@ Exit_:
         If ReadCsvAndChooseMember(Buf, Frm, FieldCount, RecCount, MemberList, DateList) = False Then
             ErrMsg = "Data Read Error!"
             MemberList = Nothing
+            GoTo Exit_
         End If
 
         i = 0
@@ -382,6 +385,11 @@ re:     For i = i To MemberList.Count - 1   'Nothing を排除する
             n.RecMember.SetRecStartDate(FirstDate)
             n.RecMember.SetComment(GetDispComment(n.RecMember, fCircuitN)) 'DropBoxの日本語を変換する
         Next
+
+        Catch ex As Exception
+            MemberList = Nothing
+            ErrMsg = ex.Message
+        End Try
 
 Exit_:
         sr.Close()
@@ -499,6 +507,9 @@ Exit_:
             ' header remnants, use no slot.
             If Chk = MemberLen Then
                 DateList(Count) = GetDate(Buf, PosArray(0), PosArray(1))
+                If DateList(Count) = Date.MinValue Then
+                    Continue Do
+                End If
 
                 For i As Integer = 0 To MemberList.Count - 1    'Member.length = data.length + 4
                     If MemberList(i) IsNot Nothing Then
