@@ -590,7 +590,7 @@ NextFile:
             End If
         Next
 
-        WriteHrp2File(Hrp2FileName, ModuleList)
+        If Not WriteHrp2File(Hrp2FileName, ModuleList) Then Return False
 
         Dim OK As Boolean = True
 
@@ -660,7 +660,7 @@ NextFile:
                          .ModuleID.ToString, _
                          .ModuleType.ToString, _
                          .RecMemberCount.ToString, _
-                         .Comment, _
+                         """" & Convert.ToString(.Comment).Replace("""", """""") & """", _
                          .RecordID.ToString, _
                       .RecStartDate.Year.ToString("0000") + "-" + _
                       .RecStartDate.Month.ToString("00") + "-" + _
@@ -793,7 +793,7 @@ NextFile:
                 ChangeReaderModeForSave(dr)
         Dim sccs As Boolean = True
 
-        Dim ReadFileDate As DateTime = RecModule.FileOldestDate
+        Dim ReadFileDate As DateTime = RecModule.FileOldestDate.Date
 
         Do While ReadFileDate <= RecModule.FileNewestDate
             dr.ClearData()
