@@ -23,9 +23,9 @@ Public Class ClassDispSetting
     Public Function SaveDispSetting(folderPath As String) As Boolean
         ' Nothing is written when any of the three lists is empty.
         If CHComment.Count = 0 OrElse DgtNum.Count = 0 OrElse DgtExpIndex.Count = 0 Then
-            Exit Function
+            Return False
         End If
-        ObjectSerialize(GetSettingFileName(folderPath, ComID, ModuleID), Me, False)
+        Return ObjectSerialize(GetSettingFileName(folderPath, ComID, ModuleID), Me, False)
     End Function
 
     ''' <summary>
