@@ -138,7 +138,7 @@ Public Class ClassGraphData
             ' Times are now offsets from tick 0, so the display start moves to tick 0 as well.
             _dispStartDate = New DateTime(0)
 
-        ElseIf IsRelativeMode = True Then
+        ElseIf IsRelativeMode = True AndAlso ScheduleDate IsNot Nothing Then
             For i As Integer = 0 To MeasCHList.Count - 1
                 Call Me.ToRelativeTime_WithoutSuspend(MeasCHList.Item(i), ScheduleDate)
             Next
