@@ -97,7 +97,7 @@ Public Class ClassHrpFile
         'read record module info
         For i As Integer = 1 To CInt(CellBufa(2)) 'Member Count of Record Module
             strbuf = LineInput(filenum)
-            CellBufa = Split(strbuf, ",")
+            CellBufa = SplitHrpLine(strbuf)
             Dim minfo As New ClassModuleInfo
             With minfo
                 .ComID = CInt(CellBufa(Hrp_Ver2.comID))
@@ -128,7 +128,7 @@ Public Class ClassHrpFile
             LineInput(filenum) '一行目は読み込み済み
             Do While Not EOF(filenum)
                 strbuf = LineInput(filenum)
-                CellBufa = Split(strbuf, ",")
+                CellBufa = SplitHrpLine(strbuf)
                 Dim minfo As New ClassModuleInfo
                 With minfo
                     .ComID = CInt(CellBufa(Hrp_Ver2.comID))
@@ -157,6 +157,28 @@ ErrorHandler:
         FileClose(filenum)
         InfoList.Clear()
         Return False
+    End Function
+
+    ''' <summary>
+    ''' Splits a unit row on commas that are outside double quotes; quotes are kept in the cells.
+    ''' </summary>
+    Friend Shared Function SplitHrpLine(line As String) As String()
+        Dim cells As New List(Of String)
+        Dim sb As New System.Text.StringBuilder
+        Dim inQuote As Boolean = False
+        For Each c As Char In line
+            If c = """"c Then
+                inQuote = Not inQuote
+            End If
+            If c = ","c AndAlso Not inQuote Then
+                cells.Add(sb.ToString())
+                sb.Clear()
+            Else
+                sb.Append(c)
+            End If
+        Next
+        cells.Add(sb.ToString())
+        Return cells.ToArray()
     End Function
 
     ''' <summary>
