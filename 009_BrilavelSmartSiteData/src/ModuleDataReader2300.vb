@@ -205,7 +205,7 @@ out2:
                     Else
                         For Each Member1 In MList
                             For k As Integer = 0 To Alarm1.AlarmItem.MemberID.Count - 1
-                                If Alarm1.AlarmItem.MemberID(k) = Member1.MemberID Then
+                                If Member1.Parent Is Module1 AndAlso Alarm1.AlarmItem.MemberID(k) = Member1.MemberID Then
                                     fShow = True
                                     GoTo out1
                                 End If
