@@ -150,6 +150,8 @@ Public Class Class2300MemoryBlockParser
                 ElseIf ClassID = 1 Then
                     ' The count passed on still includes the type byte already read.
                     ReadOneBlockAlarm(c, br, AlarmFileNo)
+                Else
+                    br.BaseStream.Seek(c - 1, SeekOrigin.Current)
                 End If
             Loop
         Catch ex As Exception
