@@ -137,13 +137,12 @@ Public Class Class230x
             Try
                 Dim sv As StructSave230x = CType(o, StructSave230x)
                 If sv.Identity IsNot Nothing Then Identity = sv.Identity
+                ' Exactly two channels are required. Any other count is treated as a corrupt file.
+                If sv.Record Is Nothing OrElse sv.LowPower Is Nothing _
+                    OrElse sv.MemberSetting Is Nothing OrElse sv.MemberSetting.GetUpperBound(0) <> 1 Then GoTo LoadError
                 Me.LowPower = sv.LowPower
                 Me.Record = sv.Record
                 Me.MeasMemberSetting = sv.MemberSetting
-
-                ' Exactly two channels are required. Any other count is treated as a corrupt file.
-                If Me.Record Is Nothing OrElse Me.LowPower Is Nothing _
-                    OrElse Me.MeasMemberSetting Is Nothing OrElse Me.MeasMemberSetting.GetUpperBound(0) <> 1 Then GoTo LoadError
                 ' The filter flag follows the current module version, not the value saved in the
                 ' file.
                 SetMeasMemberSettingDependentUponVersion(MeasMemberSetting)
