@@ -32,7 +32,7 @@ Public Class Class2321FileMap
 
     Private Structure SECURITY_ATTRIBUTES
         Dim nLength As Integer
-        Dim lpSecurityDescriptor As Integer
+        Dim lpSecurityDescriptor As IntPtr
         Dim blnheritHandle As Integer
     End Structure
 
@@ -100,7 +100,7 @@ Public Class Class2321FileMap
             ' No security descriptor means default security, and the handle is not inherited.
             ' nLength must hold the structure size.
             mAttr.blnheritHandle = 0
-            mAttr.lpSecurityDescriptor = 0
+            mAttr.lpSecurityDescriptor = IntPtr.Zero
             mAttr.nLength = Marshal.SizeOf(mAttr)
 
             Try
@@ -117,6 +117,7 @@ Public Class Class2321FileMap
             lpFileMap = MapViewOfFile(hFileMap, FILE_MAP_ALL_ACCESS, 0, 0, 0)
             If lpFileMap.Equals(System.IntPtr.Zero) Then
                 CloseHandle(hFileMap)
+                hFileMap = 0
                 GoTo END_SUB
             End If
 
