@@ -450,9 +450,9 @@ Public Class Class2321WvData
                 End If
             Case 2
                 If cn = 2 Then
-                    ret = My.Resources.Res_Class2321.Res_AreaHiValComment
-                ElseIf cn = 3 Then
                     ret = My.Resources.Res_Class2321.Res_AreaLoValComment
+                ElseIf cn = 3 Then
+                    ret = My.Resources.Res_Class2321.Res_AreaHiValComment
                 End If
         End Select
         Return ret
