@@ -721,6 +721,7 @@ Error_Exit:
         P2300.Ct = CShort(Pc.Ct)
         P2300.Vt = CShort(Pc.Vt)
         P2300.moni_mode = CByte(Pc.moni_mode)
+        If Pc.TokuP1P2P3 Then P2300.Toku = 1
 
         'とりあえず全ての内部アラームをOff
         P2300.alarm_mode = 0
