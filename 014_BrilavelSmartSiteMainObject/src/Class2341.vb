@@ -42,12 +42,13 @@ Public Class Class2341 : Inherits Class2300MeasModule
             Dim Record2300 As New H2300.Class2300Record
             ' If the raw file cannot be read, the default settings built above are kept.
             If DLLDeclare.ReadStructFromDLL(SettingFilePath, Parent.ComID, Me.ModuleID, Record2300, Io2300, In2300) = True Then
+                Me.MeasMemberSetting = CreateMeasMemberSetting(Io2300.OperatingTimeMode)
                 ToPCSetting(Io2300, In2300, Setting2341, Me.MeasMemberSetting)
                 ToPCRecord(Record2300, Record)
                 Dim arrCH() As DLLDeclare.CHSettingType = DLLDeclare.ReadVB6PCSettingFile(SettingFilePath, Parent.ComID, Me.ModuleID)
                 If arrCH IsNot Nothing Then
-                    For ich = 0 To MeasMemberSetting.GetUpperBound(0)
-                        ' arrCH must have at least as many entries as MeasMemberSetting.
+                    For ich = 0 To In2300.GetUpperBound(0)
+                        ' arrCH must have at least as many entries as In2300.
                         DLLDeclare.ToClassMeasMemberSetting(MeasMemberSetting(ich), arrCH(ich))
                         If MeasMemberSetting(ich).Enabled Then
                             ' Enabled channels always get their integration alarm turned on.
