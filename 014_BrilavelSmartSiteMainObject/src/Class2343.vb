@@ -56,14 +56,11 @@ Public Class Class2343
 		Dim i As Integer, l As Integer
 		Dim Count As Integer
 		Dim Position As Integer, PosCount As Integer
-		Dim fl As Integer
-
-		fl = FreeFile()
 		Dim fn As String = SettingPath & "\RS" & ComID.ToString("0000") & "_" & ModID.ToString("0000") & ".csv"
 		If System.IO.File.Exists(fn) Then
 			Try
 				'csvファイルを開く
-				Dim objReader As New Microsoft.VisualBasic.FileIO.TextFieldParser( _
+				Using objReader As New Microsoft.VisualBasic.FileIO.TextFieldParser( _
 					fn, System.Text.Encoding.GetEncoding("Shift_jis"))
 
 				objReader.SetDelimiters(",")
@@ -88,7 +85,7 @@ Public Class Class2343
 							Select Case Setting2343.Model_Type
 								Case Module2343.enModelType.Melsec
 									'メルセックモード
-									.SettingMelsec.AgencyCode = CInt(Mid(Datas(0), 1, 2))
+									.SettingMelsec.AgencyCode = Convert.ToInt32(Mid(Datas(0), 1, 2), 16)
 									.SettingMelsec.PCCode = Mid(Datas(0), 3, 2)
 									' The first field minus 10 characters gives the device part. A
 									' length under 6 is a read command, 6 or more a write; for
@@ -111,13 +108,13 @@ Public Class Class2343
 											If DevString.Length = 1 Then
 												Command.DeviceCode = Mid(Datas(0), 9, 4)
 											Else
-												Command.DeviceCode = Mid(Datas(0), 9, 3)
+												Command.DeviceCode = Mid(Datas(0), 10, 3)
 											End If
 										Else
 											If DevString.Length = 1 Then
 												Command.DeviceCode = Mid(Datas(0), 9, 6)
 											Else
-												Command.DeviceCode = Mid(Datas(0), 9, 5)
+												Command.DeviceCode = Mid(Datas(0), 10, 5)
 											End If
 										End If
 										' LONG becomes DWORD, and BCD takes its digit count from
@@ -149,13 +146,13 @@ Public Class Class2343
 											If DevString.Length = 1 Then
 												Write.DeviceCode = Mid(Datas(0), 9, 4)
 											Else
-												Write.DeviceCode = Mid(Datas(0), 9, 3)
+												Write.DeviceCode = Mid(Datas(0), 10, 3)
 											End If
 										Else
 											If DevString.Length = 1 Then
 												Write.DeviceCode = Mid(Datas(0), 9, 6)
 											Else
-												Write.DeviceCode = Mid(Datas(0), 9, 5)
+												Write.DeviceCode = Mid(Datas(0), 10, 5)
 											End If
 										End If
 										Write.CharLength = Convert.ToInt32(Mid(Datas(0), 4 + 4 + .SettingMelsec.DeviceFigure + 1, 2), 16)
@@ -215,7 +212,7 @@ Public Class Class2343
 						End If
 					End With
 				End While
-				FileClose(fl)
+				End Using
 			Catch ex As Exception    '例外が発生した時
 				' On an exception the message is shown and whatever was imported so far stays in
 				' Setting2343.
@@ -802,7 +799,7 @@ ERR_RETURN:
 										Dim addr As Byte = Bytes(iDataIndex + L(i).ReadPosition + 3)
 										Dim mask As Byte = Convert.ToByte(Convert.ToInt32(L(i).BitPosition, 16))
 										addr = addr And mask
-										While (mask And &H1) = 0
+										While mask <> 0 AndAlso (mask And &H1) = 0
 											mask = CByte(mask \ 2)
 											addr = CByte(addr \ 2)
 										End While
@@ -992,7 +989,7 @@ ERR_RETURN:
 		Try
 			With rs2
 				' CByte and CShort throw on out-of-range values. The exception is logged at 906
-				' and rs2 is returned partly filled.
+				' and rs2 is returned with an empty command list.
 				.Interval = CByte(Pc.Comm.Interval)
 				.CommandWait = CShort(Pc.Comm.CommandWait)
 				If Pc.Model_Type = Module2343.enModelType.Other Then
@@ -1021,6 +1018,7 @@ ERR_RETURN:
 			End With
 		Catch ex As Exception
 			ModuleSystem.ClassLog.OutLog("Class2343 To2300RsLink2: " & ex.Message, 900)
+			rs2.CommandList = New Byte() {}
 		End Try
 		Return rs2
 	End Function
@@ -1061,7 +1059,7 @@ ERR_RETURN:
 			Dim pos As Integer = 0
 			For Each s As String In Data
 				blank = sjisEnc.GetBytes(Trim(s))
-				If pos + blank.Length > MaxLength Then
+				If pos + 1 + blank.Length > MaxLength Then
 					ReDim CommandList(-1)
 					Return CommandList
 				End If
@@ -1085,6 +1083,10 @@ ERR_RETURN:
 		For i As Integer = 0 To l.Count - 1
 			' Nothing or empty entries are skipped and produce no length byte.
 			If l(i) Is Nothing OrElse l(i).Length = 0 Then Continue For
+			If pos + 1 + l(i).Length > MaxLength Then
+				ReDim CommandList(-1)
+				Return CommandList
+			End If
 			CommandList(pos) = CByte(l(i).Length)
 			pos += 1
 			For j As Integer = 0 To l(i).GetUpperBound(0)
@@ -1149,7 +1151,7 @@ ERR_RETURN:
 				Dim C As Module2343.ClassSetting2343.Class2343_Write = CType(tmp, Module2343.ClassSetting2343.Class2343_Write)
 				blank = MakeMelWCommandString(C, PC)
 			End If
-			If Pos + blank.Length > 700 Then
+			If Pos + 1 + blank.Length > 700 Then
 				ReDim CommandList(-1)
 				Return CommandList
 			End If
