@@ -159,6 +159,7 @@ Friend Class Class2354BinFile
                             .dummy = br.ReadBytes(BIN_DUMMY_BYTE)
 
                         End With
+                        ErrorNo = READ_INFO_ERROR.SUCCESS
 
                         'ClassIDが2343の場合は、測定終了時間をサーチする
                         If Me.BinInfo.ClassID = 115 Then
@@ -175,7 +176,6 @@ Friend Class Class2354BinFile
                     End Try
                 End Using
             End Using
-            ErrorNo = READ_INFO_ERROR.SUCCESS
         Catch exp As Exception
         End Try
         If ErrorNo <> READ_INFO_ERROR.SUCCESS Then
