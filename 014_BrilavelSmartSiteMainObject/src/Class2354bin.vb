@@ -41,7 +41,7 @@ Public Class Class2354bin
 
     Public ReadOnly Property ResultMessage As Boolean
         Get
-            Return Result_Msg
+            Return Result_Msg <> ""
         End Get
     End Property
     Private Function ReadModuleConfigFromIniFile(cModuleConfig As classMSetting) As Boolean
@@ -145,6 +145,7 @@ Public Class Class2354bin
 
                     ReDim ModuleSetting(minfo.Length - 1)
                     For i As Integer = 0 To minfo.Length - 1
+                        If minfo(i) Is Nothing Then GoTo EndSub
                         Dim cConfig As New classMSetting
                         cConfig.CommID = minfo(i).ComID
                         cConfig.ModuleID = minfo(i).ModuleID
@@ -238,6 +239,9 @@ EndSub:
             End If
 
             iTime += a_intAlramChkCycle
+            If iTime > EndTime AndAlso H2300.ToDate(iTime).Date = H2300.ToDate(EndTime).Date Then
+                iTime = EndTime
+            End If
 
         End While
         Return bResult
@@ -283,6 +287,9 @@ EndSub:
         End If
 
         For i As Integer = 0 To minfo.Length - 1
+            If minfo(i) Is Nothing Then
+                Return False
+            End If
             With minfo(i)
                 ' Every module gets the same StartDate, taken from the recorded start time.
                 .StartDate = H2300.ToDate(CFSetting.StartTime2300)
