@@ -423,9 +423,9 @@ Partial Public Class Class235x
 
         SystemManager.DeleteDriverManager()
 
-        ' CInt(True) is -1 in Visual Basic, so handlers get -1 on success and 0 on failure here.
+        ' Handlers get 1 on success and 0 on failure here.
         ' ThreadSendSettingNormal reports 1 for success.
-        ModuleSystem.ExecMainThread(New ModuleSystem.Delegate_ArgumentIsInteger(AddressOf RaiseEventSendSettingCompleted), CInt(Me.SendResult), True)
+        ModuleSystem.ExecMainThread(New ModuleSystem.Delegate_ArgumentIsInteger(AddressOf RaiseEventSendSettingCompleted), If(Me.SendResult, 1, 0), True)
     End Sub
 
     Private Sub DispSendError(ByVal ModObj As Object, ByVal ComStatus As Integer)
