@@ -543,7 +543,10 @@ Partial Public Class Class235x
         Dim r As EnumCollectionResult = EnumCollectionResult.NoComm
         Do
             '\“¯ŠúPŒÛ”Û
-            If RecordManager.IsCancel Then Exit Do
+            If RecordManager.IsCancel Then
+                r = EnumCollectionResult.Cancel
+                Exit Do
+            End If
 
             '// ‰‰ŽZ
             Dim MinTime As Integer = Integer.MaxValue
@@ -688,6 +691,11 @@ Partial Public Class Class235x
                 End While
                 Wc = Nothing
                 Continue For
+            End If
+
+            If rr <> 1 Then
+                r = IIf(RecordManager.IsCancel, EnumCollectionResult.Cancel, EnumCollectionResult.ErrorHappend)
+                GoTo DisposeBuffer
             End If
 
             If BufferList.Count = 0 Then
