@@ -82,9 +82,6 @@ Partial Public Class Class235x
     End Function
 
     Function WaveCollection(ByVal CollectList As List(Of ClassWaveCollectModule), Optional ByVal _f_raiseEvent As Boolean = False) As Boolean
-        ' The flag is stored before the busy check, so a refused call still changes whether a
-        ' running collection raises WaveCollected.
-        fRaiseEvent = _f_raiseEvent
 
         ' With no list, at least one wave module must exist, and ThreadCollect builds the list
         ' later. An empty module array skips the loop and returns False.
@@ -108,6 +105,7 @@ Partial Public Class Class235x
             If Not SystemManager.StartWaveCollect(Me) Then Return False
 
             WaveCollectObj = New ClassWaveCollect(Me, CollectList)
+            fRaiseEvent = _f_raiseEvent
         End SyncLock
 
         ' The handler is attached before Start so an early completion is not missed.
@@ -232,14 +230,13 @@ CommClose:
 
         'WaveCollectEnableがTrueの場合、指定のタイムアウトになるまで制御を戻さない
         If ComModule.fWaveCollectEnable Then
-            ' Holds the caller until 2 seconds after LastTime. Each pass sleeps as long as has
-            ' already elapsed: 0.5 s elapsed sleeps 500 ms, then 1.0 s sleeps 1000 ms, and the
-            ' loop ends at 2.0 s. A negative span, as after the clock is set back, ends the wait
-            ' at once.
+            ' Holds the caller until 2 seconds after LastTime. Each pass sleeps for the time
+            ' remaining: 0.5 s elapsed sleeps 1500 ms, and the loop ends at 2.0 s. A negative
+            ' span, as after the clock is set back, ends the wait at once.
             While True
                 Dim tspan As TimeSpan = Now - LastTime
                 If tspan.TotalSeconds >= 2.0 OrElse tspan.TotalSeconds < 0 Then Exit While
-                Threading.Thread.Sleep(CInt(tspan.TotalSeconds * 1000))
+                Threading.Thread.Sleep(CInt((2.0 - tspan.TotalSeconds) * 1000))
             End While
         End If
 
@@ -387,6 +384,7 @@ CommClose:
                         Input(mailFileNum, .MailText)       'メール本文
                         ' MailAdr's bound sets how many address fields are read. Only non-empty
                         ' ones are added.
+                        .MailAdrList.Clear()
                         For i As Integer = 0 To UBound(.MailAdr)
                             Input(mailFileNum, wk)         'メールアドレス
                             If Not ModuleString.IsNullOrEmpty(wk) Then .MailAdrList.Add(wk)
