@@ -101,11 +101,13 @@ Partial Public Class Class235x
         '子機を登録する
         Dim i As Integer
         ' Slot i holds the type for module ID i + 1, and -1 marks an empty slot.
-        For i = 0 To ModuleIDList.GetUpperBound(0)
-            If Not ModuleIDList(i) = -1 Then
-                AddMeasModule(ModuleIDList(i), i + 1, False)
-            End If
-        Next
+        If ModuleIDList IsNot Nothing Then
+            For i = 0 To ModuleIDList.GetUpperBound(0)
+                If Not ModuleIDList(i) = -1 Then
+                    AddMeasModule(ModuleIDList(i), i + 1, False)
+                End If
+            Next
+        End If
 
         'ドライバマネージャに登録する
         If Not SystemManager.InMapEditor Then
