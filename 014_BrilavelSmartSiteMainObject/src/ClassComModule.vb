@@ -305,7 +305,7 @@ Public MustInherit Class ClassComModule
         OpenMonitor()
     End Sub
     Public Sub SendMonitor(Optional ByVal fRoundFirst As Boolean = False) 'ModuleManagerのタイマー割り込み時毎にコール
-        Send(Hcom, MakeMonitorCommand(False))
+        Send(Hcom, MakeMonitorCommand(fRoundFirst))
     End Sub
     Private Sub HandlerMonitorCompleted(ByVal sender As Object, ByVal Args As Object, ByVal CommStatus As Integer)
         ' The subclass analyses the reply first, so the callback receives its end-of-round result.
