@@ -71,6 +71,9 @@ Public Class ClassExternalApp
         If hProcess.CloseMainWindow = False Then
             '失敗の場合は、プロセスを強制終了させる必要がある
             hProcess.Kill()
+        Else
+            '成功の場合は、アプリケーションの終了を待つ
+            hProcess.WaitForExit()
         End If
 
         CloseProcess()
@@ -103,12 +106,11 @@ Public Class ClassExternalApp
 
     'アプリケーションが終了したときに呼び出される
     Private Sub hProcess_Exited(ByVal sender As Object, ByVal e As System.EventArgs) Handles hProcess.Exited
-        CloseProcess()
-
         'メインスレッドが動いているなら同期化
         ModuleSystem.ExecMainThread(AddressOf RaiseEventAppExited, False)
     End Sub
     Private Sub RaiseEventAppExited()
+        If hProcess IsNot Nothing AndAlso hProcess.HasExited Then CloseProcess()
         RaiseEvent ApplicationExited(Me)
     End Sub
 
