@@ -178,6 +178,7 @@ Public Class ClassFileMap
             lpFileMap = MapViewOfFile(hFileMap, FILE_MAP_ALL_ACCESS, 0, 0, 0)
             If lpFileMap = 0 Then
                 Call CloseHandle(hFileMap)
+                hFileMap = 0
                 GoTo Make_Exit
             Else
                 'mapping된 메모리를 0으로 Setting 함
