@@ -51,6 +51,7 @@ Public Class ClassFuncCheck
         ' Threads from an earlier run no longer match any slot here.
         CheckObj = Nothing
         ReDim CheckObj(A - 1)
+        Dim fStarted As Boolean = False
         For i As Integer = 0 To CheckObj.GetUpperBound(0)
             Dim ComModuleList() As ClassComModule = SystemManager.GetDriverManager.GetCommDriverComModuleList(i)
             If ComModuleList IsNot Nothing Then
@@ -61,16 +62,17 @@ Public Class ClassFuncCheck
                         If ExecList.IndexOf(ComModuleList(MI)) < 0 Then exlst.Remove(ComModuleList(MI))
                     Next
                 End If
-                ' A driver left with no modules gets no thread. If no driver gets one, True is
-                ' still returned and CheckCompleted is not raised.
+                ' A driver left with no modules gets no thread. If no driver gets one, False is
+                ' returned and CheckCompleted is not raised.
                 If exlst.Count > 0 Then
                     CheckObj(i) = New ClassThreadCheck(exlst.ToArray, fAdd, fDelete, fSamePC)
                     AddHandler CheckObj(i).CheckCompleted, AddressOf CheckObj_CheckCompleted
                     CheckObj(i).Start()
+                    fStarted = True
                 End If
             End If
         Next
-        Return True
+        Return fStarted
     End Function
 
     Private Class ClassThreadCheck
