@@ -145,14 +145,27 @@ Public Class ClassIntAlarmWatcher
         ' There is one slot per driver. A driver with no module list keeps a Nothing slot and
         ' gets no thread.
         ReDim CollectThreadObj(ComModuleCount - 1)
+        Dim fStarted As Boolean = False
         For i As Integer = 0 To CollectThreadObj.GetUpperBound(0)
             Dim ComModuleList() As ClassComModule = SystemManager.GetDriverManager.GetCommDriverComModuleList(i)
             If ComModuleList IsNot Nothing Then
                 CollectThreadObj(i) = New ClassThreadCollect(ComModuleList)
                 AddHandler CollectThreadObj(i).CollectCompleted, AddressOf CollectObj_CollectCompleted
                 CollectThreadObj(i).AlarmCollect(AddressOf IsCancel, Mon)
+                fStarted = True
             End If
         Next
+
+        ' With no thread started no completion will arrive, so the round ends here.
+        If fStarted = False Then
+            CollectThreadObj = Nothing
+            fDoCollect = False
+            SystemManager.CompletedAlarmCollect()
+            If fRequestStop Then
+                WatchStopped()
+            End If
+            Return False
+        End If
 
         If Mon Then
             CollectCount = 0
