@@ -45,7 +45,7 @@ Public Class ClassLogEx
             Dim tmpDate As Date = DateMask(Now)
             '日付変わり
             If tmpDate <> LogDate AndAlso LogList.Count > 0 Then
-                ObjectSerialize(GetFileName(tmpDate), LogList, False)
+                ObjectSerialize(GetFileName(LogDate), LogList, False)
                 LogList.Clear()
                 LogDate = tmpDate
             End If
@@ -426,6 +426,7 @@ Public Class ClassLoginUser
     Public Shared Function SetLoginUserSetting(ByVal l As List(Of ClassLoginUser)) As Boolean
         If l Is Nothing Then Return False
         Dim c As New List(Of ClassLoginUser)
+        Dim s As New List(Of ClassLoginUser)
         For Index As Integer = 0 To l.Count - 1
             If IsNullOrEmpty(l(Index).User) Then Return False
             Dim u As New ClassLoginUser
@@ -433,11 +434,14 @@ Public Class ClassLoginUser
             u.Password = l(Index).Password
             u.Mode = l(Index).Mode
             c.Add(u)
-            l(Index).User = ToBase64(l(Index).User)
-            l(Index).Password = ToBase64(l(Index).Password)
+            Dim e As New ClassLoginUser
+            e.User = ToBase64(u.User)
+            e.Password = ToBase64(u.Password)
+            e.Mode = u.Mode
+            s.Add(e)
         Next Index
         OutLog(c)
-        Return ObjectSerialize(Path.Combine(AppPathYen, USER_PASSWORD_FILE), l, False)
+        Return ObjectSerialize(Path.Combine(AppPathYen, USER_PASSWORD_FILE), s, False)
     End Function
     Private Shared Sub OutLog(ByVal After As List(Of ClassLoginUser))
         Dim Before As List(Of ClassLoginUser) = GetLoginUserSetting()
