@@ -14,6 +14,7 @@ Public Class ClassMeasMember
     Private MeasModule As ClassMeasModule
     Private MemberIndex As Integer                  'ユニット内でのメンバーインデックス(0,1,..)
     Private Setting As ModuleMeasMember.ClassMeasMemberSetting
+    Private MonitorSubUnit As String = ""                'SetMeasValue_Monitoringが単位の前に付けたSubUnit
     ''' <summary>
     ''' Starts out invalid per IsMeasValueValid until the first reading is stored.
     ''' </summary>
@@ -100,11 +101,11 @@ Public Class ClassMeasMember
 
 
     Private Function GetFullName() As String
-        Return String.Format("{0}#{1} #{2:D2} ({3} - {4})", ModuleHelper.GetModelName(Parent), ModuleHelper.GetSerialName(Parent), (MemberIndex + 1).ToString(), Me.Comment, Parent.ModuleComment)
+        Return String.Format("{0}#{1} #{2:D2} ({3} - {4})", ModuleHelper.GetModelName(Parent), ModuleHelper.GetSerialName(Parent), (MemberIndex + 1), Me.Comment, Parent.ModuleComment)
     End Function
     ''' <summary>fullnameの短い版(コメントを含まない)</summary>
     Private Function GetStringID() As String
-        Return String.Format("{0}#{1}#{2:D2}", ModuleHelper.GetModelName(Parent), ModuleHelper.GetSerialName(Parent), (MemberIndex + 1).ToString())
+        Return String.Format("{0}#{1}#{2:D2}", ModuleHelper.GetModelName(Parent), ModuleHelper.GetSerialName(Parent), (MemberIndex + 1))
     End Function
 
     ''' <summary>桁数</summary>
@@ -357,12 +358,16 @@ Public Class ClassMeasMember
         ' Overwrites the shared Setting.Disp on every call. Later Format calls and
         ' GetMemberSetting clones see the new digits and unit.
         Dim tmpUnitWithoutExp As String = Me.GetUnitWithoutExp(Setting.Disp.UnitWithoutExp, _DefaultUnitType)
+        ' The sub-unit the last reading put in front is taken off before this reading's is added.
+        If tmpUnitWithoutExp.StartsWith(MonitorSubUnit) Then tmpUnitWithoutExp = tmpUnitWithoutExp.Substring(MonitorSubUnit.Length)
 
         If String.IsNullOrWhiteSpace(_SubUnit) Then
             '単位のデフォルトはSubUnit設定値なし。
             Setting.Disp.UnitWithoutExp = tmpUnitWithoutExp
+            MonitorSubUnit = ""
         Else
             Setting.Disp.UnitWithoutExp = _SubUnit.Trim() & tmpUnitWithoutExp
+            MonitorSubUnit = _SubUnit.Trim()
         End If
 
         Try
