@@ -633,8 +633,8 @@ Partial Public MustInherit Class ClassMeasModule
                 "R" & Parent.ComID.ToString("0000") & "_" & ID.ToString("0000") & ".ini"
 
             If System.IO.File.Exists(path1) Then
+                Dim fno1 As Integer = FreeFile()
                 Try
-                    Dim fno1 As Integer = FreeFile()
                     FileOpen(fno1, path1, OpenMode.Input)
                     With CollectionSetting
                         Dim unusedInt As Integer
@@ -645,9 +645,10 @@ Partial Public MustInherit Class ClassMeasModule
                         Input(fno1, .IntervalSec)
                         Input(fno1, .Recording)
                     End With
-                    FileClose(fno1)
                 Catch ex As Exception
                     MessageBox.Show(ex.Message)
+                Finally
+                    FileClose(fno1)
                 End Try
 
                 'コレクション設定をINIファイルからプレコード設定ファイルに引き継ぐ
@@ -813,6 +814,9 @@ Partial Public MustInherit Class ClassMeasModule
         ' The folder names have a fixed width, so sorting by name also sorts them by time. The
         ' loop walks from the newest folder back. The first folder holding a matching file
         ' wins, and inside it the last file by name is used.
+        If Not System.IO.Directory.Exists(basePath) Then
+            Return DateTime.MinValue
+        End If
         Dim dirs As String() = System.IO.Directory.GetDirectories(basePath, "Y????_??", System.IO.SearchOption.TopDirectoryOnly)
         If dirs.Length = 0 Then
             Return DateTime.MinValue
