@@ -247,7 +247,7 @@ Public Class ClassModbuserver
                             ' so the address offset is halved to get the slot index. For example,
                             ' 30005 gives (30005 - 30001) / 2 = 2, which lands at byte OFFS_REG +
                             ' 8.
-                            addr = CInt((ConvTableREG(l_reg(i)).StartAddress - TOP_REG_ADDRESS) / 2)
+                            addr = (ConvTableREG(l_reg(i)).StartAddress - TOP_REG_ADDRESS) \ 2
                             WriteOneData(False, addr, m.MeasValue)
                         End If
                     Next
@@ -953,6 +953,9 @@ BAIL3:
         ' members that already have one.
         For Each m As ClassMeasMember In SysManager.GetAllMeasMember
             If m.IsLogic <> isLogic Then
+                Continue For
+            End If
+            If m.Parent.ModuleType = 12 Then
                 Continue For
             End If
             If m.Enabled = False Then
