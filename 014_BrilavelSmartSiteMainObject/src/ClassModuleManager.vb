@@ -685,6 +685,9 @@ Start1:
         ' node.
         Dim newmod As ClassComModule = LibBridge.ClassBridge.CreateComModule(Me, ModuleType, ID, fAuto)
         Me.ComModuleList.Add(newmod)
+        If fAuto = True Then
+            AddHandler newmod.UpdateSetting, AddressOf Me.UpdateComSetting
+        End If
         Dim newnod As TreeNode = nod.Nodes.Add("")
         newnod.Tag = newmod
         newmod.Load(newnod, fAuto)
@@ -1009,6 +1012,8 @@ NoSame:
 
         Next
         DataX.Sort(AddressOf SortFunc)
+        Dim rows As List(Of StructTree) = DataX
+        DataX = rows.OrderBy(Function(t) TreeDepth(rows, t)).ToList()
         Dim TmpX As StructSaveTree
         TmpX.TreeData = DataX.ToArray
         ModuleSystem.ObjectSerialize(System.IO.Path.Combine(TmpPath, TREE_XML), TmpX, True)
@@ -1037,6 +1042,21 @@ StartError:
     ''' </summary>
     Private Function SortFunc(ByVal a As StructTree, ByVal b As StructTree) As Integer
         Return a.MyID - b.MyID
+    End Function
+
+    ''' <summary>
+    ''' Number of ancestors of a row below the PC, so parents order before their children.
+    ''' </summary>
+    Private Function TreeDepth(ByVal rows As List(Of StructTree), ByVal row As StructTree) As Integer
+        Dim depth As Integer = 0
+        Do While SysDefine.IsModuleTypePC(row.ParentType) = False AndAlso depth < rows.Count
+            Dim parentID As Integer = row.ParentID
+            Dim idx As Integer = rows.FindIndex(Function(r) r.MyID = parentID)
+            If idx < 0 Then Exit Do
+            row = rows(idx)
+            depth += 1
+        Loop
+        Return depth
     End Function
 #End Region
 
