@@ -379,12 +379,11 @@ Friend Class ClassTimeAdjust
 
         '仮想モジュールは除外
         '除外するモジュール
-        For i As Integer = 0 To lstComModule.Count - 1
-            ' Exit For is required here: after RemoveAt the indices shift, and the upper bound
-            ' fixed at loop start would run past the end of the list.
+        For i As Integer = lstComModule.Count - 1 To 0 Step -1
+            ' The loop runs backwards so that RemoveAt does not shift the indices still to be
+            ' visited.
             If (TypeOf (lstComModule(i)) Is ClassVirtualComModule) Then
                 lstComModule.RemoveAt(i)
-                Exit For
             End If
         Next
 
@@ -470,6 +469,7 @@ Friend Class ClassTimeAdjust
                     ' minute, 25 s per module. Cancel can end the wait at any poll.
                     While (1 = 1)
                         If (Manager.IsCancel() = True) Then
+                            Busy = True
                             GoTo EndOfTimeAdjust
                         End If
                         Dim nSec As Integer
