@@ -103,8 +103,9 @@ Public Class ClassRecordManager
     ''' 旧サブルーチン　ReadSysSetting
     ''' </summary>
     Private Function ReadVB6SysSetting(ByVal FileName As String, ByVal s As ClassRecordSetting) As Boolean
+        Dim fileno As Integer
         Try
-            Dim fileno As Integer = FreeFile()
+            fileno = FreeFile()
             Dim MemoryFullStop As Integer
             Dim d1 As Integer, t1 As Integer
 
@@ -132,6 +133,7 @@ Public Class ClassRecordManager
             EOF(fileno)
             FileClose(fileno)
         Catch ex As Exception
+            If fileno <> 0 Then FileClose(fileno)
             MessageBox.Show(ex.Message)
             Return False
         End Try
@@ -604,7 +606,9 @@ Public Class ClassRecordManager
     Private Sub RemovePrevRecordConfig()
         Dim prevFolder As String = IO.Path.Combine(SystemManager.GetRecordSettingPath(True), PREV_FOLDER)
         Try
-            My.Computer.FileSystem.DeleteDirectory(prevFolder, FileIO.DeleteDirectoryOption.DeleteAllContents)
+            If IO.Directory.Exists(prevFolder) Then
+                My.Computer.FileSystem.DeleteDirectory(prevFolder, FileIO.DeleteDirectoryOption.DeleteAllContents)
+            End If
             IO.Directory.CreateDirectory(prevFolder)
         Catch ex As Exception
 
