@@ -1411,8 +1411,9 @@ Public Class ClassSystemManager
             End Try
 
 
-            ' Fields 0 and 1 must be integers. The conversion is implicit and lies outside the
-            ' Try.
+            ' Fields 0 and 1 must be integers. The conversion is implicit, and a failure aborts the
+            ' rest of the file.
+            Try
             Dim ComID As Integer = line(0)
             Dim ModID As Integer = line(1)
 
@@ -1434,6 +1435,12 @@ Public Class ClassSystemManager
 
                 list.Remove(mod1)
             End If
+            Catch ex As Exception
+                sr.Close()
+                sr.Dispose()
+                MsgBox(ex.Message)
+                Exit Sub
+            End Try
         End While
 
         sr.Close()
