@@ -24,7 +24,7 @@ Public Class ClassVirtualComModule
 	End Sub
 
    Public Overrides Sub Load(ByVal Node As TreeNode, ByVal fNewCreate As Boolean)
-     Dim MeasModuleType As Integer()
+     Dim MeasModuleType As Integer() = New Integer() {}
 
      SystemManager.GetModuleSettingPath(True)
      Me.MyNode = Node
