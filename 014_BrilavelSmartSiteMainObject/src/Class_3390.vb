@@ -265,6 +265,7 @@ Err:
         If sts <> 1 Then
             Return sts
         End If
+        mod_CH_COUNT_3390 = Me.CH_COUNT_3390
         Dim rp2300 As New Class3390LowPower
         sts = Me.RecvFrom2300_LowPower(CommRes, rp2300)
         If sts <> 1 Then
@@ -296,6 +297,7 @@ Err:
         If sts <> 1 Then
             Return sts
         End If
+        mod_CH_COUNT_3390 = Me.CH_COUNT_3390
         Dim rp2300 As New Class3390LowPower
         sts = Me.RecvFrom2300_LowPower(CommRes, rp2300)
         If sts = 1 Then
@@ -539,6 +541,7 @@ Err:
     End Sub
     Private Function To2300LowPower(ByVal Pc As ClassLowPower_3390 _
                 , ByVal Member() As ModuleMeasMember.ClassMeasMemberSetting) As Class3390LowPower
+        mod_CH_COUNT_3390 = Me.CH_COUNT_3390
         Dim l As Class3390LowPower = New Class3390LowPower
         With l
             .Comment = Pc.Comment
@@ -648,6 +651,7 @@ Err:
     ''' which makes the record comparable with To2300LowPower output.
     ''' </summary>
     Private Function Mask2300LowPower(ByVal Org As Class3390LowPower) As Class3390LowPower
+        mod_CH_COUNT_3390 = Me.CH_COUNT_3390
         Dim ToPc As ClassLowPower_3390 = New ClassLowPower_3390
         Dim Member() As ModuleMeasMember.ClassMeasMemberSetting = Me.CreateMeasMemberSetting
         Me.ToPCLowPower(Org, ToPc, Member)
