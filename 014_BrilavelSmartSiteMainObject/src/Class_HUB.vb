@@ -55,6 +55,10 @@ Public Class Class_HUB
       End If
     End If
 
+    If ModuleTypes Is Nothing Then
+      ModuleTypes = MakeModuleIDList()
+    End If
+
     ' 読み込んだモジュールタイプから計測モジュールを作成する
     For i = 0 To ModuleTypes.GetUpperBound(0)
       ' -1 marks a free slot. Slot index i belongs to ModuleID i + 1.
@@ -580,9 +584,11 @@ Public Class Class_HUB
         Dim model As ClassMeasModule = DirectCast(Me.MeasModuleList(i), ClassMeasModule)
         '計測値の収集
         MakeMeasAssmbly(model.ModuleID, ModEnumArgs, MeasList)
-        '計測モジュールへの設定
-        model.SetMeasValue_Monitoring(model.UnitType, MeasList.Item(0).Meas, MeasList.Item(0))
-        ActiveModuleList.Add(model)
+        If MeasList.Count > 0 Then
+          '計測モジュールへの設定
+          model.SetMeasValue_Monitoring(model.UnitType, MeasList.Item(0).Meas, MeasList.Item(0))
+          ActiveModuleList.Add(model)
+        End If
       Next
     End If
 
