@@ -173,8 +173,10 @@ Public Class Class_LR8410
         Dim o As Object = MyManager.DeserializeSetting(Me, GetType(_Module_LR8410.StructSaveLR8410))
         If o IsNot Nothing Then
             Try
-                CH_COUNT_LR8410 = CType(o, _Module_LR8410.StructSaveLR8410).MemberSetting.Length
-                With CType(o, _Module_LR8410.StructSaveLR8410)
+                Dim st As _Module_LR8410.StructSaveLR8410 = CType(o, _Module_LR8410.StructSaveLR8410)
+                If st.Record Is Nothing OrElse st.LowPower Is Nothing OrElse st.MemberSetting Is Nothing Then Throw New Exception
+                CH_COUNT_LR8410 = st.MemberSetting.Length
+                With st
                     If .Identity IsNot Nothing Then Identity = .Identity
                     LowPower = .LowPower
                     Record = .Record
@@ -544,6 +546,10 @@ Public Class Class_LR8410
             Pc.threshold(i) = s.threshold(i)
 
         Next
+
+        If Me.ModuleType = 3 Then
+            Pc.Edge2304Hi2Lo = (s.pt_type(0) = 1)
+        End If
 
         Me.SetDefaultDispSetting(Pc, Member)
 
