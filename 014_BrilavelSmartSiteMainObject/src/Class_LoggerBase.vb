@@ -300,10 +300,10 @@ Public MustInherit Class Class_LoggerBase
         ' it. Every path past this line must end in SendCompleted.
         If SystemManager.StartAsyncComm(ParentModule235x) = False Then Return False
 
+        CallBackDelegate_Completed = CallBackDelegate
         CommRes_smcc = ParentModule235x.OpenComm(AddressOf SendCompleted)
         'コマンド送信（通信リソースは、オープンしてあるものを使用する）
         ParentModule235x.SendAny(CommRes_smcc, ModuleID, Command)
-        CallBackDelegate_Completed = CallBackDelegate
         Return True
     End Function
 
@@ -370,7 +370,7 @@ Public MustInherit Class Class_LoggerBase
 
                 ' Lines starting with an apostrophe are comments. They do not advance
                 ' DefaultIndex, so CommandIndex counts only command lines.
-                If line.Chars(0) <> "'"c Then
+                If line.Length > 0 AndAlso line.Chars(0) <> "'"c Then
                     Dim DispName As String
                     Dim Commands As New List(Of Byte())
                     strArr = Split(line, vbTab)
@@ -809,6 +809,7 @@ Public MustInherit Class Class_LoggerBase
             GetRecMember(Rlist, AttrList, RecordMode, True)
 
             ReDim rbuf(MAX_INFO_BYTE - 1)
+            If Rlist.Count = 0 Then Return rbuf
 
             ' The full list and the enabled list are walked in step. This works because the
             ' enabled list is the same sequence with disabled entries left out. Only the first
