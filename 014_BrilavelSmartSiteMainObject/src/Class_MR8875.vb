@@ -564,6 +564,9 @@ LoadError:
                 Pc.threshold(i) = .threshold(i)
 
             Next i
+            If ModuleType = 3 Then
+                Pc.Edge2304Hi2Lo = (.pt_type(0) <> 0)
+            End If
 
         End With
 
