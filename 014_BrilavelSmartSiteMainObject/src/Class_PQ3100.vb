@@ -125,6 +125,7 @@ Public Class Class_PQ3100
 
     Public Overrides Function LoadFile() As Boolean
         Dim p As Object
+        Dim PrevRecord As H2300.ClassRecord = Me.Record
         p = MyManager.DeserializeSetting(Me, GetType(_Module_PQ3100.StructSavePQ3100))
         If IsNothing(p) = False Then
             Try
@@ -156,6 +157,7 @@ Public Class Class_PQ3100
 ' Also reached by falling through when deserialization returns Nothing. For example, parent ID 3
 ' and ID 5 display as "03" and "-05".
 LoadError:
+        Me.Record = PrevRecord
         System.Windows.Forms.MessageBox.Show(String.Format(My.Resources.Res_Class230x.Res_SettingFileError, Me.Parent.ID.ToString("00"), Me.ID.ToString("-00")))
 
         Return False
