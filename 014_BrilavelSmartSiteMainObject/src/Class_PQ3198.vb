@@ -544,6 +544,10 @@ LoadError:
                 Pc.threshold(iCh) = CInt(.threshold(iCh))
 
             Next
+            If ModuleType = 3 Then
+                ' pt_type(0) に Edge情報が入っている．
+                Pc.Edge2304Hi2Lo = (.pt_type(0) <> 0)
+            End If
         End With
         SetDefaultDispSetting(Pc, Member)
     End Sub
