@@ -270,6 +270,7 @@ Public Class Class_PW3360
         If Ret <> 1 Then Return Ret
 
         'ユニット全体の下位設定
+        mod_CH_COUNT_PW3360 = CH_COUNT_PW3360
         Dim l2300 As New ClassPW3360LowPower
         Ret = RecvFrom2300_LowPower(CommRes, l2300)
         If Ret <> 1 Then Return Ret
@@ -300,6 +301,7 @@ Public Class Class_PW3360
         If Ret <> 1 Then Return Ret
 
         'ユニット全体の下位設定
+        mod_CH_COUNT_PW3360 = CH_COUNT_PW3360
         Dim l2300 As New ClassPW3360LowPower
         Ret = RecvFrom2300_LowPower(CommRes, l2300)
 
@@ -546,6 +548,7 @@ Public Class Class_PW3360
     End Sub
 
     Private Function To2300LowPower(ByVal Pc As ClassLowPower_PW3360, ByVal Member() As ModuleMeasMember.ClassMeasMemberSetting) As ClassPW3360LowPower
+        mod_CH_COUNT_PW3360 = CH_COUNT_PW3360
         Dim l As New ClassPW3360LowPower
         With l
             .Comment = Pc.Comment
@@ -648,6 +651,7 @@ Public Class Class_PW3360
     ''' drop out. Members are freshly created, so the current channel settings are not touched.
     ''' </summary>
     Private Function Mask2300LowPower(ByVal Org As ClassPW3360LowPower) As ClassPW3360LowPower
+        mod_CH_COUNT_PW3360 = CH_COUNT_PW3360
         Dim Pc As New ClassLowPower_PW3360
         Dim Member() As ModuleMeasMember.ClassMeasMemberSetting = CreateMeasMemberSetting()
 
