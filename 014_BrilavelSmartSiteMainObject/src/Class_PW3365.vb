@@ -145,11 +145,11 @@ Public Class Class_PW3365
         With CType(L, _Module_PW3365.StructSavePW3365)
           If .Identity IsNot Nothing Then Identity = .Identity
           LowPower = .LowPower
-          Record = .Record
           MeasMemberSetting = .MemberSetting
-          If Record Is Nothing OrElse LowPower Is Nothing OrElse _
+          If .Record Is Nothing OrElse LowPower Is Nothing OrElse _
              MeasMemberSetting Is Nothing OrElse _
              MeasMemberSetting.GetUpperBound(0) <> CH_COUNT_PW3365 - 1 Then Exit Try
+          Record = .Record
           SetMeasMemberSettingDependentUponVersion(MeasMemberSetting)
         End With
         fLoaded = True
@@ -462,6 +462,8 @@ Public Class Class_PW3365
         Pc.m_range(ch) = .m_range(ch)
         Pc.threshold(ch) = .threshold(ch)
       Next
+
+      If ModuleType = 3 Then Pc.Edge2304Hi2Lo = (.pt_type(0) <> 0)
 
       SetDefaultDispSetting(Pc, Member)
 
