@@ -484,6 +484,9 @@ LoadError:
             Pc.m_range(i) = l.m_range(i)
             Pc.threshold(i) = l.threshold(i)
         Next
+        If ModuleType = 3 Then
+            Pc.Edge2304Hi2Lo = ((l.pt_type(0) And &H1) <> 0)
+        End If
         ' Runs after m_range is updated, since the display defaults are taken per channel.
         SetDefaultDispSetting(Pc, Member)
 
