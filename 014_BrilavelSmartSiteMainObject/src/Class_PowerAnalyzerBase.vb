@@ -242,11 +242,11 @@ Public MustInherit Class Class_PowerAnalyzerBase
         If Me.CommRes_smcc IsNot Nothing Then Return False
         If CallBackDelegate Is Nothing Then Return False
         If SystemManager.StartAsyncComm(Parent) = False Then Return False
+        Me.CallBackDelegate_Completed = CallBackDelegate
         Me.CommRes_smcc = Parent.OpenComm(AddressOf SendCompleted)
 
         Parent.SendAny(CommRes_smcc, Me.ModuleID, Command)
 
-        Me.CallBackDelegate_Completed = CallBackDelegate
         Return True
     End Function
 
@@ -872,6 +872,7 @@ Public MustInherit Class Class_PowerAnalyzerBase
     End Sub
 
     Dim m_AlarmCollectSetting As ClassAlarmCollectSetting
+    Private ReadOnly m_AlarmCollectSettingLock As New Object
 
     ''' <summary>
     ''' アラーム収集情報へのアクセス
@@ -883,12 +884,12 @@ Public MustInherit Class Class_PowerAnalyzerBase
         Get
             ' The getter returns a clone, so changes reach the module only through the setter. The
             ' setter also writes the file.
-            SyncLock m_AlarmCollectSetting
+            SyncLock m_AlarmCollectSettingLock
                 Return m_AlarmCollectSetting.Clone
             End SyncLock
         End Get
         Set(ByVal value As ClassAlarmCollectSetting)
-            SyncLock m_AlarmCollectSetting
+            SyncLock m_AlarmCollectSettingLock
                 m_AlarmCollectSetting = value
                 ModuleSystem.ObjectSerialize(GetAlarmSettingFileName(), m_AlarmCollectSetting, True)
             End SyncLock
