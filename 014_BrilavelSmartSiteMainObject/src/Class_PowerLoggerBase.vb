@@ -364,6 +364,7 @@ Public MustInherit Class Class_PowerLoggerBase
     ''' 表示用インデックスからコマンドインデックスを取得
     Public Shared Function Get2300CommandCommandIndex(ByVal DisplayIndex As Integer) As Integer
         ' When display indices repeat, the first command in file order wins.
+        If CommandList Is Nothing Then Return -1
         For Each r In CommandList
             If r.DisplayIndex = DisplayIndex Then Return r.CommandIndex
         Next
