@@ -350,9 +350,9 @@ Public MustInherit Class Class_RecorderBase
             Dim CmdIndex As Integer = 0
             Do Until obj.EndOfStream
                 Dim data As String = obj.ReadLine
-                ' A leading single quote marks a comment line. An empty line throws here, and
-                ' the whole list ends up empty.
-                If (data.Chars(0) = Chr(&H27S)) Then   '" ' "(シングルクォート)によるコメントアウト
+                ' A leading single quote marks a comment line. An empty line is skipped the same
+                ' way.
+                If (data.Length = 0) OrElse (data.Chars(0) = Chr(&H27S)) Then   '" ' "(シングルクォート)によるコメントアウト
                     Continue Do
                 End If
                 StrA = Split(data, vbTab)
@@ -725,6 +725,7 @@ Public MustInherit Class Class_RecorderBase
             Dim data(MAX_INFO_BYTE - 1) As Byte
             Dim byte_num As Integer
             Dim EnabledValueIndex As Integer = 0
+            If MonitorMemberList.Count = 0 Then Return data
 
             ' At most 512 members are marked, which fills the 64-byte buffer exactly.
             For i As Integer = 0 To CInt(IIf((RecMemberList.Count > 512), 511, RecMemberList.Count - 1))
