@@ -59,7 +59,7 @@ Friend Class FormCheckMsg
 
         Next
         ' This raises SelectedIndexChanged, which loads row 0's history into TextBox1.
-        ComboBox1.SelectedIndex = 0
+        If ComboBox1.Items.Count > 0 Then ComboBox1.SelectedIndex = 0
         For Each c As ColumnHeader In ListView1.Columns
             ' A width of -2 sizes each column to fit both its header and its contents.
             c.Width = -2
