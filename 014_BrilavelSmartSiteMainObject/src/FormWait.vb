@@ -47,8 +47,8 @@ Public Class FormWait
 
         Dim area As Rectangle
         area = Screen.GetWorkingArea(Me)
-		Me.Left = (area.Width - Me.Width) \ 2
-		Me.Top = (area.Height - Me.Height) \ 2
+		Me.Left = area.Left + (area.Width - Me.Width) \ 2
+		Me.Top = area.Top + (area.Height - Me.Height) \ 2
 
         ProgressBar1.Style = sProgressStyle
         ProgressBar1.Value = 1
