@@ -704,7 +704,7 @@ Public Module H2300
                          + ((ul << 40) And &HFF000000000000UL) + (ul << 56))
     End Function
     Friend Function Conv8ByteEndian(ByVal l As Long) As Long
-        Return ((l >> 56) + ((l >> 40) And &HFF00L) + ((l >> 24) And &HFF0000L) + ((l >> 8) And &HFF000000L) _
+        Return (((l >> 56) And &HFFL) + ((l >> 40) And &HFF00L) + ((l >> 24) And &HFF0000L) + ((l >> 8) And &HFF000000L) _
                          + ((l << 8) And &HFF00000000L) + ((l << 24) And &HFF0000000000L) _
                          + ((l << 40) And &HFF000000000000L) + (l << 56))
     End Function
