@@ -348,6 +348,9 @@ Public Module Module2354
             For i As Integer = 0 To MaskTime.GetUpperBound(0)
                 MaskTime(i) = H2300.Conv4ByteEndian(MaskTime(i))
             Next
+            For i As Integer = 0 To SpecialDate.GetUpperBound(0)
+                SpecialDate(i) = H2300.Conv2ByteEndian(SpecialDate(i))
+            Next
         End Sub
     End Class
 
@@ -682,8 +685,10 @@ Public Module Module2354
             Record2 = &H0
             StartCode = &H0
             StopCode = &H0
-            CfFree = BitConverter.GetBytes(H2300.Conv4ByteEndian(CSng(1024 * 1024 * 200)))   '200MB
-            CfTotal = BitConverter.GetBytes(H2300.Conv4ByteEndian(CSng(1024 * 1024 * 256)))   '256MB
+            CfFree = BitConverter.GetBytes(CULng(1024 * 1024 * 200))   '200MB
+            CfTotal = BitConverter.GetBytes(CULng(1024 * 1024 * 256))   '256MB
+            Array.Reverse(CfFree)
+            Array.Reverse(CfTotal)
             ' This gives Cf = &H07 (card in, door closed, normal mount), so IsCFMount returns True
             ' with these values.
             Cf = CF_STATUS_CARD_IN Or CF_STATUS_DOOR_CLOSE Or CF_STATUS_NORMAL_MOUNT
