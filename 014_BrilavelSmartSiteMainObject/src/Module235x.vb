@@ -163,9 +163,10 @@ Public Module Module235x
         End Property
 
         Public Sub ConvEndian() Implements H2300.I2300ClassData.ConvEndian
-            ' ping_intvl is the only field swapped here. The address arrays are byte arrays and
-            ' keep their order.
+            ' ping_intvl and tcp2_port_no are the only fields swapped here. The address arrays are
+            ' byte arrays and keep their order.
             ping_intvl = H2300.Conv4ByteEndian(ping_intvl)
+            tcp2_port_no = H2300.Conv2ByteEndian(tcp2_port_no)
         End Sub
 
         <MarshalAs(UnmanagedType.ByValArray, sizeconst:=6)> _
