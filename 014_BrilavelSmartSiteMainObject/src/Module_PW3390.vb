@@ -180,6 +180,7 @@ Skip1:
 
     End Function
     Public Overrides Function LoadFile() As Boolean
+        Dim PrevRecord As H2300.ClassRecord = Me.Record
         Dim obj As Object = Me.MyManager.DeserializeSetting(Me, GetType(StructSavePW3390))
         If obj IsNot Nothing Then
             Try
@@ -215,6 +216,7 @@ Skip1:
 ' This is also reached when deserialization returns Nothing. The user sees the error and False is
 ' returned.
 ErrorPoint:
+        Me.Record = PrevRecord
         MessageBox.Show(String.Format(My.Resources.Res_Class230x.Res_SettingFileError, Me.Parent.ID.ToString("00"), ID.ToString("-00")))
         Return False
     End Function
