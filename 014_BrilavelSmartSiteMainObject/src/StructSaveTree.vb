@@ -27,6 +27,7 @@ Public Structure StructSaveTree
     ''' </summary>
     Dim TreeData() As StructTree
 End Structure
+<Serializable()> _
 Public Structure StructTree
     Dim ParentID As Integer
     Dim ParentType As Integer
