@@ -113,9 +113,9 @@ Partial Public Module SysDefine
     Private ResString() As String = {My.Resources.Res_Common.Res_Module2301, My.Resources.Res_Common.Res_Module2302, My.Resources.Res_Common.Res_Module2303, My.Resources.Res_Common.Res_Module2304, My.Resources.Res_Common.Res_Module2305, My.Resources.Res_Common.Res_Module2331, My.Resources.Res_Common.Res_Module2332, My.Resources.Res_Common.Res_Module2341, My.Resources.Res_Common.Res_Module2342, My.Resources.Res_Common.Res_Module2343, My.Resources.Res_Common.Res_Module2321, My.Resources.Res_Common.Res_Module2306, My.Resources.Res_Common.Res_Module2351, My.Resources.Res_Common.Res_Module2352, My.Resources.Res_Common.Res_Module2353, My.Resources.Res_Common.Res_Module2354, My.Resources.Res_Common.Res_Module2351LAN, My.Resources.Res_Common.Res_Module2352EZL, My.Resources.Res_Common.Res_ModuleVCOM, My.Resources.Res_Common.Res_ModuleCALC, My.Resources.Res_Common.Res_ModuleFAS, My.Resources.Res_Common.Res_ModuleLR8400, My.Resources.Res_Common.Res_ModuleLR8401, My.Resources.Res_Common.Res_ModuleLR8402, My.Resources.Res_Common.Res_ModuleLR8410, My.Resources.Res_Common.Res_ModuleLR8416, My.Resources.Res_Common.Res_ModuleLR8450, My.Resources.Res_Common.Res_ModulePQ3100, My.Resources.Res_Common.Res_ModulePW3360, My.Resources.Res_Common.Res_ModuleHUB, My.Resources.Res_Common.Res_ModulePW3365, My.Resources.Res_Common.Res_ModulePW3390, My.Resources.Res_Common.Res_Module3390, My.Resources.Res_Common.Res_ModulePW6001, My.Resources.Res_Common.Res_ModulePQ3198, My.Resources.Res_Common.Res_ModuleMR6000, My.Resources.Res_Common.Res_ModuleMR8875}
 
     ''' <summary>
-    ''' GetModelModuleType returns the first entry that is a substring of the model text, so order
-    ''' here decides ties. For example, "PW3390" also contains "3390", and it maps to MODULE_PW3390
-    ''' only because that entry comes before "3390".
+    ''' GetModelModuleType returns the longest entry that is a substring of the model text, and
+    ''' order here decides ties of equal length. For example, "PW3390" also contains "3390", and it
+    ''' maps to MODULE_PW3390 because that entry is longer than "3390".
     ''' </summary>
     Private ModuleNumber() As String = {"2301", "2302", "2303", "2304", "2305", "2331", "2332", "2341", "2342", "2343", "2321", "2306", "2351", "2352", "2353", "2354", "2351+2353", "2352EZL", "VCom", "VCalc", "2371", "LR8400", "LR8401", "LR8402", "LR8410", "LR8416", "LR8450", "PQ3100", "PW3360", "HUB", "PW3365", "PW3390", "3390", "PW6001", "PQ3198", "MR6000", "MR8875"}
 
@@ -476,11 +476,15 @@ Partial Public Module SysDefine
         If model Is Nothing Then
             Return -1
         End If
+        Dim found As Integer = -1
         For i As Integer = 0 To ModuleNumber.Length - 1
-            If model.Contains(ModuleNumber(i)) Then
-                Return ModuleList(i)
+            If model.Contains(ModuleNumber(i)) AndAlso (found < 0 OrElse ModuleNumber(i).Length > ModuleNumber(found).Length) Then
+                found = i
             End If
         Next
+        If found >= 0 Then
+            Return ModuleList(found)
+        End If
         Return -1
     End Function
 
