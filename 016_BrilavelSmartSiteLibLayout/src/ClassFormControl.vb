@@ -628,7 +628,7 @@ Public MustInherit Class ClassFormControl
             If fd.ShowDialog = Windows.Forms.DialogResult.OK Then
                 If fd.Font.Size < 201 Then LayoutControl.Font = fd.Font
             End If
-            If LayoutControl.Font IsNot font Then 'フォントサイズは文字列サイズに影響する→autosizeありなら調整
+            If LayoutControl.Font IsNot font AndAlso LayoutControl.AutoSize Then 'フォントサイズは文字列サイズに影響する→autosizeありなら調整
                 SetAutoSize(True, True)
             End If
         Catch ex As Exception
