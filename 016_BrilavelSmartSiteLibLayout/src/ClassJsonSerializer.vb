@@ -3,7 +3,7 @@ Imports System.Runtime.Serialization.Json
 Imports System.Text
 
 ''' <summary>
-''' Wraps DataContractJsonSerializer. Both methods fall back to UTF-8 when no encoding is given.
+''' Wraps DataContractJsonSerializer. Both methods work on UTF-8 bytes, whatever encoding is given.
 ''' </summary>
 Public Class ClassJsonSerializer
 
@@ -19,13 +19,12 @@ Public Class ClassJsonSerializer
         Dim ret As String = String.Empty
 
         Dim ser As DataContractJsonSerializer = New DataContractJsonSerializer(GetType(T))
-        encoding = If(encoding, System.Text.Encoding.UTF8)
 
         Using ms As MemoryStream = New MemoryStream()
             ser.WriteObject(ms, obj)
             ' WriteObject emits UTF-8 bytes, so decoding them with any other encoding garbles
             ' non-ASCII text.
-            ret = encoding.GetString(ms.ToArray())
+            ret = System.Text.Encoding.UTF8.GetString(ms.ToArray())
         End Using
 
         Return ret
@@ -42,11 +41,10 @@ Public Class ClassJsonSerializer
     Public Shared Function Deserialize(Of T)(str As String, Optional encoding As System.Text.Encoding = Nothing) As T
 
         Dim ser As DataContractJsonSerializer = New DataContractJsonSerializer(GetType(T))
-        encoding = If(encoding, System.Text.Encoding.UTF8)
 
         ' The string is turned back into bytes because ReadObject reads only from a stream.
         ' Malformed JSON throws, and the caller has to handle it.
-        Using ms As MemoryStream = New MemoryStream(encoding.GetBytes(str))
+        Using ms As MemoryStream = New MemoryStream(System.Text.Encoding.UTF8.GetBytes(str))
             Return CType(ser.ReadObject(ms), T)
         End Using
 
