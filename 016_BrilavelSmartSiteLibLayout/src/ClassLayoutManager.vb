@@ -1431,10 +1431,11 @@ Public Class ClassLayoutManager
         Try
             If a.Length <> b.Length Then Return False
 
-            ' Reads both streams from their current Position, so both must start at 0;
-            ' GetMemoryStream rewinds each new snapshot. The call moves both positions
+            ' Both streams are rewound to 0 before reading. The call moves both positions
             ' forward. The loop reads Length + 1 times, and the last read returns -1 on each
             ' stream, so equal streams still compare equal.
+            a.Position = 0
+            b.Position = 0
             For i As Long = 0 To a.Length
                 If a.ReadByte <> b.ReadByte Then Return False
             Next
@@ -2093,6 +2094,7 @@ Public Class ClassLayoutManager
 
         '画像を縮小して描画する 
         Graphics.DrawImage(Source, Point.X, Point.Y, Size.Width, Size.Height)
+        Graphics.Dispose()
 
         Return Dest
     End Function
