@@ -185,13 +185,13 @@ Public Class Class2300ComWindow
             ' The command goes out only if SysManager grants async comm on the module. If it
             ' refuses, fDoing stays 0 and the next tick tries again.
             If Not ModuleString.IsNullOrEmpty(cmd) AndAlso SysManager2 IsNot Nothing AndAlso SysManager.StartAsyncComm(ComModule) Then
+                Threading.Thread.VolatileWrite(fDoing, 1)
                 Dim objCommCap As Object = ComModule.OpenComm(AddressOf CommCompleted)
                 Dim objMmID As Integer = 0
                 If TypeOf Obj Is Class2300MeasModule Then objMmID = Obj.ID
                 With ComModule
                     .GetAsciiCommand(objCommCap, SendCommand, Nothing, objMmID, .TimeoutMs, .RetryCount, False)
                 End With
-                Threading.Thread.VolatileWrite(fDoing, 1)
             End If
         End If
     End Sub
@@ -528,6 +528,7 @@ Public Class ClassCommandButton
 
             pCommand.Start()
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         Finally
             ' Close and Dispose run whether Start succeeds or throws. They release this Process
             ' object only; the started program keeps running.
