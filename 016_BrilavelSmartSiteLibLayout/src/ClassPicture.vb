@@ -671,9 +671,9 @@ Public Class ClassIoPicture
     ''' </summary>
     Public Sub SetOperationMode(ByVal fDispAlarmStatus As Boolean)
 
-        ' Only the display rule changes; the alarm event hooks set by SetEventHandler stay as
-        ' they were.
+        ' The display rule changes and the alarm event hooks are set again to match it.
         Setting.fDispAlarmStatus = fDispAlarmStatus
+        SetEventHandler()
         ov_UpdateMeasValue()
     End Sub
 End Class
