@@ -121,7 +121,7 @@ Partial Class ControlGraphicBar
             '測定値がある場合にWariai2とAlarmHiの比を求める
             '有効な測定値が取得できている場合
             If member.IsMeasValueValid() Then
-                Wariai2 = member.MeasValue
+                Wariai2 = CType(member.MeasValue / cnvExp, Single)
             End If
             '測定値を文字列に変換した値が OVER, +OVER, -OVER の場合にWariaiが変化するようにする
             If Not member.IsMeasValueValid() Then
@@ -145,9 +145,13 @@ Partial Class ControlGraphicBar
                 If Wariai2 = 1.0 Then
                     PictureBox1.Height = 0
                     PictureBox2.Height = Panel1.Height
+                    PictureBox1.Width = 0
+                    PictureBox2.Width = Panel1.Width
                 Else
                     PictureBox1.Height = Panel1.Height
                     PictureBox2.Height = 0
+                    PictureBox1.Width = Panel1.Width
+                    PictureBox2.Width = 0
                 End If
 
                 isHiAlmEnable = False
@@ -468,6 +472,7 @@ Partial Class ControlGraphicBar
                 g.DrawString(format, f, b2, 6, PictureBox4.Top + size.Height / 2)
             End If
         End If
+        sf.Dispose()
         f.Dispose()
         b2.Dispose()
         b1.Dispose()
