@@ -117,7 +117,7 @@ Friend Class DialogGraph
                 Enablelist.Add(meas)
             End If
         Next
-        ItemList.Text = ItemList.Items(0)
+        If ItemList.Items.Count > 0 Then ItemList.Text = ItemList.Items(0)
         ItemList.Tag = Enablelist
 
     End Sub
@@ -135,7 +135,9 @@ Friend Class DialogGraph
                 Next
                 Dim j As Boolean = False
                 For Each Item As MeasMemberItem In MemberList
-                    Me.TrendGraph.TG_SetChInfo(Item.GraphCH, True, GetMeasMember(Item))
+                    Dim meas As ClassMeasMember = GetMeasMember(Item)
+                    If meas Is Nothing Then Continue For
+                    Me.TrendGraph.TG_SetChInfo(Item.GraphCH, True, meas)
                     j = True
                 Next
                 Me.Close()
@@ -152,6 +154,7 @@ Friend Class DialogGraph
     End Sub
 
     Protected Overrides Sub OK_Click()
+        If ItemList.SelectedIndex < 0 Then Exit Sub
         Dim tag As List(Of ClassMeasMember) = CType(ItemList.Tag, List(Of ClassMeasMember))
         ' The member index is read through the Tag list, because SelectedIndex counts only enabled
         ' members.
