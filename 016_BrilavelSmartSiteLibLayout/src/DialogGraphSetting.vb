@@ -116,6 +116,10 @@ Friend Class DialogGraphSetting
                 Continue For
             End If
 
+            If Me.CHControl(CHIndex).C_Member.SelectedIndex = -1 OrElse Me.CHControl(CHIndex).C_Member.Tag Is Nothing Then
+                Continue For
+            End If
+
             MemberList.Add _
                 (Me.MeasMemberToMeasMemberItem(CHIndex, _
                                                CType(Me.CHControl(CHIndex).C_Member.Tag, List(Of ClassMeasMember))( _
