@@ -357,14 +357,13 @@ Init_NoEx:
 
         If IsNullOrEmpty(TextImageOFF.Text) Then
             Dim f As Boolean = False
-            If ImageExList Is Nothing = False Then
-                For Each ie As IoPictureItem.ImageEx In Me.ImageExList
-                    If IsNullOrEmpty(ie.Image) = False Then
-                        f = True
-                        Exit For
-                    End If
-                Next
-            End If
+            For Each dgvr As DataGridViewRow In DataGridView1.Rows
+                Dim v As Object = dgvr.Cells(ColumnImageFile.Index).Value
+                If v IsNot Nothing AndAlso IsNullOrEmpty(v.ToString) = False Then
+                    f = True
+                    Exit For
+                End If
+            Next
             If f = False Then
                 AppMsgBox(DialogIoPicture_Res.Res_ImageSettingError, MsgBoxStyle.Exclamation)
                 ButtonImageOFF.Select()
