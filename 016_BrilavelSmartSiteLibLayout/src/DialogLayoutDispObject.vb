@@ -51,7 +51,7 @@ Friend Class DialogLayoutDispObject
 			'表示オブジェクトが選択可能の場合選択
 			If ComboObject.Items.Count > 0 Then
 				ComboObject.SelectedIndex = 0
-				ComboItem.SelectedIndex = 0
+				If ComboItem.Items.Count > 0 Then ComboItem.SelectedIndex = 0
 			End If
 			'表示形式初期値
 			RadioFormat(0).Checked = True
