@@ -176,9 +176,11 @@ Public Class FormBaseMonitor
     '---------------------------------------------------------------------------
     Private Sub FormBaseMonitor_Closed(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
 
-        RemoveHandler MeasModule.UpdateMeasValue, AddressOf MeasModule_UpdateMeasValue
-        RemoveHandler MeasModule.UpdateSetting, AddressOf MeasModule_UpdateSetting
-        RemoveHandler MeasModule.Removing, AddressOf MeasModule_Removing
+        If MeasModule Is Nothing = False Then
+            RemoveHandler MeasModule.UpdateMeasValue, AddressOf MeasModule_UpdateMeasValue
+            RemoveHandler MeasModule.UpdateSetting, AddressOf MeasModule_UpdateSetting
+            RemoveHandler MeasModule.Removing, AddressOf MeasModule_Removing
+        End If
 
         MeasModule = Nothing
 
