@@ -443,11 +443,12 @@ Public Class FormGraphicBar
             erroedControl = TextMax
         End If
 
-        ' After the empty-value warning, execution still continues to the format and range checks
+        ' After the empty-value warning, the check ends without the format and range checks
         ' below.
         If dispCaption <> "" Then
             _FocusTextBox(erroedControl)
             MessageBox.Show(dispCaption, "", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            Return False
         End If
 
         ClassMeasMemberSetting.FormatInputValue(TextMin, TextMax, valueMin, valueMax)
