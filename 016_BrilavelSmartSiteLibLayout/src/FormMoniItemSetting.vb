@@ -50,6 +50,7 @@ Public Class FormMoniItemSetting
         ' slots. MxLen(0) stays 0 as the offset of the first column.
         Dim MxLen(Items.GetUpperBound(0) \ LENGTH) As Integer
         Dim CHID As Integer = 0
+        Dim VisibleCount As Integer = 0
         ' CHEnabled must be as long as ItemString, because the loops below and Check index each
         ' array by the other's bounds.
         ReDim MonitorEnabled(CHEnabled.GetUpperBound(0))
@@ -62,18 +63,17 @@ Public Class FormMoniItemSetting
         Next
 
         For i As Integer = 0 To CHItem.GetUpperBound(0)
-            ' Columns here are counted over all items, hidden ones included.
-            If i <> 0 And i Mod (LENGTH) = 0 Then
-                CHID += 1
-            End If
+            ' Columns here are counted over visible items only, as in the placement below.
+            CHID = VisibleCount \ LENGTH
             Call ModuleBaseMonitor.CreateControlData(0, 0, 0, 0, CHItem(i), GroupModule, Items(i))
             CHItem(i).AutoSize = True
 
             ' The width of column CHID goes into slot CHID + 1. The last column's width has no
             ' slot.
-            If MxLen.GetUpperBound(0) > CHID AndAlso MxLen(CHID + 1) < CHItem(i).Width Then
+            If MonitorEnabled(i) <> 0 AndAlso MxLen.GetUpperBound(0) > CHID AndAlso MxLen(CHID + 1) < CHItem(i).Width Then
                 MxLen(CHID + 1) = CHItem(i).Width
             End If
+            If MonitorEnabled(i) <> 0 Then VisibleCount += 1
         Next
 
         Dim ID As Integer = 0
