@@ -192,9 +192,10 @@ Friend Class FormMoniItemSetting2321
         Else
             'エラーがなかった時に実行
             For i As Integer = 0 To CHEnabled.GetUpperBound(0)
-                ' Every channel, hidden ones included, is written as 1 or 2, so a 0 does not
-                ' survive a save.
-                If CHItem(i).Checked = True Then
+                ' Visible channels are written as 1 or 2, and a hidden channel keeps its 0
+                ' through a save.
+                If CHEnabled(i) = 0 Then
+                ElseIf CHItem(i).Checked = True Then
                     CHEnabled(i) = 1
                 Else
                     CHEnabled(i) = 2
