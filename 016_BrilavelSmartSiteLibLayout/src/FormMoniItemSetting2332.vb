@@ -139,7 +139,7 @@ Friend Class FormMoniItemSetting2332
         For j = 0 To CHEnabled.GetUpperBound(0)
             If CHItem(j).Checked Then cnt_ch += 1
         Next
-        For j = 0 To MeasItemEnabled.GetUpperBound(0)
+        For j = 0 To MeasItem.GetUpperBound(0)
             If MeasItem(j).Checked Then cnt_meas += 1
         Next
         If cnt_ch = 0 Or cnt_meas = 0 Then
@@ -149,7 +149,7 @@ Friend Class FormMoniItemSetting2332
             For j = 0 To CHEnabled.GetUpperBound(0)
                 If CHItem(j).Checked Then CHEnabled(j) = 1 Else CHEnabled(j) = 2
             Next
-            For j = 0 To MeasItemEnabled.GetUpperBound(0)
+            For j = 0 To MeasItem.GetUpperBound(0)
                 MeasItemEnabled(j) = MeasItem(j).Checked
             Next
         End If
