@@ -106,6 +106,7 @@ Partial Public Class FormMonitor2321
         For i As Integer = 0 To Me.LogicItem.GetUpperBound(0) 'ﾛｼﾞｯｸ前回分の削除
             If Me.LogicItem(i) IsNot Nothing Then
                 If Me.Controls.Contains(Me.LogicItem(i)) Then Me.Controls.Remove(Me.LogicItem(i))
+                Me.LogicItem(i).Dispose()
                 Me.LogicItem(i) = Nothing
             End If
         Next
