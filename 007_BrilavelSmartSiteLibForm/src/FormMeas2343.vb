@@ -396,7 +396,7 @@ Public Class FormMeas2343
         If CommRes IsNot Nothing Then Exit Sub
         SendStr = Trim(InputBox(FormMeas2343_Res.Res_SendCommand))
         If SendStr <> String.Empty Then
-            CommRes = CType(CType(Me.MeasModule, ClassMeasModule).Parent, Class235x).OpenComm(AddressOf SendCompleted)
+            CommRes = CType(Me.MeasModule.Parent, Class235x).OpenComm(AddressOf SendCompleted)
             SendCount = 0
             Send()
         End If
@@ -411,7 +411,7 @@ Public Class FormMeas2343
         ' ASCIIEncoding writes '?' for characters outside ASCII.
         ascii.GetBytes(SendStr, 0, SendStr.Length, SendData, 3)
         SendCount += 1
-        CType(CType(Me.MeasModule, ClassMeasModule).Parent, Class235x).SendAny(CommRes, CType(Me.MeasModule, ClassMeasModule).ModuleID, SendData)
+        CType(Me.MeasModule.Parent, Class235x).SendAny(CommRes, Me.MeasModule.ModuleID, SendData)
     End Sub
 
     Private Sub SendCompleted(ByVal sender As Object, ByVal Args As Object, ByVal Status As Integer)
@@ -428,7 +428,7 @@ Public Class FormMeas2343
         Label2.Text = Result
         ' Sending repeats until an error or 500 sends, and the link is closed only at that point.
         If Status <> 1 OrElse SendCount >= 500 Then
-            CType(CType(Me.MeasModule, ClassMeasModule).Parent, Class235x).CloseComm(CommRes)
+            CType(Me.MeasModule.Parent, Class235x).CloseComm(CommRes)
             CommRes = Nothing
         Else
             Send()
