@@ -458,9 +458,9 @@ Public Class Control2343OptionMeasTab
 
         ' 測定項目数制限 (5 Mewtocol)
         If cboAnalyze.SelectedIndex = 5 AndAlso _
-           30 < (GridRecv.Rows.Count - 1) Then
+           MainObject.Module2343.MAX_MEWTOCOL_MEMBER < (GridRecv.Rows.Count - 1) Then
 
-            MsgBox("設定可能な測定項目数は " & 30.ToString & " までです", MsgBoxStyle.Exclamation)
+            MsgBox("設定可能な測定項目数は " & MainObject.Module2343.MAX_MEWTOCOL_MEMBER.ToString & " までです", MsgBoxStyle.Exclamation)
 
         Else
             Return True
