@@ -121,6 +121,57 @@ Public Class LibLayoutTests
         Assert.Equal(bar.Height, gauge.Image.Height)
     End Sub
 
+    <Fact>
+    Public Sub GraphicBarScalesValueShownInKilo()
+        Dim lm As ClassLayoutManager = NewManager()
+        Dim m As ClassMeasMember = Meas.MeasMember(0)
+        Dim s As ModuleMeasMember.ClassMeasMemberSetting = m.GetMemberSetting()
+        s.Disp.DefUnitWithoutExp = "V"
+        s.Disp.UnitWithoutExp = "kV"
+        m.SetMemberSetting(s)
+        Dim values(Meas.MeasMember.Length - 1) As Single
+        values(0) = 100
+        Meas.SetMeasValue(values)
+        ' The bar's range is made around the value at 100 +- 20%, so the value sits half way.
+        lm.AddLayoutParts(EnumLayoutPartsType.GraphicBar, New List(Of ClassMeasMember) From {m}, Nothing, New Point(10, 10))
+        Dim bar As Control = Owner.Controls.Cast(Of Control).Single(Function(c) c.GetType().Name = "ControlGraphicBar")
+        Dim panel As Control = bar.Controls("Panel1")
+        Assert.InRange(panel.Controls("PictureBox1").Height, panel.Height * 4 \ 10, panel.Height * 6 \ 10)
+    End Sub
+
+    <Fact>
+    Public Sub LayoutChangedBackComparesEqualAfterCancelledPrompt()
+        ' The baseline snapshot is compared with a changed screen (the prompt is cancelled), then
+        ' with the screen changed back.
+        Dim baseline As New MemoryStream(New Byte() {1, 2, 3})
+        Assert.False(ClassLayoutManager.IsSameMemoryStream(baseline, New MemoryStream(New Byte() {1, 9, 3})))
+        Assert.True(ClassLayoutManager.IsSameMemoryStream(baseline, New MemoryStream(New Byte() {1, 2, 3})))
+    End Sub
+
+    <Fact>
+    Public Sub ItemSettingColumnsLeaveHiddenItemOut()
+        ' Item 0 is hidden, so the long item 10 is the last of the first column and item 11 starts the next.
+        Dim names As String() = Enumerable.Range(0, 12).Select(Function(i) "I" & i).ToArray()
+        names(10) = "A much longer item name than the rest"
+        Dim enabled As Integer() = Enumerable.Repeat(1, 12).ToArray()
+        enabled(0) = 0
+        Using f As New FormMoniItemSetting("T", enabled, names, 10)
+            f.Show()
+            Dim all As New List(Of Control)
+            CollectControls(f, all)
+            Dim longItem As Control = all.Single(Function(c) TypeOf c Is CheckBox AndAlso c.Text = names(10))
+            Dim nextColumn As Control = all.Single(Function(c) TypeOf c Is CheckBox AndAlso c.Text = names(11))
+            Assert.True(nextColumn.Left >= longItem.Right, nextColumn.Left & " < " & longItem.Right)
+        End Using
+    End Sub
+
+    Private Shared Sub CollectControls(c As Control, all As List(Of Control))
+        For Each child As Control In c.Controls
+            all.Add(child)
+            CollectControls(child, all)
+        Next
+    End Sub
+
     Private Shared Sub CollectTexts(c As Control, texts As List(Of String))
         texts.Add(c.Text)
         For Each child As Control In c.Controls
