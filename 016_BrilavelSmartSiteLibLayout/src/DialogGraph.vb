@@ -181,20 +181,20 @@ Friend Class DialogGraph
 
     Private Function FileMemberCheck(ByVal Item As List(Of MeasMemberItem)) As List(Of MeasMemberItem)
         Dim Result As New List(Of MeasMemberItem)
-        For Each Itezm As MeasMemberItem In Item
+        For Each Entry As MeasMemberItem In Item
             For Each meas As ClassMeasMember In SystemManager.GetAllMeasMember
                 With meas
                     If .IsLogic Or Not .Enabled Then Continue For
                     With .Parent
                         '同IDのモジュールがある
-                        If (.InternalID <> 0) AndAlso (.InternalID = Itezm.InternalID) _
-                        OrElse (.ComID = Itezm.ComID And .ModuleID = Itezm.ModuleID And .ModuleType = Itezm.ModuleType) Then
+                        If (.InternalID <> 0) AndAlso (.InternalID = Entry.InternalID) _
+                        OrElse (.ComID = Entry.ComID And .ModuleID = Entry.ModuleID And .ModuleType = Entry.ModuleType) Then
                             '測定数が同じじゃないよ
-                            If (Not Itezm.MaxMemberIndex = .MeasMember.GetUpperBound(0)) _
-                             And meas.MeasMemberIndex = Itezm.MemberIndex Then
+                            If (Not Entry.MaxMemberIndex = .MeasMember.GetUpperBound(0)) _
+                             And meas.MeasMemberIndex = Entry.MemberIndex Then
                                 ModuleApp.WarningMessage(.ModuleComment & My.Resources.DialogGraph_Res.Res_MemberCheckError)
                             Else
-                                Result.Add(Itezm)
+                                Result.Add(Entry)
                             End If
                         End If
                     End With
@@ -242,12 +242,12 @@ Friend Class DialogGraph
         ' Returns True when no list entry holds this member yet, using the same key as
         ' GetMeasMember.
         Dim Result As Boolean = True
-        For Each Itezm As MeasMemberItem In MemberList
+        For Each Entry As MeasMemberItem In MemberList
 
             With Item.Parent
-                If (.ComID = Itezm.ComID And .ModuleID = Itezm.ModuleID And .ModuleType = Itezm.ModuleType) And
-                        .MeasMember.GetUpperBound(0) = Itezm.MaxMemberIndex And
-                        Item.MeasMemberIndex = Itezm.MemberIndex Then
+                If (.ComID = Entry.ComID And .ModuleID = Entry.ModuleID And .ModuleType = Entry.ModuleType) And
+                        .MeasMember.GetUpperBound(0) = Entry.MaxMemberIndex And
+                        Item.MeasMemberIndex = Entry.MemberIndex Then
                     Result = False
                     Exit For
                 End If
