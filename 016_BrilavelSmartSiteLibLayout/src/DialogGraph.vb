@@ -133,17 +133,17 @@ Friend Class DialogGraph
                 For i = 0 To MaxIndex
                     Me.TrendGraph.TG_SetChInfo(i, False, Nothing)
                 Next
-                Dim j As Boolean = False
+                Dim AnyWritten As Boolean = False
                 For Each Item As MeasMemberItem In MemberList
                     Dim meas As ClassMeasMember = GetMeasMember(Item)
                     If meas Is Nothing Then Continue For
                     Me.TrendGraph.TG_SetChInfo(Item.GraphCH, True, meas)
-                    j = True
+                    AnyWritten = True
                 Next
                 Me.Close()
                 ' The graph is started only if at least one channel was written; otherwise it is
                 ' stopped.
-                If j Then
+                If AnyWritten Then
                     TrendGraph.StartSSGraph(True)
                 Else
                     TrendGraph.StopSSGraph()
