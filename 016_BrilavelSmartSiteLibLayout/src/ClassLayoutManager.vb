@@ -187,8 +187,7 @@ Public Class ClassLayoutManager
             Try
                 r = DirectCast(ObjectDeserialize(SysManager.GetLayoutSettingPath(True) & LAYOUT_XML, GetType(List(Of LayoutNode)), 3), List(Of LayoutNode))
             Catch ex As Exception
-                Dim err As Exception = CType(ex, Exception)
-                ClassLog.OutLog("ClassLayoutManager.ReadLayoutXml: " & err.Message, 900)
+                ClassLog.OutLog("ClassLayoutManager.ReadLayoutXml: " & ex.Message, 900)
                 r = Nothing
             End Try
 
@@ -200,7 +199,6 @@ Public Class ClassLayoutManager
                 Try
                     File.WriteAllText(SysManager.GetLayoutSettingPath(True) & UPDATE_MARK_FILE, Now.ToString() & " Update Completed!")
                 Catch ex As Exception
-                    Dim err As Exception = CType(ex, Exception)
                 End Try
             End If
 
@@ -625,7 +623,6 @@ Public Class ClassLayoutManager
             r = True
 
         Catch ex As Exception
-            Dim err As Exception = CType(ex, Exception)
         Finally
             FileClose(f)
         End Try
@@ -665,7 +662,6 @@ Public Class ClassLayoutManager
                 End If
                 ImageFile = Path.GetFileName(ImageFile)
             Catch ex As Exception
-                Dim err As Exception = CType(ex, Exception)
                 ImageFile = ""
             End Try
 
@@ -925,7 +921,6 @@ Public Class ClassLayoutManager
                     Try
                         o.ControlType = DirectCast(o.ControlTypeForXml, EnumLayoutPartsType)
                     Catch ex As Exception
-                        Dim err As Exception = CType(ex, Exception)
                         Continue For
                     End Try
                     AddLayoutParts(o)
@@ -1111,7 +1106,6 @@ Public Class ClassLayoutManager
     ''' only LayoutParts.
     ''' </summary>
     Private Function ReadLayoutXml(LayoutName As String) As ClassLayoutSave
-        Dim err As Exception
         Dim r As ClassLayoutSave
         Dim forLoad As Integer
 
@@ -1119,8 +1113,7 @@ Public Class ClassLayoutManager
             forLoad = 3
             r = DirectCast(ObjectDeserialize(SysManager.GetLayoutSettingPath(True) & LayoutName & ".xml", GetType(ClassLayoutSave), forLoad), ClassLayoutSave)
         Catch ex As Exception
-            err = CType(ex, Exception)
-            ClassLog.OutLog("ClassLayoutManager.ReadItemXml: " & err.Message, 900)
+            ClassLog.OutLog("ClassLayoutManager.ReadItemXml: " & ex.Message, 900)
             r = Nothing
         End Try
 
@@ -1222,7 +1215,6 @@ Public Class ClassLayoutManager
             ' A failed delete is ignored. The tree is still saved without the node.
             File.Delete(SysManager.GetLayoutSettingPath(True) & Layout & ".xml")
         Catch ex As Exception
-            Dim err As Exception = CType(ex, Exception)
         End Try
 
         'ツリー再構成
@@ -1418,8 +1410,7 @@ Public Class ClassLayoutManager
             serializer.Serialize(ms, fs)
             ms.Position = 0
         Catch ex As Exception
-            Dim err As Exception = CType(ex, Exception)
-            ClassLog.OutLog("ObjectSerialize: " & fs.ToString() & ": " & err.Message, 900)
+            ClassLog.OutLog("ObjectSerialize: " & fs.ToString() & ": " & ex.Message, 900)
         End Try
 
         Return ms
@@ -1922,9 +1913,8 @@ Public Class ClassLayoutManager
                     '同一の場合はメッセージの表示なし
                 End If
             Catch ex As Exception
-                Dim err As Exception = CType(ex, Exception)
                 MsgBox(My.Resources.Res_ClassLayout.Res_CopyImageError & vbCrLf & vbCrLf & _
-                       err.Message, MsgBoxStyle.Exclamation)
+                       ex.Message, MsgBoxStyle.Exclamation)
                 Return False
             End Try
         End If
@@ -1951,7 +1941,6 @@ Public Class ClassLayoutManager
                     '同一の場合はメッセージの表示なし
                 End If
             Catch ex As Exception
-                Dim err As Exception = CType(ex, Exception)
                 ' On load a GIF copy error returns False silently. Otherwise it only shows a
                 ' notice and still returns True.
                 If fInitSetup Then Return False 'モジュール選択メニューからの呼出ではエラー時はCopyImageFileで回収
@@ -2033,7 +2022,6 @@ Public Class ClassLayoutManager
 
             End If
         Catch ex As Exception
-            Dim err As Exception = CType(ex, Exception)
         End Try
 
     End Sub
