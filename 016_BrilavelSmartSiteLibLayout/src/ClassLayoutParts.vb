@@ -376,7 +376,7 @@ Public Class Class2300ComButton
         If fSending Then Exit Sub
 
         ' While layout editing is enabled, a click asks for confirmation, with No as the default.
-        If Not MoveEnabled OrElse MsgBox(Res_SendCommand & vbCrLf & vbCrLf & Res_MoveEnabled2, CType(MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2, MsgBoxStyle)) = MsgBoxResult.Yes Then
+        If Not MoveEnabled OrElse MsgBox(Res_SendCommand & vbCrLf & vbCrLf & Res_MoveEnabled2, MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2) = MsgBoxResult.Yes Then
             fSending = True
             ObjIndex = 0
             SendNo = 1
