@@ -105,20 +105,20 @@ Friend Class Control2331MeasTab
 
 
         With Power
-            Dim temp As Integer
+            Dim ClampIndex As Integer
             ' Changing SelectedIndex here raises WiringChanged during load. An index outside the
             ' items throws and is not caught.
             ComboWiring.SelectedIndex = .Wiring
             RadioSuppressOn.Checked = Not .ZeroSuppressOff
             RadioSuppressOff.Checked = .ZeroSuppressOff
             ComboVolt.SelectedIndex = .Volt
-            For temp = 0 To MainObject.Module2331.Clamp2331Value.GetUpperBound(0)
-                If .Clamp = MainObject.Module2331.Clamp2331Value(temp) Then Exit For
+            For ClampIndex = 0 To MainObject.Module2331.Clamp2331Value.GetUpperBound(0)
+                If .Clamp = MainObject.Module2331.Clamp2331Value(ClampIndex) Then Exit For
             Next
-            ' If no entry of Clamp2331Value equals .Clamp, the loop ends with temp one past the
+            ' If no entry of Clamp2331Value equals .Clamp, the loop ends with ClampIndex one past the
             ' upper bound, so it becomes -1 and the clamp selection is cleared.
-            If temp > MainObject.Module2331.Clamp2331Value.GetUpperBound(0) Then temp = -1
-            ComboClamp.SelectedIndex = temp
+            If ClampIndex > MainObject.Module2331.Clamp2331Value.GetUpperBound(0) Then ClampIndex = -1
+            ComboClamp.SelectedIndex = ClampIndex
             CheckCurrOnly.Checked = .TokuCurrOnly
             ' The group stays visible whenever fixed mode is already on, even if the high-level
             ' display setting is off.
