@@ -157,6 +157,7 @@ Public Class Class_3390
     End Function
 
     Public Overrides Function LoadFile() As Boolean
+        Dim PrevRecord As H2300.ClassRecord = Me.Record
         Dim r As Object
         r = Me.MyManager.DeserializeSetting(Me, GetType(StructSave3390))
         If r IsNot Nothing Then
@@ -187,6 +188,7 @@ Public Class Class_3390
 ' Reached when nothing deserialized, a part is missing, or any step above threw. The caller gets
 ' False after the message.
 Err:
+        Me.Record = PrevRecord
         MessageBox.Show(String.Format(My.Resources.Res_Class230x.Res_SettingFileError, CStr(Me.Parent.ID.ToString("00")), Me.ID.ToString("-00")))
         Return False
     End Function
