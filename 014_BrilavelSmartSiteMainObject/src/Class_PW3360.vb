@@ -155,6 +155,7 @@ Public Class Class_PW3360
 
     End Function
     Public Overrides Function LoadFile() As Boolean
+        Dim PrevRecord As H2300.ClassRecord = Me.Record
         '設定ファイル(XML)読み込み
         Dim cls As Object
         cls = MyManager.DeserializeSetting(Me, GetType(StructSavePW3360))
@@ -194,6 +195,7 @@ Public Class Class_PW3360
             End If
         End If
 
+        Me.Record = PrevRecord
         ' This is shown for every failure, including an unreadable file. The constructor then
         ' falls back to default values.
         MessageBox.Show(String.Format(Res_Class230x.Res_SettingFileError, Parent.ID.ToString("00"), Me.ID.ToString("-00")))
