@@ -146,6 +146,7 @@ Public Class Class_PW6001
     End Function
 
     Public Overrides Function LoadFile() As Boolean
+        Dim PrevRecord As H2300.ClassRecord = Me.Record
         Dim obj As Object = MyManager.DeserializeSetting(Me, GetType(StructSavePW6001))
         If Not obj Is Nothing Then
             Try
@@ -172,6 +173,7 @@ Public Class Class_PW6001
 ' Any load failure shows the message and returns False; fields assigned before the failure keep
 ' their new values.
 LoadError:
+        Me.Record = PrevRecord
         MessageBox.Show(String.Format(My.Resources.Res_Class230x.Res_SettingFileError, Parent.ID.ToString("00"), ID.ToString("-00")))
         Return False
     End Function
