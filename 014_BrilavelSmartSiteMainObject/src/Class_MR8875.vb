@@ -174,6 +174,7 @@ Public Class Class_MR8875
 
     ' ファイル読み込み
     Public Overrides Function LoadFile() As Boolean
+        Dim PrevRecord As H2300.ClassRecord = Me.Record
         Dim svdt As Object = Nothing
 
         svdt = MyManager.DeserializeSetting(Me, GetType(StructSaveMR8875))
@@ -208,6 +209,7 @@ Public Class Class_MR8875
 
 ' Reached when deserialization returns Nothing and also after any exception during the checks.
 LoadError:
+        Me.Record = PrevRecord
         MessageBox.Show(String.Format(My.Resources.Res_Class230x.Res_SettingFileError, Parent.ID.ToString("00"), ID.ToString("-00")))
         Return False
     End Function
