@@ -165,6 +165,7 @@ Public Class Class_PQ3198
     ' Load Setting File.
     '****************************************************
     Public Overrides Function LoadFile() As Boolean
+        Dim PrevRecord As H2300.ClassRecord = Me.Record
         Dim p As Object = (MyManager.DeserializeSetting(Me, GetType(_Module_PQ3198.StructSavePQ3198)))
         If p IsNot Nothing Then
             Try
@@ -197,6 +198,7 @@ Public Class Class_PQ3198
             Return True
         End If
 LoadError:
+        Me.Record = PrevRecord
         ' Parent ID 3 and own ID 5 are shown as "03" and "-05".
         MessageBox.Show(String.Format(My.Resources.Res_Class230x.Res_SettingFileError, Parent.ID.ToString("00"), ID.ToString("-00")))
         Return False
