@@ -158,6 +158,7 @@ LOADED:
     End Function
 
     Public Overrides Function LoadFile() As Boolean
+        Dim PrevRecord As H2300.ClassRecord = Me.Record
         Dim s As StructSaveLR8400, o As Object = MyManager.DeserializeSetting(Me, GetType(StructSaveLR8400))
 
         If o IsNot Nothing Then
@@ -191,6 +192,7 @@ LOADED:
         End If
 ' This is also reached when deserialization returns Nothing.
 FILE_ERROR:
+        Me.Record = PrevRecord
         MessageBox.Show(String.Format(My.Resources.Res_Class230x.Res_SettingFileError, _
                                       Parent.ID.ToString("00"), ID.ToString("-00")))
         Return False
