@@ -191,6 +191,7 @@ Public Class Class_MR6000
     End Function
 
     Public Overrides Function LoadFile() As Boolean
+        Dim PrevRecord As H2300.ClassRecord = Me.Record
         Dim Obj As Object = MyManager.DeserializeSetting(Me, GetType(_Module_MR6000.StructSaveMR6000))
         If Not Obj Is Nothing Then
             Dim bResult As Boolean = False
@@ -227,6 +228,7 @@ Public Class Class_MR6000
                 Return True
             End If
         End If
+        Me.Record = PrevRecord
         ' This message is shown for every failure. The IDs print as two digits; for example,
         ' parent 3 and module 1 give "03" and "-01".
         MessageBox.Show(String.Format(My.Resources.Res_Class230x.Res_SettingFileError, Me.Parent.ID.ToString("00"), Me.ID.ToString("-00")))
