@@ -296,9 +296,8 @@ Public MustInherit Class Class_PowerAnalyzerBase
             Dim DispIndex As Integer = 0
             Do Until sr.EndOfStream
                 Dim line As String = sr.ReadLine()
-                ' Lines starting with ' are skipped. An empty line makes line(0) throw, and that
-                ' clears the whole list like any other format error.
-                If line(0) = "'"c Then Continue Do
+                ' Lines starting with ' and empty lines are skipped.
+                If line.Length = 0 OrElse line(0) = "'"c Then Continue Do
 
                 '文字列を区切り文字で分ける。
                 Dim CommandName As String
@@ -422,8 +421,9 @@ Public MustInherit Class Class_PowerAnalyzerBase
     End Function
 
     Public Shared Function Get2300CommandCommandIndex(ByVal DisplayIndex As Integer) As Integer
-        ' Needs the list to be loaded by one of the loading calls first. Returns -1 when no
-        ' command has that display index.
+        ' Does not load the list. Returns -1 when the list is not loaded or no command has that
+        ' display index.
+        If CommandList Is Nothing Then Return -1
         For Each CommandInf In CommandList
             If CommandInf.DisplayIndex = DisplayIndex Then Return CommandInf.CommandIndex
         Next
@@ -782,8 +782,9 @@ Public MustInherit Class Class_PowerAnalyzerBase
             ' Builds a 64-byte bitmap (MAX_INFO_BYTE) over the all-channel list, capped at 512
             ' entries. Bit i is set when entry i is also in the enabled list. For example, entry
             ' 10 sets bit 2 of byte 1. The enabled list is an ordered subsequence of the
-            ' all-channel list, so one DataIndex walking forward is enough. On the first pass
-            ' MemberList(0) is read, so at least one enabled member must exist.
+            ' all-channel list, so one DataIndex walking forward is enough. With no enabled
+            ' member, all bits stay clear.
+            If MemberList.Count = 0 Then Return ret
             For i As Integer = 0 To IIf(MemberList_AllCH.Count > 512, 511, MemberList_AllCH.Count - 1)
                 If MemberList_AllCH(i).Equals(MemberList(DataIndex)) Then
                     ByteIndex = i \ 8
