@@ -228,10 +228,10 @@ Public MustInherit Class Class_PowerLoggerBase
         ' sent twice.
         If SystemManager.StartAsyncComm(Device) = False Then Return False    ''再送抑止
 
+        Me.CallBackDelegate_Completed = CallBackDelegate
         Me.CommRes_smcc = Device.OpenComm(AddressOf SendCompleted)
 
         Device.SendAny(Me.CommRes_smcc, Me.ModuleID, Command)
-        Me.CallBackDelegate_Completed = CallBackDelegate
 
         Return True
     End Function
@@ -289,9 +289,8 @@ Public MustInherit Class Class_PowerLoggerBase
             Dim CommandName As String
             While fr.EndOfStream = False
                 s = fr.ReadLine
-                ' Lines starting with an apostrophe are comments. A blank line throws here,
-                ' which ends loading with an empty list.
-                If s.Chars(0) = "'"c Then Continue While
+                ' Lines starting with an apostrophe are comments. Blank lines are skipped too.
+                If s.Length = 0 OrElse s.Chars(0) = "'"c Then Continue While
                 Dim BinCommandList As New List(Of Byte())
                 DefineStr = Split(s, vbTab)
                 Dim iStart As Integer
@@ -692,6 +691,7 @@ Public MustInherit Class Class_PowerLoggerBase
 
 #Region "アラーム区間累積"
     Private m_AlarmCollectSetting As Module2300MeasModule.ClassAlarmCollectSetting
+    Private ReadOnly m_AlarmCollectSettingLock As New Object
 
     Private Sub InitAlarmCollect(ByVal fNewCreate As Boolean)
         m_AlarmCollectSetting = New Module2300MeasModule.ClassAlarmCollectSetting
@@ -721,14 +721,14 @@ Public MustInherit Class Class_PowerLoggerBase
 
     Public Property AlarmCollectSetting() As Module2300MeasModule.ClassAlarmCollectSetting
         Get
-            SyncLock m_AlarmCollectSetting
+            SyncLock m_AlarmCollectSettingLock
                 ' A clone is returned so callers cannot change the shared setting except
                 ' through the setter, which also saves it to disk.
                 Return m_AlarmCollectSetting.Clone
             End SyncLock
         End Get
         Set(ByVal value As Module2300MeasModule.ClassAlarmCollectSetting)
-            SyncLock m_AlarmCollectSetting
+            SyncLock m_AlarmCollectSettingLock
                 m_AlarmCollectSetting = value
                 ObjectSerialize(Me.GetAlarmSettingFileName, m_AlarmCollectSetting, True)
             End SyncLock
