@@ -229,10 +229,10 @@ Public MustInherit Class Class_RecorderBase
         If CallBackDelegate Is Nothing Then Return False
         If Not SystemManager.StartAsyncComm(Mothar) Then Return False
 
+        CallBackDelegate_Completed = CallBackDelegate
         CommRes_smcc = Mothar.OpenComm(AddressOf SendCompleted)
         Mothar.SendAny(CommRes_smcc, ModuleID, Command)
 
-        CallBackDelegate_Completed = CallBackDelegate
         Return True
     End Function
 
@@ -434,6 +434,7 @@ Public MustInherit Class Class_RecorderBase
     End Function
 
     Public Shared Function Get2300CommandCommandIndex(ByVal DisplayIndex As Integer) As Integer
+        If CommandList Is Nothing Then Return -1
         For Each cmd As Class2300Command In CommandList
             If cmd.DisplayIndex = DisplayIndex Then
                 Return cmd.CommandIndex
@@ -804,6 +805,7 @@ Public MustInherit Class Class_RecorderBase
     'Recorderクラスアラーム自動設定関連
     '-------------------------------------------------------------------------------
     Private m_AlarmCollectSetting As ClassAlarmCollectSetting
+    Private ReadOnly m_AlarmCollectSettingLock As New Object
 
     Private Sub InitAlarmCollect(ByVal fNewCreate As Boolean)
         m_AlarmCollectSetting = New ClassAlarmCollectSetting
@@ -833,14 +835,13 @@ Public MustInherit Class Class_RecorderBase
 
     Public Property AlarmCollectSetting() As ClassAlarmCollectSetting
         Get
-            ' The lock is on the current settings object, and the setter both replaces and
-            ' writes the file.
-            SyncLock (m_AlarmCollectSetting)
+            ' The setter both replaces the settings object and writes the file.
+            SyncLock (m_AlarmCollectSettingLock)
                 Return m_AlarmCollectSetting.Clone
             End SyncLock
         End Get
         Set(ByVal Value As ClassAlarmCollectSetting)
-            SyncLock (m_AlarmCollectSetting)
+            SyncLock (m_AlarmCollectSettingLock)
                 m_AlarmCollectSetting = Value
 
                 ObjectSerialize(GetAlarmSettingFileName(), m_AlarmCollectSetting, True)
