@@ -22,6 +22,7 @@ Public MustInherit Class Class_LoggerBase
     Private Const MAX_INFO_BYTE As Integer = 64
 
     Private m_AlarmCollectSetting As Module2300MeasModule.ClassAlarmCollectSetting
+    Private ReadOnly m_AlarmCollectSettingLock As New Object
 
     ''' <summary>クラスID読み込み処理</summary>
     ''' <returns></returns>
@@ -452,10 +453,10 @@ Public MustInherit Class Class_LoggerBase
     ''' <remarks></remarks>
     Public Shared Function Get2300CommandCommandIndex(ByVal DisplayIndex As Integer) As Integer
         '逆引き
+        If CommandList Is Nothing Then Return -1
         For Each C As Class2300Command In CommandList
-            ' CommandList must already be loaded by one of the methods that call
-            ' InitCommandList, since this lookup does not load it. With duplicate display
-            ' indexes, the first command in file order wins.
+            ' This lookup does not load CommandList; before it is loaded the result is -1.
+            ' With duplicate display indexes, the first command in file order wins.
             If C.DisplayIndex = DisplayIndex Then
                 Return C.CommandIndex
             End If
@@ -916,7 +917,7 @@ Public MustInherit Class Class_LoggerBase
 
     Public Property AlarmCollectSetting() As Module2300MeasModule.ClassAlarmCollectSetting
         Set(ByVal value As Module2300MeasModule.ClassAlarmCollectSetting)
-            SyncLock m_AlarmCollectSetting
+            SyncLock m_AlarmCollectSettingLock
                 ' The new setting is written to the file at once. Callers of the getter
                 ' receive a clone, so their changes reach the file only through this setter or
                 ' SaveAlarmCollectSetting.
@@ -925,7 +926,7 @@ Public MustInherit Class Class_LoggerBase
             End SyncLock
         End Set
         Get
-            SyncLock m_AlarmCollectSetting
+            SyncLock m_AlarmCollectSettingLock
                 ' CloneがSyncLockの外側でされると、その間に値が書き換えられる可能性がある
                 Return m_AlarmCollectSetting.Clone()
             End SyncLock
