@@ -280,9 +280,9 @@ Public MustInherit Class Class2300MeasModule
         ' When StartAsyncComm refuses, nothing has been opened and no state is changed.
         If SystemManager.StartAsyncComm(com) = False Then Return False
 
+        CallBackDelegate_Completed = CallBackDelegate
         CommRes_smcc = com.OpenComm(AddressOf SendCompleted)
         com.SendAny(CommRes_smcc, ModuleID, Command)
-        CallBackDelegate_Completed = CallBackDelegate
         Return True
     End Function
     '-------------------------------------------------------------------------------
@@ -392,9 +392,8 @@ Public MustInherit Class Class2300MeasModule
                 Dim DispIndex As Integer = 0
                 Do While CifReader.EndOfStream = False
                     Dim Line As String = CifReader.ReadLine()
-                    ' Lines starting with an apostrophe are skipped. An empty line throws here
-                    ' and the whole file is rejected.
-                    If Line(0) = "'"c Then Continue Do
+                    ' Lines starting with an apostrophe and empty lines are skipped.
+                    If Line.Length = 0 OrElse Line(0) = "'"c Then Continue Do
                     Dim BinCommandList As New List(Of Byte())
                     Dim DisplayName As String
                     TabChar = Split(Line, vbTab)
@@ -465,8 +464,8 @@ ExitTryReadCif:
     End Function
 
     Public Shared Function Get2300CommandCommandIndex(ByVal DisplayIndex As Integer) As Integer
-        ' The list must already be loaded by one of the other accessors, as this one does not
-        ' call InitCommandList.
+        ' This one does not call InitCommandList; before the list is loaded the result is -1.
+        If CommandList Is Nothing Then Return -1
         For Each cmd As Class2300Command In CommandList
             If cmd.DisplayIndex = DisplayIndex Then Return cmd.CommandIndex
         Next
@@ -750,6 +749,7 @@ ExitTryReadCif:
             Dim Info(MAX_INFO_BYTE - 1) As Byte
             Dim i As Integer
             Dim iMemberInfo As Integer = 0
+            If EnabledMembers.Count = 0 Then Return Info
             For iMember As Integer = 0 To CInt(IIf(AllMembers.Count > 512, 511, AllMembers.Count() - 1))
                 ' Both lists come from GetRecMember in the same order, so one pass with a
                 ' second cursor finds the enabled ones. Bit n sits in byte n \ 8 at bit n Mod
@@ -846,16 +846,17 @@ ExitTryReadCif:
 
     ''' <summary>各モジュールのアラーム収集状態を記録するためのオブジェクト</summary>
     Private m_AlarmCollectSetting As ClassAlarmCollectSetting
+    Private ReadOnly m_AlarmCollectSettingLock As New Object
     Public Property AlarmCollectSetting() As ClassAlarmCollectSetting
         Get
-            SyncLock m_AlarmCollectSetting
+            SyncLock m_AlarmCollectSettingLock
                 ' Callers get a copy, so changes reach this module only through the setter,
                 ' which also writes the file.
                 Return m_AlarmCollectSetting.Clone
             End SyncLock
         End Get
         Set(ByVal Value As ClassAlarmCollectSetting)
-            SyncLock m_AlarmCollectSetting
+            SyncLock m_AlarmCollectSettingLock
                 m_AlarmCollectSetting = Value
                 ObjectSerialize(GetAlarmSettingFileName, m_AlarmCollectSetting, True)
             End SyncLock
