@@ -241,6 +241,7 @@ LoadError:
         If rt <> 1 Then Return rt
 
         '本体設定吸い出し
+        _Module_PW6001.mod_CH_COUNT_PW6001 = CH_COUNT_PW6001
         Dim Low As New _Module_PW6001.ClassPW6001LowPower
         rt = RecvFrom2300_LowPower(CommRes, Low)
         If rt <> 1 Then Return rt
@@ -270,6 +271,7 @@ LoadError:
         Dim rt As Integer = MyBase.GetSettingFromRealModule(CommRes)
         If rt <> 1 Then Return rt
 
+        _Module_PW6001.mod_CH_COUNT_PW6001 = CH_COUNT_PW6001
         Dim Low As New _Module_PW6001.ClassPW6001LowPower
         rt = RecvFrom2300_LowPower(CommRes, Low)
         If rt = 1 Then
@@ -498,6 +500,7 @@ LoadError:
     'インターフェースの形への変換
     Private Function To2300LowPower(ByVal Pc As _Module_PW6001.ClassLowPower_PW6001, ByVal Member() As ModuleMeasMember.ClassMeasMemberSetting) As _Module_PW6001.ClassPW6001LowPower
         'インターフェイス形の変数を宣言
+        _Module_PW6001.mod_CH_COUNT_PW6001 = CH_COUNT_PW6001
         Dim l As New _Module_PW6001.ClassPW6001LowPower
 
         With l
@@ -595,6 +598,7 @@ LoadError:
     '本体形設定をPC形へコンバートしてからPC設定をマスクし、本体形設定に戻す。比較対象をマスクする
     Private Function Mask2300LowPower(ByVal Org As _Module_PW6001.ClassPW6001LowPower) As _Module_PW6001.ClassPW6001LowPower
         ' Fresh defaults make the result depend only on Org.
+        _Module_PW6001.mod_CH_COUNT_PW6001 = CH_COUNT_PW6001
         Dim Pc As New _Module_PW6001.ClassLowPower_PW6001
         Dim Member As ModuleMeasMember.ClassMeasMemberSetting() = CreateMeasMemberSetting()
         ToPCLowPower(Org, Pc, Member)
