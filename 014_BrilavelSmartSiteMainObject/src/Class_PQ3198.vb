@@ -271,6 +271,7 @@ LoadError:
             Return stat
         Else
             ' PQ3198(LowPower)
+            _Module_PQ3198.mod_CH_COUNT_PQ3198 = CH_COUNT_PQ3198
             Dim cl As New _Module_PQ3198.ClassPQ3198LowPower
             stat = RecvFrom2300_LowPower(CommRes, cl)
             If (stat <> 1) Then
@@ -308,6 +309,7 @@ LoadError:
             Return stat
         Else
             ' PQ3198(LowPower)
+            _Module_PQ3198.mod_CH_COUNT_PQ3198 = CH_COUNT_PQ3198
             Dim cl As New _Module_PQ3198.ClassPQ3198LowPower
             stat = RecvFrom2300_LowPower(CommRes, cl)
             If (stat <> 1) Then
@@ -558,6 +560,7 @@ LoadError:
     ' To H2300 Low Power.
     '****************************************************
     Private Function To2300LowPower(ByVal Pc As _Module_PQ3198.ClassLowPower_PQ3198, ByVal Member() As ModuleMeasMember.ClassMeasMemberSetting) As _Module_PQ3198.ClassPQ3198LowPower
+        _Module_PQ3198.mod_CH_COUNT_PQ3198 = CH_COUNT_PQ3198
         Dim l As New _Module_PQ3198.ClassPQ3198LowPower
         With l
             .Comment = Pc.Comment
@@ -660,6 +663,7 @@ LoadError:
     '****************************************************
     Private Function Mask2300LowPower(ByVal Org As _Module_PQ3198.ClassPQ3198LowPower) As _Module_PQ3198.ClassPQ3198LowPower
         ' Temporary Class.
+        _Module_PQ3198.mod_CH_COUNT_PQ3198 = CH_COUNT_PQ3198
         Dim tmpPcLp As New _Module_PQ3198.ClassLowPower_PQ3198
         Dim tmpMeasSet() As ModuleMeasMember.ClassMeasMemberSetting = CreateMeasMemberSetting()
         ToPCLowPower(Org, tmpPcLp, tmpMeasSet)
