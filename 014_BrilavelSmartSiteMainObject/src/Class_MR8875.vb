@@ -294,6 +294,7 @@ LoadError:
         If ret <> 1 Then
             Return ret
         Else
+            mod_CH_COUNT_MR8875 = CH_COUNT_MR8875
             Dim pcl8870 As New ClassMR8875LowPower
             ret = RecvFrom2300_LowPower(CommRes, pcl8870)
             If ret <> 1 Then
@@ -331,6 +332,7 @@ LoadError:
         ret = MyBase.GetSettingFromRealModule(CommRes)
         If ret <> 1 Then Return ret
 
+        mod_CH_COUNT_MR8875 = CH_COUNT_MR8875
         Dim l As New ClassMR8875LowPower
         ret = RecvFrom2300_LowPower(CommRes, l)
         If ret = 1 Then
@@ -577,6 +579,7 @@ LoadError:
     End Sub
 
     Private Function To2300LowPower(ByVal Pc As ClassLowPower_MR8875, ByVal Member() As ModuleMeasMember.ClassMeasMemberSetting) As ClassMR8875LowPower
+        mod_CH_COUNT_MR8875 = CH_COUNT_MR8875
         Dim l As New ClassMR8875LowPower
 
         With l
@@ -669,6 +672,7 @@ LoadError:
     ''' <remarks></remarks>
     Private Function Mask2300LowPower(ByVal Org As ClassMR8875LowPower) As ClassMR8875LowPower
         ' Throwaway objects, so the round trip leaves this module's own settings untouched.
+        mod_CH_COUNT_MR8875 = CH_COUNT_MR8875
         Dim Pc As New ClassLowPower_MR8875() '反転用仮想モジュール
         Dim Member() As ModuleMeasMember.ClassMeasMemberSetting = CreateMeasMemberSetting()
 
