@@ -277,6 +277,7 @@ Public Class Class_LR8410
         Dim res As Integer = MyBase.SettingCheck(CommRes, fToPC, fResultSame)
         If res = 1 Then
             ' This local shadows the LowPower field; it holds what was read back from the device.
+            _Module_LR8410.mod_CH_COUNT_LR8410 = CH_COUNT_LR8410
             Dim LowPower As New _Module_LR8410.ClassLR8410LowPower
             res = RecvFrom2300_LowPower(CommRes, LowPower)
 
@@ -309,6 +310,7 @@ Public Class Class_LR8410
         Dim res As Integer = MyBase.GetSettingFromRealModule(CommRes)
         If res = 1 Then
 
+            _Module_LR8410.mod_CH_COUNT_LR8410 = CH_COUNT_LR8410
             Dim LowPower As New _Module_LR8410.ClassLR8410LowPower
             res = Me.RecvFrom2300_LowPower(CommRes, LowPower)
             If res = 1 Then
@@ -559,6 +561,7 @@ Public Class Class_LR8410
     Private Function To2300LowPower(ByVal Pc As _Module_LR8410.ClassLowPower_LR8410, _
                                     ByVal Member() As ModuleMeasMember.ClassMeasMemberSetting) As _Module_LR8410.ClassLR8410LowPower
 
+        _Module_LR8410.mod_CH_COUNT_LR8410 = CH_COUNT_LR8410
         Dim ret As New _Module_LR8410.ClassLR8410LowPower
         With ret
             Dim iLoop As Integer
@@ -655,6 +658,7 @@ Public Class Class_LR8410
     ''' as out-of-range pt_type, then compare equal in SettingCheck.
     ''' </summary>
     Private Function Mask2300LowPower(ByVal Org As _Module_LR8410.ClassLR8410LowPower) As _Module_LR8410.ClassLR8410LowPower
+        _Module_LR8410.mod_CH_COUNT_LR8410 = CH_COUNT_LR8410
         Dim i2300LowPower As New _Module_LR8410.ClassLowPower_LR8410
         Dim i2300Member() As ModuleMeasMember.ClassMeasMemberSetting = CreateMeasMemberSetting()
 
