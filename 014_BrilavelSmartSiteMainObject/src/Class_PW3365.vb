@@ -229,6 +229,7 @@ Public Class Class_PW3365
     Dim i As Integer = MyBase.SettingCheck(CommRes, fToPC, fResultSame)
     If i <> 1 Then Return i
 
+    mod_CH_COUNT_PW3365 = CH_COUNT_PW3365
     Dim l2300 As New ClassPW3365LowPower()
     i = RecvFrom2300_LowPower(CommRes, l2300)
     If i <> 1 Then Return i
@@ -257,6 +258,7 @@ Public Class Class_PW3365
     Dim i As Integer = MyBase.GetSettingFromRealModule(CommRes)
     If i <> 1 Then Return i
 
+    mod_CH_COUNT_PW3365 = CH_COUNT_PW3365
     Dim lPw3365 As New ClassPW3365LowPower
     i = RecvFrom2300_LowPower(CommRes, lPw3365)
     If i = 1 Then
@@ -473,6 +475,7 @@ Public Class Class_PW3365
 
   '装置用設定情報に変換
   Private Function To2300LowPower(ByVal Pc As ClassLowPower_PW3365, ByVal Member() As ModuleMeasMember.ClassMeasMemberSetting) As ClassPW3365LowPower
+    mod_CH_COUNT_PW3365 = CH_COUNT_PW3365
     Dim x As New ClassPW3365LowPower
     With x
 
@@ -554,6 +557,7 @@ Public Class Class_PW3365
   End Function
 
   Private Function Mask2300LowPower(ByVal Org As ClassPW3365LowPower) As ClassPW3365LowPower
+    mod_CH_COUNT_PW3365 = CH_COUNT_PW3365
     Dim tmp As ClassLowPower_PW3365 = New ClassLowPower_PW3365
     ' Fresh default members are used so that normalizing device data never changes the live
     ' settings.
