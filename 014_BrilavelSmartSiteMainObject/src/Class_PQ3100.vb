@@ -228,6 +228,7 @@ LoadError:
         r = MyBase.SettingCheck(CommRes, fToPC, fResultSame)
         If r <> 1 Then Return r
 
+        _Module_PQ3100.mod_CH_COUNT_PQ3100 = CH_COUNT_PQ3100
         Dim new_ As New _Module_PQ3100.ClassPQ3100LowPower
         '機器から設定を得る
         r = Me.RecvFrom2300_LowPower(CommRes, new_)
@@ -259,6 +260,7 @@ LoadError:
         r = MyBase.GetSettingFromRealModule(CommRes)
         If r <> 1 Then Return r
 
+        _Module_PQ3100.mod_CH_COUNT_PQ3100 = CH_COUNT_PQ3100
         Dim new_ As New _Module_PQ3100.ClassPQ3100LowPower
 
         '機器から設定を得る
@@ -509,6 +511,7 @@ LoadError:
     End Sub
 
     Private Function To2300LowPower(ByVal Pc As _Module_PQ3100.ClassLowPower_PQ3100, ByVal Member() As ModuleMeasMember.ClassMeasMemberSetting) As _Module_PQ3100.ClassPQ3100LowPower
+        _Module_PQ3100.mod_CH_COUNT_PQ3100 = CH_COUNT_PQ3100
         Dim r As New _Module_PQ3100.ClassPQ3100LowPower
 
         With r
@@ -611,6 +614,7 @@ LoadError:
     ''' Built from fresh defaults, so nothing in the result comes from this module's own settings.
     ''' </summary>
     Private Function Mask2300LowPower(ByVal Org As _Module_PQ3100.ClassPQ3100LowPower) As _Module_PQ3100.ClassPQ3100LowPower
+        _Module_PQ3100.mod_CH_COUNT_PQ3100 = CH_COUNT_PQ3100
         Dim ClassLowPower As New _Module_PQ3100.ClassLowPower_PQ3100
         Dim ChSettings() As ModuleMeasMember.ClassMeasMemberSetting = CreateMeasMemberSetting()
 
