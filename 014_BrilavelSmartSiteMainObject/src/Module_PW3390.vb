@@ -317,6 +317,7 @@ ErrorPoint:
         End If
 
         ' Lowpowerクラスの確認
+        mod_CH_COUNT_PW3390 = CH_COUNT_PW3390
         Dim l2300 As New ClassPW3390LowPower
         Status = RecvFrom2300_LowPower(CommRes, l2300)
         If Status <> 1 Then
@@ -361,6 +362,7 @@ ErrorPoint:
         End If
 
         ' Lowpowerを読み込みます。
+        mod_CH_COUNT_PW3390 = CH_COUNT_PW3390
         Dim lPC As New ClassPW3390LowPower
         Status = RecvFrom2300_LowPower(CommRes, lPC)
         If Status <> 1 Then
@@ -598,6 +600,7 @@ ErrorPoint:
     End Sub
 
     Private Function To2300LowPower(ByVal Pc As ClassLowPower_PW3390, ByVal Member As ModuleMeasMember.ClassMeasMemberSetting()) As ClassPW3390LowPower
+        mod_CH_COUNT_PW3390 = CH_COUNT_PW3390
         Dim t As New ClassPW3390LowPower
         With t
             .Comment = Pc.Comment
@@ -680,6 +683,7 @@ ErrorPoint:
     End Function
 
     Private Function Mask2300LowPower(ByVal Org As ClassPW3390LowPower) As ClassPW3390LowPower
+        mod_CH_COUNT_PW3390 = CH_COUNT_PW3390
         Dim pc As New ClassLowPower_PW3390()
         ' Fresh defaults are used so that the result depends only on Org, not on this module's
         ' current settings.
