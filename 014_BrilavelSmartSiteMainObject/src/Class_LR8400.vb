@@ -260,6 +260,7 @@ FILE_ERROR:
         Dim r As Integer = MyBase.SettingCheck(CommRes, fToPC, fResultSame)
         If r <> 1 Then Return r
 
+        mod_CH_COUNT_LR8400 = CH_COUNT_LR8400
         Dim l As ClassLR8400LowPower = New ClassLR8400LowPower
         r = Me.RecvFrom2300_LowPower(CommRes, l)
         If r <> 1 Then Return r
@@ -286,6 +287,7 @@ FILE_ERROR:
     Public Overrides Function GetSettingFromRealModule(ByVal CommRes As Object) As Integer
         Dim r As Integer = MyBase.GetSettingFromRealModule(CommRes)
         If r <> 1 Then Return r
+        mod_CH_COUNT_LR8400 = CH_COUNT_LR8400
         Dim l As ClassLR8400LowPower = New ClassLR8400LowPower
         r = Me.RecvFrom2300_LowPower(CommRes, l)
         If r = 1 Then
@@ -502,6 +504,7 @@ FILE_ERROR:
     End Sub
 
     Private Function To2300LowPower(ByVal Pc As ClassLowPower_LR8400, ByVal Member() As ClassMeasMemberSetting) As ClassLR8400LowPower
+        mod_CH_COUNT_LR8400 = CH_COUNT_LR8400
         Dim Conv As New ClassLR8400LowPower
         With Conv
             .Comment = Pc.Comment
@@ -581,6 +584,7 @@ FILE_ERROR:
     ''' only what both sides can represent.
     ''' </summary>
     Private Function Mask2300LowPower(ByVal Org As ClassLR8400LowPower) As ClassLR8400LowPower
+        mod_CH_COUNT_LR8400 = CH_COUNT_LR8400
         Dim pcl As New ClassLowPower_LR8400
         Dim Member() As ClassMeasMemberSetting = CreateMeasMemberSetting()
         ToPCLowPower(Org, pcl, Member)
