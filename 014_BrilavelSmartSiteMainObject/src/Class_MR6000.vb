@@ -323,6 +323,7 @@ Public Class Class_MR6000
             Return iret
         End If
 
+        mod_CH_COUNT_MR6000 = CH_COUNT_MR6000
         Dim l As New _Module_MR6000.ClassMR6000LowPower
 
         iret = RecvFrom2300_LowPower(CommRes, l)           'このMemberの2300からの設定を読み込む
@@ -360,6 +361,7 @@ Public Class Class_MR6000
             Return iret
         End If
 
+        mod_CH_COUNT_MR6000 = CH_COUNT_MR6000
         Dim l As New _Module_MR6000.ClassMR6000LowPower
 
         iret = RecvFrom2300_LowPower(CommRes, l)           'このMemberの2300からの設定を読み込む
@@ -658,6 +660,7 @@ Public Class Class_MR6000
     Private Function To2300LowPower(ByVal Pc As _Module_MR6000.ClassLowPower_MR6000, _
                                     ByVal Member() As ModuleMeasMember.ClassMeasMemberSetting) As _Module_MR6000.ClassMR6000LowPower
 
+        mod_CH_COUNT_MR6000 = CH_COUNT_MR6000
         Dim l As New _Module_MR6000.ClassMR6000LowPower
         With l
             .Comment = Pc.Comment
@@ -756,6 +759,7 @@ Public Class Class_MR6000
     ''' <remarks></remarks>
     Private Function Mask2300LowPower(ByVal Org As _Module_MR6000.ClassMR6000LowPower) As _Module_MR6000.ClassMR6000LowPower
         ' Fresh objects are used so that masking does not change this module's own settings.
+        mod_CH_COUNT_MR6000 = CH_COUNT_MR6000
         Dim Pc As New _Module_MR6000.ClassLowPower_MR6000
         Dim Member() As ModuleMeasMember.ClassMeasMemberSetting = CreateMeasMemberSetting()
         ToPCLowPower(Org, Pc, Member)
