@@ -1,0 +1,38 @@
+Imports System.IO
+Imports Brilavel.SmartSite.Lib
+Imports Brilavel.SmartSite.MainObject
+Imports Xunit
+
+Public Class Class_3390MendTests
+
+    ''' <summary>Adds one 3390 with the given channel count to the hub, as 008's FormMDI adds an instrument.</summary>
+    Private Shared Function Add3390(ByVal sm As ClassSystemManager, ByVal com As ClassComModule, ByVal ModuleID As Integer, ByVal ChCount As Integer) As ClassMeasModule
+        Dim mm As ClassModuleManager = sm.GetModuleManager
+        Dim ids As New List(Of String), names As New List(Of String), units As New List(Of String)
+        For ch As Integer = 1 To ChCount
+            ids.Add("CH" & ch) : names.Add("c" & ch) : units.Add("W")
+        Next
+        sm.SetChCountModel(com.ComID, ModuleID, ChCount)
+        sm.SetModuleChannel(New Dictionary(Of String, String), "3390", ModuleID.ToString(), ids, names, units)
+        Return mm.AddModuleMeas(SysDefine.MODULE_3390, SysDefine.SearchTreeNode(mm.GetRouteTreeNode, com))
+    End Function
+
+    <Fact>
+    Public Sub SettingsOfFirstUnitAfterSmallerSecondUnit()
+        StartSim()
+        Dim sm As New ClassSystemManager("T" & Guid.NewGuid().ToString("N").Substring(0, 8), True, Nothing)
+        sm.InMapEditor = True
+        sm.Close()
+        Dim mm As ClassModuleManager = sm.GetModuleManager
+        Dim com As ClassComModule = mm.AddModuleCom(SysDefine.MODULE_HUB, mm.GetRouteTreeNode)
+        Dim first As ClassMeasModule = Add3390(sm, com, 1, 3)
+        Add3390(sm, com, 2, 1)
+
+        ' The record first, then the unit's own settings, one entry per channel.
+        Dim settings As List(Of H2300.I2300ClassData) = DirectCast(first, Class_3390).GetListOfModuleSettings()
+        Assert.Equal(3, DirectCast(settings(1), _Module_3390.Class3390LowPower).m_range.Length)
+        sm.ShutDown()
+        Directory.Delete(sm.GetConfigurationPath(False), True)
+    End Sub
+
+End Class
