@@ -181,15 +181,15 @@ Public Class Class_MR8875
 
         If svdt IsNot Nothing Then
             Try
-                Dim svdt230x As StructSaveMR8875 = CType(svdt, StructSaveMR8875)
+                Dim svdt8875 As StructSaveMR8875 = CType(svdt, StructSaveMR8875)
 
                 '--- CH_COUNT 変更の可能性 ---
-                CH_COUNT_MR8875 = svdt230x.MemberSetting.Length
+                CH_COUNT_MR8875 = svdt8875.MemberSetting.Length
 
-                If Not svdt230x.Identity Is Nothing Then Identity = svdt230x.Identity
-                LowPower = svdt230x.LowPower
-                Record = svdt230x.Record
-                MeasMemberSetting = svdt230x.MemberSetting
+                If Not svdt8875.Identity Is Nothing Then Identity = svdt8875.Identity
+                LowPower = svdt8875.LowPower
+                Record = svdt8875.Record
+                MeasMemberSetting = svdt8875.MemberSetting
 
                 ' Every missing part counts as a failed load, so the caller falls back to
                 ' defaults.
@@ -295,17 +295,17 @@ LoadError:
             Return ret
         Else
             mod_CH_COUNT_MR8875 = CH_COUNT_MR8875
-            Dim pcl8870 As New ClassMR8875LowPower
-            ret = RecvFrom2300_LowPower(CommRes, pcl8870)
+            Dim pcl8875 As New ClassMR8875LowPower
+            ret = RecvFrom2300_LowPower(CommRes, pcl8875)
             If ret <> 1 Then
                 Return ret
             Else
-                Dim inst8870 As ClassMR8875LowPower = To2300LowPower(LowPower, MeasMemberSetting)
+                Dim inst8875 As ClassMR8875LowPower = To2300LowPower(LowPower, MeasMemberSetting)
                 ' The device data goes through the PC conversion and back, so fields
                 ' To2300LowPower never sets are normalised. Without this, those fields would
                 ' always show up as a difference.
-                Dim pcl8820Mask As ClassMR8875LowPower = Mask2300LowPower(pcl8870)
-                If Not H2300.CompMemory(pcl8820Mask, inst8870) Then      'メモリー内容を比較
+                Dim pcl8875Mask As ClassMR8875LowPower = Mask2300LowPower(pcl8875)
+                If Not H2300.CompMemory(pcl8875Mask, inst8875) Then      'メモリー内容を比較
                     ' fResultSame is only ever cleared here; otherwise it keeps what the base
                     ' check left.
                     fResultSame = False
@@ -316,7 +316,7 @@ LoadError:
                     Else
                         ' The masked copy is used so that PC-side values come from the same
                         ' normalised data that was compared.
-                        Call ToPCLowPower(pcl8820Mask, LowPower, MeasMemberSetting)
+                        Call ToPCLowPower(pcl8875Mask, LowPower, MeasMemberSetting)
                         Call SetMeasMember(MeasMemberSetting)
                     End If
                 End If
