@@ -221,17 +221,17 @@ Public MustInherit Class Class_RecorderBase
     End Function
 
     Public Function SendBinaryCommand(ByVal CallBackDelegate As Delegate_ArgumentIsInteger, ByVal Command() As Byte) As Boolean
-        Dim Mothar As Class235x = Parent
+        Dim ParentModule235x As Class235x = Parent
 
         ' Only one binary command can be outstanding per instance. A non-null handle means one
         ' is still in flight, and the call returns False without sending.
         If CommRes_smcc IsNot Nothing Then Return False
         If CallBackDelegate Is Nothing Then Return False
-        If Not SystemManager.StartAsyncComm(Mothar) Then Return False
+        If Not SystemManager.StartAsyncComm(ParentModule235x) Then Return False
 
         CallBackDelegate_Completed = CallBackDelegate
-        CommRes_smcc = Mothar.OpenComm(AddressOf SendCompleted)
-        Mothar.SendAny(CommRes_smcc, ModuleID, Command)
+        CommRes_smcc = ParentModule235x.OpenComm(AddressOf SendCompleted)
+        ParentModule235x.SendAny(CommRes_smcc, ModuleID, Command)
 
         Return True
     End Function
