@@ -189,7 +189,7 @@ Public Class Class_3390
 ' False after the message.
 Err:
         Me.Record = PrevRecord
-        MessageBox.Show(String.Format(My.Resources.Res_Class230x.Res_SettingFileError, CStr(Me.Parent.ID.ToString("00")), Me.ID.ToString("-00")))
+        MessageBox.Show(String.Format(My.Resources.Res_Class230x.Res_SettingFileError, Me.Parent.ID.ToString("00"), Me.ID.ToString("-00")))
         Return False
     End Function
     ''' <summary>
