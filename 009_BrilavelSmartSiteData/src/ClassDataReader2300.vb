@@ -104,7 +104,7 @@ Public Class ClassDataReader2300
         If Buffer.GetUpperBound(0) = 2 Then
             Dim m As Integer = CInt(Buffer(2))
             For i As Integer = 1 To m
-                Buffer = Split(LineInput(FileNumber), ",")
+                Buffer = ClassHrpFile.SplitHrpLine(LineInput(FileNumber))
                 Dim Member As New ClassRecModule
                 With Member
                     .ComID = CInt(Buffer(CSVData.comID))
