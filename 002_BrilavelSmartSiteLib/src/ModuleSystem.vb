@@ -692,7 +692,7 @@ Public Module ModuleSystem
                 ' MsgID 0 forces an immediate write. Otherwise the buffer is written once 10
                 ' seconds have passed since the last flush. LastFileWriteDate starts at its
                 ' minimum value, so the first entry is written at once.
-                If MsgID = 0 Or ((FileWriteDate - LastFileWriteDate).TotalSeconds >= 10) Then Flush()
+                If MsgID = 0 Or ((FileWriteDate - LastFileWriteDate).TotalSeconds >= RefreshSecond) Then Flush()
             End SyncLock
         End Sub
 
