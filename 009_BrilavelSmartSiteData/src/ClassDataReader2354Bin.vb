@@ -221,21 +221,21 @@ Public Class ClassDataReader2354Bin
         End Try
 
         Try
-            Dim XX() As String
-            XX = Split(sr.ReadLine, ",")
-            If XX.Length < 5 Then
+            Dim Fields() As String
+            Fields = Split(sr.ReadLine, ",")
+            If Fields.Length < 5 Then
                 Exit Try
             End If
 
             While sr.EndOfStream = False
-                XX = Split(sr.ReadLine, ",")
-                If XX.Length < 7 Then Continue While
+                Fields = Split(sr.ReadLine, ",")
+                If Fields.Length < 7 Then Continue While
                 Dim RecModule As New ClassRecModuleFor2354Bin()
-                RecModule.ComID = CInt(XX(0))
-                RecModule.ModuleID = CInt(XX(1))
-                RecModule.ModuleType = CInt(XX(2))
-                RecModule.RecMemberCount = CInt(XX(3))
-                RecModule.Comment = XX(4)
+                RecModule.ComID = CInt(Fields(0))
+                RecModule.ModuleID = CInt(Fields(1))
+                RecModule.ModuleType = CInt(Fields(2))
+                RecModule.RecMemberCount = CInt(Fields(3))
+                RecModule.Comment = Fields(4)
                 If RecModule.RecMemberCount > 0 Then
                     ModuleLst.Add(RecModule)
                 End If
