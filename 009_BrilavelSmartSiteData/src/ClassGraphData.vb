@@ -77,11 +77,11 @@ Public Class ClassGraphData
         ' newest are equal, otherwise one day before the newest, e.g. newest 10th 12:00 gives 9th
         ' 12:00.
         If CompOn = False OrElse Method <> EnumCompareMethod._date Then
-            If CDate(a_OldestDate) = CDate(a_NewestDate) Then
-                SpecifiedDate = CDate(a_NewestDate)
+            If a_OldestDate = a_NewestDate Then
+                SpecifiedDate = a_NewestDate
             Else
 
-                SpecifiedDate = CDate(a_NewestDate).AddDays(-1)
+                SpecifiedDate = a_NewestDate.AddDays(-1)
             End If
         End If
 
@@ -119,9 +119,9 @@ Public Class ClassGraphData
             Me._alarmList = alarmList
         End If
 
-        Me._OldestDate = CDate(a_OldestDate)
-        Me._NewestDate = CDate(a_NewestDate)
-        Me._dispStartDate = CDate(a_dispStartDate)
+        Me._OldestDate = a_OldestDate
+        Me._NewestDate = a_NewestDate
+        Me._dispStartDate = a_dispStartDate
 
         SetCompareStartDate(a_dispStartDate, a_destStartDate)
         If IsCompareMode Then
@@ -195,9 +195,9 @@ Public Class ClassGraphData
 
         ' Only the three dates are reset; DateList, cursors and cursor values keep their old
         ' contents and no event is raised.
-        Me._OldestDate = CDate(a_dispStartDate)
-        Me._NewestDate = CDate(a_dispStopDate)
-        Me._dispStartDate = CDate(a_dispStartDate)
+        Me._OldestDate = a_dispStartDate
+        Me._NewestDate = a_dispStopDate
+        Me._dispStartDate = a_dispStartDate
 
     End Sub
 
@@ -510,12 +510,12 @@ Public Class ClassGraphData
             Dim strct As ClassMeasCHData.StructCalcData = MeasCHList.Item(i).GetCalcData(Me(CursorKind.CursorA), Me(CursorKind.CursorB))
 
             With Me._cursorABValue(i)
-                .CurAValue = CSng(MeasCHList.Item(i)(Me(CursorKind.CursorA)))
-                .CurBValue = CSng(MeasCHList.Item(i)(Me(CursorKind.CursorB)))
+                .CurAValue = MeasCHList.Item(i)(Me(CursorKind.CursorA))
+                .CurBValue = MeasCHList.Item(i)(Me(CursorKind.CursorB))
                 .Max = strct.Max
                 .Min = strct.Min
-                .MaxValueDate = CDate(strct.MaxDate)
-                .MinValueDate = CDate(strct.MinDate)
+                .MaxValueDate = strct.MaxDate
+                .MinValueDate = strct.MinDate
                 If IsCompareMode = False Then
                     .MaxAbsoluteDate = .MaxValueDate
                     .MinAbsoluteDate = .MinValueDate
