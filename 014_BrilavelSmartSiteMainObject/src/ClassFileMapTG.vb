@@ -421,6 +421,7 @@ Public Class ClassFileMapTG
 
             If Me.lpFileMap.Equals(IntPtr.Zero) = True Then
                 CloseHandle(hFileMap)
+                hFileMap = 0
                 Exit Function
             End If
             ' A new map is filled with the cleared channels (MemID -1) so that a reader never sees
