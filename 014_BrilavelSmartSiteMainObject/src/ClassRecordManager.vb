@@ -930,8 +930,7 @@ Public Class ClassRecordManager
                 RecordSetting.Collect.fSettingCheck Then
             Dim strb As New ClassFuncCheck(SystemManager)
             AddHandler strb.CheckCompleted, AddressOf CheckObject_CheckCompleted
-            strb.Start(False, False, True, Nothing)
-            Return
+            If strb.Start(False, False, True, Nothing) Then Return
         End If
 
         GC.Collect()
