@@ -1,0 +1,32 @@
+Imports System.IO
+Imports Brilavel.SmartSite.Lib
+Imports Brilavel.SmartSite.MainObject
+Imports Xunit
+
+''' <summary>Loading the virtual com of a saved configuration under /SIM.</summary>
+Public Class ClassVirtualComModuleMendTests
+
+    <Fact>
+    Public Sub ConfigurationLoadsWhenVirtualComSettingFileIsMissing()
+        StartSim()
+        Dim sm As New ClassSystemManager("T" & Guid.NewGuid().ToString("N").Substring(0, 8), True, Nothing)
+        sm.InMapEditor = True
+        sm.Close()
+        Dim mm As ClassModuleManager = sm.GetModuleManager
+        Dim vcom As ClassComModule = mm.AddModuleVirtualCom()
+        mm.SaveMapSetting()
+        sm.InMapEditor = False
+        ' The tree still lists the virtual com, its own setting file is gone.
+        mm.DeleteXmlSettingFile(vcom)
+        Assert.False(mm.IsExistXmlSettingFile(vcom))
+
+        Dim again As New ClassSystemManager(sm.GetConfigurationName(), True, Nothing)
+        Dim loaded As ClassComModule = Assert.Single(again.GetAllComModule())
+        Assert.Equal(SysDefine.MODULE_VCOM, loaded.ModuleType)
+        Assert.Empty(loaded.GetAllMeasModule())
+        again.ShutDown()
+        sm.ShutDown()
+        Directory.Delete(sm.GetConfigurationPath(False), True)
+    End Sub
+
+End Class
