@@ -310,7 +310,7 @@ Public Class ClassMeasMember
         Try
             MeasDatePC = Now
             ' In simulation the incoming value is ignored, except for module type 102.
-            If ModuleSystem.SIMULATION AndAlso Parent.ModuleType <> 102 Then
+            If ModuleSystem.SIMULATION AndAlso Parent.ModuleType <> SysDefine.MODULE_CALC Then
                 ' シミュレートモード　かつ　9768以外
                 Value = CalcDebugValue()
             End If
@@ -374,7 +374,7 @@ Public Class ClassMeasMember
             MeasDatePC = Now
 
             ' MeasVal
-            If ModuleSystem.SIMULATION AndAlso Parent.ModuleType <> 102 Then
+            If ModuleSystem.SIMULATION AndAlso Parent.ModuleType <> SysDefine.MODULE_CALC Then
                 ' シミュレートモード　かつ　9768以外
                 Value = CalcDebugValue()
             End If

@@ -696,7 +696,7 @@ BAIL2:
         Dim blnAddedDI As Boolean = False
         Dim blnAddedREG As Boolean = False
         ' Type 12 modules never get addresses and still count as success.
-        If mm.ModuleType = 12 Then
+        If mm.ModuleType = SysDefine.MODULE_2343 Then
             Return True
         End If
         ' A module without members loses any entries it had.
@@ -955,7 +955,7 @@ BAIL3:
             If m.IsLogic <> isLogic Then
                 Continue For
             End If
-            If m.Parent.ModuleType = 12 Then
+            If m.Parent.ModuleType = SysDefine.MODULE_2343 Then
                 Continue For
             End If
             If m.Enabled = False Then

@@ -284,24 +284,24 @@ Public Class ClassModuleManager
         ' "11" ending in "03" gives type 9, ID 4. Non-numeric text makes CInt throw, which
         ' ReadTreeIni catches.
         If Left(KeyStr, 3) = "pc_" Then
-            ModuleType = 100
+            ModuleType = SysDefine.MODULE_PC
             ComID = 0
         Else
             Select Case CInt(Mid(KeyStr, 4, 2))
                 Case 7
-                    ModuleType = 7
+                    ModuleType = SysDefine.MODULE_2351
                 Case 8
-                    ModuleType = 8
+                    ModuleType = SysDefine.MODULE_2352
                 Case 11
-                    ModuleType = 9
+                    ModuleType = SysDefine.MODULE_2353
                 Case 9
-                    ModuleType = 108
+                    ModuleType = SysDefine.MODULE_2352EZL
                 Case 10
-                    ModuleType = 207
+                    ModuleType = SysDefine.MODULE_2351LAN
                 Case 16
-                    ModuleType = 101
+                    ModuleType = SysDefine.MODULE_FAS
                 Case Else
-                    ModuleType = -1 '存在しないモジュール
+                    ModuleType = SysDefine.MODULE_NONE '存在しないモジュール
             End Select
             ComID = CInt(Right(KeyStr, 2)) + 1
         End If
@@ -647,7 +647,7 @@ Public Class ClassModuleManager
         If SysDefine.IsModuleTypePC(ParentType) = False AndAlso SysDefine.IsModuleTypeServer(ParentType) = False Then
             If SysDefine.IsModuleTypeAir(ParentType) = False Then
                 GoTo NONE
-            ElseIf Not ModuleType = 7 Then
+            ElseIf Not ModuleType = SysDefine.MODULE_2351 Then
                 GoTo NONE
             End If
             If Not Me.CanAddChildren(nod) Then Return Nothing
@@ -713,7 +713,7 @@ NONE:
     Public Function AddModuleVirtualCom() As ClassComModule
         ' The virtual com always sits under the root. The tree file is saved at once, because this
         ' path does not go through SaveMapSetting.
-        Dim mod0 As ClassComModule = Me.AddModuleCom(103, -1, Me.RouteTreeNode)
+        Dim mod0 As ClassComModule = Me.AddModuleCom(SysDefine.MODULE_VCOM, -1, Me.RouteTreeNode)
         If mod0 Is Nothing Then
             Return Nothing
         End If

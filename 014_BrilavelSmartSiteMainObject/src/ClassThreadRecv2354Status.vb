@@ -29,7 +29,7 @@ Public Class ClassThreadRecv2354Status
     ''' </summary>
     Public Sub New(ByVal c() As ClassComModule)
         For ch As Integer = 0 To c.Length - 1
-            If c(ch).ModuleType = 16 Then
+            If c(ch).ModuleType = SysDefine.MODULE_2354 Then
                 cm.Add(c(ch))
             End If
         Next

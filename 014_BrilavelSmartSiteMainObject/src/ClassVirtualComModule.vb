@@ -52,7 +52,7 @@ Public Class ClassVirtualComModule
 
      ' This runs after loading, so a comment read from the file is replaced by the default name
      ' for type 103.
-     VComSetting.Comment = GetDefaultModuleName(103)
+     VComSetting.Comment = GetDefaultModuleName(MODULE_VCOM)
    End Sub
 
 	Protected Overrides Sub DisposeFunc()
