@@ -695,7 +695,7 @@ Start1:
         With newnod
             .Text = SysDefine.MakeViewText(newmod)
             .ImageIndex = SysDefine.GetImageIndex(ModuleType)
-            .SelectedImageIndex = CType(.ImageIndex, Integer)
+            .SelectedImageIndex = .ImageIndex
             ' TreeView is Nothing while the tree is not yet attached to a control, for example
             ' during construction, so selection is skipped.
             If .TreeView Is Nothing = False Then
@@ -821,7 +821,7 @@ NoSame:
             With newnod
                 .Text = SysDefine.MakeViewText(newmod)
                 .ImageIndex = SysDefine.GetImageIndex(ModuleType)
-                .SelectedImageIndex = CType(.ImageIndex, Integer)
+                .SelectedImageIndex = .ImageIndex
                 If .TreeView Is Nothing = False Then
                     .TreeView.SelectedNode = newnod
                     newnod.EnsureVisible()
