@@ -825,7 +825,9 @@ Partial Class FormWarningList
                 Try
                     ' Opens the written file with the program associated with its extension. A
                     ' failure here only shows a message; the CSV itself was already written.
-                    DLLDeclare.ShellExecute(Me.Handle.ToInt32, "OPEN", strFILE, Nothing, Nothing, 1) '＜出力したファイルの表示
+                    If DLLDeclare.ShellExecute(Me.Handle.ToInt32, "OPEN", strFILE, Nothing, Nothing, 1) <= 32 Then '＜出力したファイルの表示
+                        Throw New Exception()
+                    End If
                 Catch ex As Exception
                     MsgBox(String.Format(My.Resources.Res_FormWarningList.Res_FileExceError1, strFILE) & vbCrLf & _
                     My.Resources.Res_FormWarningList.Res_FileExceError2, MsgBoxStyle.Information)
