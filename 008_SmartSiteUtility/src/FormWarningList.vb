@@ -604,8 +604,8 @@ Partial Class FormWarningList
             ' 1010-pixel-wide form, the new X is (1920 - 1010) \ 2 = 455.
             Dim overRect As Rectangle = Rectangle.Union(workingArea, formRect)
             If Not workingArea.Equals(overRect) Then
-                Location = New Point((workingArea.Width - Me.Width) \ 2, _
-                                     (workingArea.Height - Me.Height) \ 2)
+                Location = New Point(workingArea.X + (workingArea.Width - Me.Width) \ 2, _
+                                     workingArea.Y + (workingArea.Height - Me.Height) \ 2)
             End If
             ' Scrolls to the top only when the window was hidden, so a user already looking at the
             ' list keeps the scroll position.
