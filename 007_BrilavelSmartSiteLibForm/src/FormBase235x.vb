@@ -57,8 +57,8 @@ Public Class FormBase235x
         ' so they stay paired.
         If Not ComModule Is Nothing Then
             Dim My_WorkingArea As Rectangle = Screen.GetWorkingArea(Me)
-            Me.Left = (My_WorkingArea.Width - Me.Width) \ 2
-            Me.Top = (My_WorkingArea.Height - Me.Height) \ 2
+            Me.Left = My_WorkingArea.Left + (My_WorkingArea.Width - Me.Width) \ 2
+            Me.Top = My_WorkingArea.Top + (My_WorkingArea.Height - Me.Height) \ 2
 
             'COM IDをコンボボックスにセットアップする
             For COM_ID As Integer = 1 To 89
