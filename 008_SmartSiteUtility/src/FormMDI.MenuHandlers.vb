@@ -898,7 +898,9 @@ Partial Public Class FormMDI
             End If
 
             ' The last ShellExecute argument is the show command, 1 being SW_SHOWNORMAL.
-            DLLDeclare.ShellExecute(Me.Handle.ToInt32, "OPEN", Path, Nothing, Nothing, 1)
+            If DLLDeclare.ShellExecute(Me.Handle.ToInt32, "OPEN", Path, Nothing, Nothing, 1) <= 32 Then
+                Throw New Exception()
+            End If
 
         Catch ex As Exception
 
@@ -928,7 +930,9 @@ Partial Public Class FormMDI
 
             ' COL_FILE_NAME is passed as the ShellExecute show command, with the value 1
             ' (SW_SHOWNORMAL).
-            DLLDeclare.ShellExecute(Me.Handle.ToInt32, "OPEN", strHelpFileName, Nothing, Nothing, COL_FILE_NAME)
+            If DLLDeclare.ShellExecute(Me.Handle.ToInt32, "OPEN", strHelpFileName, Nothing, Nothing, COL_FILE_NAME) <= 32 Then
+                Throw New Exception()
+            End If
 
         Catch ex As Exception
 
