@@ -394,7 +394,7 @@ Partial Friend Class FormMail
 
     Private Sub ListViewAdr_MouseMove(ByVal sender As Object, ByVal e As MouseEventArgs) Handles ListViewAdr.MouseMove
         'マウスのボタンが押されていない時は、ドラッグ移動にしない
-        If ListViewMouseDownPoint.IsEmpty Or ListViewAdr.SelectedItems Is Nothing Then
+        If ListViewMouseDownPoint.IsEmpty Or e.Button <> MouseButtons.Left Or ListViewAdr.SelectedItems Is Nothing Then
             ListViewMouseDownPoint = Point.Empty
             Exit Sub
         End If
@@ -418,9 +418,9 @@ Partial Friend Class FormMail
             ListViewAdr.DoDragDrop(adrList, DragDropEffects.All)
             'ドラッグ終了後はカーソルを既定に戻す
             Cursor.Current = Cursors.Default
+            'ドラッグ開始位置をクリアする
+            ListViewMouseDownPoint = Point.Empty
         End If
-        'ドラッグ開始位置をクリアする
-        ListViewMouseDownPoint = Point.Empty
     End Sub
 
     Private Sub ListViewAdr_GiveFeedback(ByVal sender As Object, ByVal e As GiveFeedbackEventArgs) Handles ListViewAdr.GiveFeedback
