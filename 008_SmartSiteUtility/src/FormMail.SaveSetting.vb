@@ -323,7 +323,7 @@ Partial Friend Class FormMail
 
     Private Sub TreeViewMember_MouseMove(ByVal sender As Object, ByVal e As MouseEventArgs) Handles TreeViewMember.MouseMove
         'マウスのボタンが押されていない時は処理しない
-        If TreeViewMouseDownPoint.IsEmpty Or TreeViewMember.SelectedNode Is Nothing Then
+        If TreeViewMouseDownPoint.IsEmpty Or e.Button <> MouseButtons.Left Or TreeViewMember.SelectedNode Is Nothing Then
             TreeViewMouseDownPoint = Point.Empty
             Exit Sub
         End If
@@ -339,9 +339,9 @@ Partial Friend Class FormMail
             TreeViewMember.DoDragDrop(CType(TreeViewMember.SelectedNode.Tag, ClassMeasMember), DragDropEffects.All)
             'ドラッグ終了後はカーソルを既定に戻す
             Cursor.Current = Cursors.Default
+            'ドラッグ開始位置をクリアする
+            TreeViewMouseDownPoint = Point.Empty
         End If
-        'ドラッグ開始位置をクリアする
-        TreeViewMouseDownPoint = Point.Empty
     End Sub
 
     Private Sub TreeViewMember_GiveFeedback(ByVal sender As Object, ByVal e As GiveFeedbackEventArgs) Handles TreeViewMember.GiveFeedback
