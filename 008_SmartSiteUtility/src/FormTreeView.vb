@@ -861,7 +861,7 @@ Public Class FormTreeView
 
     Private Sub ListViewDrag_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ListViewDrag.MouseMove
 
-        If MouseDownPoint.IsEmpty OrElse ListViewDrag.SelectedItems.Count = 0 OrElse EditDisable Then
+        If MouseDownPoint.IsEmpty OrElse e.Button <> Windows.Forms.MouseButtons.Left OrElse ListViewDrag.SelectedItems.Count = 0 OrElse EditDisable Then
             MouseDownPoint = Point.Empty
             Exit Sub
         End If
@@ -885,10 +885,10 @@ Public Class FormTreeView
             ' drop lands.
             ListViewDrag.DoDragDrop(Type.ToString(), DragDropEffects.All)
             EndDragDrop()
-        End If
 
-        ' Reset after every move, so one press cannot start a second drag.
-        MouseDownPoint = Point.Empty
+            ' Reset after the drag, so one press cannot start a second drag.
+            MouseDownPoint = Point.Empty
+        End If
 
     End Sub
 
