@@ -536,6 +536,8 @@ Partial Friend Class FormMail
             Else
                 TestMailAdr = ListViewAdr.Items(0).Text
             End If
+            TestMailAdr = InputBox(My.Resources.FormMail_Res.Res_MailTestAdrMsg, My.Resources.FormMail_Res.Res_MailTestAdrTitle, TestMailAdr)
+            If TestMailAdr = "" Then Exit Sub
             Thr = New Thread(New ThreadStart(AddressOf ThreadMailTest))
             ControlEnabled(False)
             Thr.Start()
@@ -571,7 +573,7 @@ Partial Friend Class FormMail
         '----------------------------------------------------------------
         '   コマンド設定
         '----------------------------------------------------------------
-        Command = InputBox(My.Resources.FormMail_Res.Res_MailTestAdrMsg, My.Resources.FormMail_Res.Res_MailTestAdrTitle, TestMailAdr)
+        Command = TestMailAdr
 
         ' Cancel and an empty entry both return "", so either skips the test.
         If Command <> "" Then            '   キャンセルが押されていなければ
@@ -581,7 +583,7 @@ Partial Friend Class FormMail
             '----------------------------------------------------------------
             '   通信実施
             '----------------------------------------------------------------
-            Application.UseWaitCursor = True
+            Invoke(New MethodInvoker(Sub() Application.UseWaitCursor = True))
 
             ' Only the status of the TESTMAIL query decides the result, because the second call
             ' overwrites RetStatus and the *idn? reply is not examined.
@@ -589,7 +591,7 @@ Partial Friend Class FormMail
             ' Uses LONG_TIMEOUT rather than the module timeout for the server access test.
             RetStatus = ComModule.GetAsciiCommand(MailRes, Command, AccessStatus, 0, CommDriver.LONG_TIMEOUT, 0, True)
 
-            Application.UseWaitCursor = False
+            Invoke(New MethodInvoker(Sub() Application.UseWaitCursor = False))
 
             ComModule.CloseComm(MailRes)
 
@@ -606,14 +608,14 @@ Partial Friend Class FormMail
                 '----------------------------------------------------------------
                 '   異常終了
                 '----------------------------------------------------------------
-                MsgBox(CommDriver.GetCommStatusMessage(RetStatus), MsgBoxStyle.Exclamation)
+                Invoke(New MethodInvoker(Sub() MsgBox(CommDriver.GetCommStatusMessage(RetStatus), MsgBoxStyle.Exclamation)))
 
             ElseIf AccessStatus = "SERVER_ACCESS_OK" Then
 
                 '----------------------------------------------------------------
                 '   正常終了
                 '----------------------------------------------------------------
-                MsgBox(My.Resources.FormMail_Res.Res_SERVER_ACCESS_OK)
+                Invoke(New MethodInvoker(Sub() MsgBox(My.Resources.FormMail_Res.Res_SERVER_ACCESS_OK)))
 
             Else
 
@@ -658,7 +660,7 @@ Partial Friend Class FormMail
                     Msg &= vbCrLf & vbCrLf & StatusMessage
                 End If
 
-                MsgBox(Msg, MsgBoxStyle.Exclamation)
+                Invoke(New MethodInvoker(Sub() MsgBox(Msg, MsgBoxStyle.Exclamation)))
 
             End If
         End If
