@@ -447,7 +447,7 @@ Partial Class FormMail
             .SubItems.Add(m.MailText)
 
             ' Twenty address slots are always added, and unused slots stay empty.
-            For j As Integer = 0 To 19
+            For j As Integer = 0 To MAX_SEND_ADR - 1
                 Dim lsi As ListViewItem.ListViewSubItem
                 lsi = .SubItems.Add("")
                 If j < m.MailAdrList.Count Then
