@@ -635,9 +635,9 @@ Partial Public Class FormMDI
         LayoutManager.CurrentLayout = ClassCurrentLayout.Load()
         Dim currLayoutName As String = LayoutManager.CurrentLayout.CurrentLayoutName
         Dim currLayout As ClassLayoutSave = LayoutManager.ReadLayoutXmlFile(LayoutManager.CurrentLayout.CurrentLayoutName)
-        Dim E9772 As String = "{0} はファイル読み込みエラーが発生したため復元できません。"
+        Dim LayoutReadErrorMsg As String = "{0} はファイル読み込みエラーが発生したため復元できません。"
         If currLayout Is Nothing Then
-            MsgBox(String.Format(E9772, currLayoutName), MsgBoxStyle.Exclamation)
+            MsgBox(String.Format(LayoutReadErrorMsg, currLayoutName), MsgBoxStyle.Exclamation)
             SystemManager.LayoutOwnerControl = New ScrollableControl()
             SystemManager.LayoutPictureBox = New PictureBox()
             RemoveHandler LayoutManager.LoadLayoutEvent, AddressOf LayoutManager_LoadLayoutEvent
