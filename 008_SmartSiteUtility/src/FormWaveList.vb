@@ -99,7 +99,7 @@ Friend Class FormWaveList
     End Sub
 
     Private Sub FormWaveList_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
-        ' JIRA0925 波形選択を▲×で閉じたときの終了処理追加
+        ' 波形選択を▲×で閉じたときの終了処理追加
         RemoveHandler RecordManager.RecordStartStopCompleted, AddressOf RecordStartStopCompleted
 
         SSWv.Dispose()
