@@ -960,7 +960,7 @@ Friend Class FormDemandOption
     ''' <param name="e">MouseMove情報</param>
     ''' <remarks></remarks>
     Private Sub ListViewAdr_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ListViewAddress.MouseMove
-        If ListViewMouseDownPoint.IsEmpty = True Or ListViewAddress.SelectedItems Is Nothing Then
+        If ListViewMouseDownPoint.IsEmpty = True Or ListViewAddress.SelectedItems Is Nothing Or e.Button <> Windows.Forms.MouseButtons.Left Then
             ListViewMouseDownPoint = Point.Empty
             Exit Sub
         End If
@@ -984,9 +984,9 @@ Friend Class FormDemandOption
             ' accepts only that type.
             ListViewAddress.DoDragDrop(Items, DragDropEffects.All) 'ドラッグ開始
             Cursor.Current = Cursors.Default
+            ' Reset after each drag, so every drag needs a new press.
+            ListViewMouseDownPoint = Point.Empty
         End If
-        ' Reset after each move, so every drag needs a new press.
-        ListViewMouseDownPoint = Point.Empty
     End Sub
     ''' <summary>
     ''' ListViewのGiveFeedbackイベント
