@@ -1040,7 +1040,7 @@ ERR_RETURN:
 				' zero length byte.
 				If s <> "" Then	'空文字は1つのコマンドの終端を表している (1つのコマンドを2つのコマンドに自動分轄していれている)
 					Dim strAry() As String = Split(Trim(s), " ")
-					If pos + strAry.Length > MaxLength Then
+					If pos + 1 + strAry.Length > MaxLength Then
 						ReDim CommandList(-1)
 						Return CommandList
 					End If
@@ -1117,7 +1117,7 @@ ERR_RETURN:
 				End If
 			End With
 			Data = enc.GetBytes(strData)
-			If Pos + Data.Length > MaxLength Then
+			If Pos + 1 + Data.Length > MaxLength Then
 				ReDim CommandList(-1)
 				Return CommandList
 			End If
