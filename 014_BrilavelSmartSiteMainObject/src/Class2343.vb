@@ -988,7 +988,7 @@ ERR_RETURN:
 		Dim rs2 As New Module2343.Class2300RsLink2
 		Try
 			With rs2
-				' CByte and CShort throw on out-of-range values. The exception is logged at 906
+				' CByte and CShort throw on out-of-range values. The exception is logged at 900
 				' and rs2 is returned with an empty command list.
 				.Interval = CByte(Pc.Comm.Interval)
 				.CommandWait = CShort(Pc.Comm.CommandWait)
