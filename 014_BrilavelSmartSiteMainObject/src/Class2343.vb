@@ -1031,7 +1031,7 @@ ERR_RETURN:
 	Private Function MakeAnyCommandList(ByVal Data() As String, ByVal fInputBinHex As Boolean, ByVal MaxLength As Integer) As Byte()
 		Dim CommandList(MaxLength - 1) As Byte
 		Dim blank(-1) As Byte
-		Dim sjisEnc As New System.Text.ASCIIEncoding ' 2343インスタンスのエンコードは設定ファイルのエンコードに関係なくアスキー固定なので注意！
+		Dim asciiEnc As New System.Text.ASCIIEncoding ' 2343インスタンスのエンコードは設定ファイルのエンコードに関係なくアスキー固定なので注意！
 
 		If fInputBinHex Then ' 空白区切りの数字の集合を1バイトコードに変換
 			Dim pos As Integer = 0
@@ -1058,7 +1058,7 @@ ERR_RETURN:
 		Else ' 文字列をASCIIでエンコード
 			Dim pos As Integer = 0
 			For Each s As String In Data
-				blank = sjisEnc.GetBytes(Trim(s))
+				blank = asciiEnc.GetBytes(Trim(s))
 				If pos + 1 + blank.Length > MaxLength Then
 					ReDim CommandList(-1)
 					Return CommandList
