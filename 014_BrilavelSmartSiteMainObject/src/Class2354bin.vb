@@ -212,7 +212,7 @@ EndSub:
         Dim EndTime As Integer = CInt(IIf(iPeriodEnd < Me.CFSetting.StopTime2300, iPeriodEnd, Me.CFSetting.StopTime2300))
         Dim iTime As Integer = StartTime
         ' One day in seconds (86400). Each pass of the loop below handles one day's files.
-        Const a_intAlramChkCycle As Integer = 60 * 60 * 24  ' アラームデータをCHK
+        Const OneDaySec As Integer = 60 * 60 * 24  ' アラームデータをCHK
 
         Dim bResult As Boolean = True
 
@@ -238,7 +238,7 @@ EndSub:
                 Exit While
             End If
 
-            iTime += a_intAlramChkCycle
+            iTime += OneDaySec
             If iTime > EndTime AndAlso H2300.ToDate(iTime).Date = H2300.ToDate(EndTime).Date Then
                 iTime = EndTime
             End If
