@@ -514,7 +514,9 @@ Public Module ModuleSystem
 
         Dim BackupName As String = FileName.Replace(BaseName, BackupBaseName)
 
-        If which = 3 Then
+        If which = 4 Then
+            Return BackupName.ToLower.Replace(HomePathYen.ToLower, HomePathYen & "ErrorSettings\initial\")
+        ElseIf which = 3 Then
             Return BackupName.ToLower.Replace(HomePathYen.ToLower, HomePathYen & "ErrorSettings\prev\")
         ElseIf which = 2 Then
             Return BackupName.ToLower.Replace(HomePathYen.ToLower, HomePathYen & "ErrorSettings\same\")
@@ -683,14 +685,14 @@ Public Module ModuleSystem
                 ' dropped and a single marker line is left in its place.
                 If LogList.Count > 10000 Then
                     LogList.Clear()
-                    LogList.Add(FileWriteDate.ToString("HH:mm:ss, 900, Log Buffer Full. Cleared."))
+                    LogList.Add(FileWriteDate.ToString("HH:mm:ss") & ", 900, Log Buffer Full. Cleared.")
                 End If
                 LogList.Add(LogString)
                 LogDate = FileWriteDate
                 ' MsgID 0 forces an immediate write. Otherwise the buffer is written once 10
                 ' seconds have passed since the last flush. LastFileWriteDate starts at its
                 ' minimum value, so the first entry is written at once.
-                If MsgID = 0 Or ((FileWriteDate - LastFileWriteDate).TotalSeconds >= 10) Then Flush()
+                If MsgID = 0 Or ((FileWriteDate - LastFileWriteDate).TotalSeconds >= RefreshSecond) Then Flush()
             End SyncLock
         End Sub
 

@@ -604,8 +604,8 @@ Partial Class FormWarningList
             ' 1010-pixel-wide form, the new X is (1920 - 1010) \ 2 = 455.
             Dim overRect As Rectangle = Rectangle.Union(workingArea, formRect)
             If Not workingArea.Equals(overRect) Then
-                Location = New Point((workingArea.Width - Me.Width) \ 2, _
-                                     (workingArea.Height - Me.Height) \ 2)
+                Location = New Point(workingArea.X + (workingArea.Width - Me.Width) \ 2, _
+                                     workingArea.Y + (workingArea.Height - Me.Height) \ 2)
             End If
             ' Scrolls to the top only when the window was hidden, so a user already looking at the
             ' list keeps the scroll position.
@@ -825,7 +825,9 @@ Partial Class FormWarningList
                 Try
                     ' Opens the written file with the program associated with its extension. A
                     ' failure here only shows a message; the CSV itself was already written.
-                    DLLDeclare.ShellExecute(Me.Handle.ToInt32, "OPEN", strFILE, Nothing, Nothing, 1) '＜出力したファイルの表示
+                    If DLLDeclare.ShellExecute(Me.Handle.ToInt32, "OPEN", strFILE, Nothing, Nothing, 1) <= 32 Then '＜出力したファイルの表示
+                        Throw New Exception()
+                    End If
                 Catch ex As Exception
                     MsgBox(String.Format(My.Resources.Res_FormWarningList.Res_FileExceError1, strFILE) & vbCrLf & _
                     My.Resources.Res_FormWarningList.Res_FileExceError2, MsgBoxStyle.Information)

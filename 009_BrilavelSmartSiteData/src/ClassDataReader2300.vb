@@ -104,7 +104,7 @@ Public Class ClassDataReader2300
         If Buffer.GetUpperBound(0) = 2 Then
             Dim m As Integer = CInt(Buffer(2))
             For i As Integer = 1 To m
-                Buffer = Split(LineInput(FileNumber), ",")
+                Buffer = ClassHrpFile.SplitHrpLine(LineInput(FileNumber))
                 Dim Member As New ClassRecModule
                 With Member
                     .ComID = CInt(Buffer(CSVData.comID))
@@ -564,6 +564,7 @@ L0:
                 Exit Sub
             End If
             Do Until sr.EndOfStream
+                Try
                 Dim AlarmBuffer As New List(Of String)(ReadLine(sr))
                 Dim Date_ As DateTime = CDate(AlarmBuffer(0))
                 Dim AlarmItem As New ClassAlarmDataItem
@@ -619,6 +620,9 @@ L0:
                 If Index < 0 Then
                     RecModule.AlarmList.Insert(-(Index + 1), data)
                 End If
+                Catch
+                    ClassLog.OutLog(AlarmFileName & " has a line that could not be read.", 900)
+                End Try
             Loop
         Catch ex As Exception
         Finally

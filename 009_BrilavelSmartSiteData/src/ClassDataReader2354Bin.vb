@@ -221,21 +221,21 @@ Public Class ClassDataReader2354Bin
         End Try
 
         Try
-            Dim XX() As String
-            XX = Split(sr.ReadLine, ",")
-            If XX.Length < 5 Then
+            Dim Fields() As String
+            Fields = Split(sr.ReadLine, ",")
+            If Fields.Length < 5 Then
                 Exit Try
             End If
 
             While sr.EndOfStream = False
-                XX = Split(sr.ReadLine, ",")
-                If XX.Length < 7 Then Continue While
+                Fields = Split(sr.ReadLine, ",")
+                If Fields.Length < 7 Then Continue While
                 Dim RecModule As New ClassRecModuleFor2354Bin()
-                RecModule.ComID = CInt(XX(0))
-                RecModule.ModuleID = CInt(XX(1))
-                RecModule.ModuleType = CInt(XX(2))
-                RecModule.RecMemberCount = CInt(XX(3))
-                RecModule.Comment = XX(4)
+                RecModule.ComID = CInt(Fields(0))
+                RecModule.ModuleID = CInt(Fields(1))
+                RecModule.ModuleType = CInt(Fields(2))
+                RecModule.RecMemberCount = CInt(Fields(3))
+                RecModule.Comment = Fields(4)
                 If RecModule.RecMemberCount > 0 Then
                     ModuleLst.Add(RecModule)
                 End If
@@ -986,7 +986,7 @@ Public Class ClassDataReader2354Bin
                     ' file is not tried again until ClearData empties ReadDateList. Not
                     ' posDate turns the negative BinarySearch result into the insertion index,
                     ' which keeps the list sorted for later searches.
-                    RecModule.ReadDateList.Insert(Not posDate, d)
+                    If ReadMode <> IDataReader.idrReadMode.The0HourIsPrevDay OrElse d < StopDate Then RecModule.ReadDateList.Insert(Not posDate, d)
 
                     ' This gives the position of this step in the whole job, counted down from
                     ' the end so that the event receives an ascending number. Example:
@@ -1749,7 +1749,7 @@ Public Class ClassDataReader2354Bin
                                 If BinInfo.ClassID = CLASSID_VARIABLE_DATA Then
                                     If SearchStopTime2343(br, BinInfo.MeasEndTime2300, BinInfo.RecordCount) = False Then
                                         rtn = READ_INFO_ERROR.ERR_ANY
-                                        Exit Try
+                                        Return rtn
                                     End If
                                 End If
                             End With

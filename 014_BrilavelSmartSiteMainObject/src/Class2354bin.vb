@@ -41,7 +41,7 @@ Public Class Class2354bin
 
     Public ReadOnly Property ResultMessage As Boolean
         Get
-            Return Result_Msg
+            Return Result_Msg <> ""
         End Get
     End Property
     Private Function ReadModuleConfigFromIniFile(cModuleConfig As classMSetting) As Boolean
@@ -145,6 +145,7 @@ Public Class Class2354bin
 
                     ReDim ModuleSetting(minfo.Length - 1)
                     For i As Integer = 0 To minfo.Length - 1
+                        If minfo(i) Is Nothing Then GoTo EndSub
                         Dim cConfig As New classMSetting
                         cConfig.CommID = minfo(i).ComID
                         cConfig.ModuleID = minfo(i).ModuleID
@@ -211,7 +212,7 @@ EndSub:
         Dim EndTime As Integer = CInt(IIf(iPeriodEnd < Me.CFSetting.StopTime2300, iPeriodEnd, Me.CFSetting.StopTime2300))
         Dim iTime As Integer = StartTime
         ' One day in seconds (86400). Each pass of the loop below handles one day's files.
-        Const a_intAlramChkCycle As Integer = 60 * 60 * 24  ' アラームデータをCHK
+        Const OneDaySec As Integer = 60 * 60 * 24  ' アラームデータをCHK
 
         Dim bResult As Boolean = True
 
@@ -237,7 +238,10 @@ EndSub:
                 Exit While
             End If
 
-            iTime += a_intAlramChkCycle
+            iTime += OneDaySec
+            If iTime > EndTime AndAlso H2300.ToDate(iTime).Date = H2300.ToDate(EndTime).Date Then
+                iTime = EndTime
+            End If
 
         End While
         Return bResult
@@ -283,6 +287,9 @@ EndSub:
         End If
 
         For i As Integer = 0 To minfo.Length - 1
+            If minfo(i) Is Nothing Then
+                Return False
+            End If
             With minfo(i)
                 ' Every module gets the same StartDate, taken from the recorded start time.
                 .StartDate = H2300.ToDate(CFSetting.StartTime2300)

@@ -284,24 +284,24 @@ Public Class ClassModuleManager
         ' "11" ending in "03" gives type 9, ID 4. Non-numeric text makes CInt throw, which
         ' ReadTreeIni catches.
         If Left(KeyStr, 3) = "pc_" Then
-            ModuleType = 100
+            ModuleType = SysDefine.MODULE_PC
             ComID = 0
         Else
             Select Case CInt(Mid(KeyStr, 4, 2))
                 Case 7
-                    ModuleType = 7
+                    ModuleType = SysDefine.MODULE_2351
                 Case 8
-                    ModuleType = 8
+                    ModuleType = SysDefine.MODULE_2352
                 Case 11
-                    ModuleType = 9
+                    ModuleType = SysDefine.MODULE_2353
                 Case 9
-                    ModuleType = 108
+                    ModuleType = SysDefine.MODULE_2352EZL
                 Case 10
-                    ModuleType = 207
+                    ModuleType = SysDefine.MODULE_2351LAN
                 Case 16
-                    ModuleType = 101
+                    ModuleType = SysDefine.MODULE_FAS
                 Case Else
-                    ModuleType = -1 '存在しないモジュール
+                    ModuleType = SysDefine.MODULE_NONE '存在しないモジュール
             End Select
             ComID = CInt(Right(KeyStr, 2)) + 1
         End If
@@ -647,7 +647,7 @@ Public Class ClassModuleManager
         If SysDefine.IsModuleTypePC(ParentType) = False AndAlso SysDefine.IsModuleTypeServer(ParentType) = False Then
             If SysDefine.IsModuleTypeAir(ParentType) = False Then
                 GoTo NONE
-            ElseIf Not ModuleType = 7 Then
+            ElseIf Not ModuleType = SysDefine.MODULE_2351 Then
                 GoTo NONE
             End If
             If Not Me.CanAddChildren(nod) Then Return Nothing
@@ -685,6 +685,9 @@ Start1:
         ' node.
         Dim newmod As ClassComModule = LibBridge.ClassBridge.CreateComModule(Me, ModuleType, ID, fAuto)
         Me.ComModuleList.Add(newmod)
+        If fAuto = True Then
+            AddHandler newmod.UpdateSetting, AddressOf Me.UpdateComSetting
+        End If
         Dim newnod As TreeNode = nod.Nodes.Add("")
         newnod.Tag = newmod
         newmod.Load(newnod, fAuto)
@@ -692,7 +695,7 @@ Start1:
         With newnod
             .Text = SysDefine.MakeViewText(newmod)
             .ImageIndex = SysDefine.GetImageIndex(ModuleType)
-            .SelectedImageIndex = CType(.ImageIndex, Integer)
+            .SelectedImageIndex = .ImageIndex
             ' TreeView is Nothing while the tree is not yet attached to a control, for example
             ' during construction, so selection is skipped.
             If .TreeView Is Nothing = False Then
@@ -710,7 +713,7 @@ NONE:
     Public Function AddModuleVirtualCom() As ClassComModule
         ' The virtual com always sits under the root. The tree file is saved at once, because this
         ' path does not go through SaveMapSetting.
-        Dim mod0 As ClassComModule = Me.AddModuleCom(103, -1, Me.RouteTreeNode)
+        Dim mod0 As ClassComModule = Me.AddModuleCom(SysDefine.MODULE_VCOM, -1, Me.RouteTreeNode)
         If mod0 Is Nothing Then
             Return Nothing
         End If
@@ -818,7 +821,7 @@ NoSame:
             With newnod
                 .Text = SysDefine.MakeViewText(newmod)
                 .ImageIndex = SysDefine.GetImageIndex(ModuleType)
-                .SelectedImageIndex = CType(.ImageIndex, Integer)
+                .SelectedImageIndex = .ImageIndex
                 If .TreeView Is Nothing = False Then
                     .TreeView.SelectedNode = newnod
                     newnod.EnsureVisible()
@@ -1009,6 +1012,8 @@ NoSame:
 
         Next
         DataX.Sort(AddressOf SortFunc)
+        Dim rows As List(Of StructTree) = DataX
+        DataX = rows.OrderBy(Function(t) TreeDepth(rows, t)).ToList()
         Dim TmpX As StructSaveTree
         TmpX.TreeData = DataX.ToArray
         ModuleSystem.ObjectSerialize(System.IO.Path.Combine(TmpPath, TREE_XML), TmpX, True)
@@ -1037,6 +1042,21 @@ StartError:
     ''' </summary>
     Private Function SortFunc(ByVal a As StructTree, ByVal b As StructTree) As Integer
         Return a.MyID - b.MyID
+    End Function
+
+    ''' <summary>
+    ''' Number of ancestors of a row below the PC, so parents order before their children.
+    ''' </summary>
+    Private Function TreeDepth(ByVal rows As List(Of StructTree), ByVal row As StructTree) As Integer
+        Dim depth As Integer = 0
+        Do While SysDefine.IsModuleTypePC(row.ParentType) = False AndAlso depth < rows.Count
+            Dim parentID As Integer = row.ParentID
+            Dim idx As Integer = rows.FindIndex(Function(r) r.MyID = parentID)
+            If idx < 0 Then Exit Do
+            row = rows(idx)
+            depth += 1
+        Loop
+        Return depth
     End Function
 #End Region
 

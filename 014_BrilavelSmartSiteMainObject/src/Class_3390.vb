@@ -157,6 +157,7 @@ Public Class Class_3390
     End Function
 
     Public Overrides Function LoadFile() As Boolean
+        Dim PrevRecord As H2300.ClassRecord = Me.Record
         Dim r As Object
         r = Me.MyManager.DeserializeSetting(Me, GetType(StructSave3390))
         If r IsNot Nothing Then
@@ -187,7 +188,8 @@ Public Class Class_3390
 ' Reached when nothing deserialized, a part is missing, or any step above threw. The caller gets
 ' False after the message.
 Err:
-        MessageBox.Show(String.Format(My.Resources.Res_Class230x.Res_SettingFileError, CStr(Me.Parent.ID.ToString("00")), Me.ID.ToString("-00")))
+        Me.Record = PrevRecord
+        MessageBox.Show(String.Format(My.Resources.Res_Class230x.Res_SettingFileError, Me.Parent.ID.ToString("00"), Me.ID.ToString("-00")))
         Return False
     End Function
     ''' <summary>
@@ -265,6 +267,7 @@ Err:
         If sts <> 1 Then
             Return sts
         End If
+        mod_CH_COUNT_3390 = Me.CH_COUNT_3390
         Dim rp2300 As New Class3390LowPower
         sts = Me.RecvFrom2300_LowPower(CommRes, rp2300)
         If sts <> 1 Then
@@ -296,6 +299,7 @@ Err:
         If sts <> 1 Then
             Return sts
         End If
+        mod_CH_COUNT_3390 = Me.CH_COUNT_3390
         Dim rp2300 As New Class3390LowPower
         sts = Me.RecvFrom2300_LowPower(CommRes, rp2300)
         If sts = 1 Then
@@ -539,6 +543,7 @@ Err:
     End Sub
     Private Function To2300LowPower(ByVal Pc As ClassLowPower_3390 _
                 , ByVal Member() As ModuleMeasMember.ClassMeasMemberSetting) As Class3390LowPower
+        mod_CH_COUNT_3390 = Me.CH_COUNT_3390
         Dim l As Class3390LowPower = New Class3390LowPower
         With l
             .Comment = Pc.Comment
@@ -648,6 +653,7 @@ Err:
     ''' which makes the record comparable with To2300LowPower output.
     ''' </summary>
     Private Function Mask2300LowPower(ByVal Org As Class3390LowPower) As Class3390LowPower
+        mod_CH_COUNT_3390 = Me.CH_COUNT_3390
         Dim ToPc As ClassLowPower_3390 = New ClassLowPower_3390
         Dim Member() As ModuleMeasMember.ClassMeasMemberSetting = Me.CreateMeasMemberSetting
         Me.ToPCLowPower(Org, ToPc, Member)

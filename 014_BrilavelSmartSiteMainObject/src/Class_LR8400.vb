@@ -158,6 +158,7 @@ LOADED:
     End Function
 
     Public Overrides Function LoadFile() As Boolean
+        Dim PrevRecord As H2300.ClassRecord = Me.Record
         Dim s As StructSaveLR8400, o As Object = MyManager.DeserializeSetting(Me, GetType(StructSaveLR8400))
 
         If o IsNot Nothing Then
@@ -191,6 +192,7 @@ LOADED:
         End If
 ' This is also reached when deserialization returns Nothing.
 FILE_ERROR:
+        Me.Record = PrevRecord
         MessageBox.Show(String.Format(My.Resources.Res_Class230x.Res_SettingFileError, _
                                       Parent.ID.ToString("00"), ID.ToString("-00")))
         Return False
@@ -258,6 +260,7 @@ FILE_ERROR:
         Dim r As Integer = MyBase.SettingCheck(CommRes, fToPC, fResultSame)
         If r <> 1 Then Return r
 
+        mod_CH_COUNT_LR8400 = CH_COUNT_LR8400
         Dim l As ClassLR8400LowPower = New ClassLR8400LowPower
         r = Me.RecvFrom2300_LowPower(CommRes, l)
         If r <> 1 Then Return r
@@ -284,6 +287,7 @@ FILE_ERROR:
     Public Overrides Function GetSettingFromRealModule(ByVal CommRes As Object) As Integer
         Dim r As Integer = MyBase.GetSettingFromRealModule(CommRes)
         If r <> 1 Then Return r
+        mod_CH_COUNT_LR8400 = CH_COUNT_LR8400
         Dim l As ClassLR8400LowPower = New ClassLR8400LowPower
         r = Me.RecvFrom2300_LowPower(CommRes, l)
         If r = 1 Then
@@ -500,6 +504,7 @@ FILE_ERROR:
     End Sub
 
     Private Function To2300LowPower(ByVal Pc As ClassLowPower_LR8400, ByVal Member() As ClassMeasMemberSetting) As ClassLR8400LowPower
+        mod_CH_COUNT_LR8400 = CH_COUNT_LR8400
         Dim Conv As New ClassLR8400LowPower
         With Conv
             .Comment = Pc.Comment
@@ -579,6 +584,7 @@ FILE_ERROR:
     ''' only what both sides can represent.
     ''' </summary>
     Private Function Mask2300LowPower(ByVal Org As ClassLR8400LowPower) As ClassLR8400LowPower
+        mod_CH_COUNT_LR8400 = CH_COUNT_LR8400
         Dim pcl As New ClassLowPower_LR8400
         Dim Member() As ClassMeasMemberSetting = CreateMeasMemberSetting()
         ToPCLowPower(Org, pcl, Member)

@@ -173,8 +173,10 @@ Public Class Class_LR8410
         Dim o As Object = MyManager.DeserializeSetting(Me, GetType(_Module_LR8410.StructSaveLR8410))
         If o IsNot Nothing Then
             Try
-                CH_COUNT_LR8410 = CType(o, _Module_LR8410.StructSaveLR8410).MemberSetting.Length
-                With CType(o, _Module_LR8410.StructSaveLR8410)
+                Dim st As _Module_LR8410.StructSaveLR8410 = CType(o, _Module_LR8410.StructSaveLR8410)
+                If st.Record Is Nothing OrElse st.LowPower Is Nothing OrElse st.MemberSetting Is Nothing Then Throw New Exception
+                CH_COUNT_LR8410 = st.MemberSetting.Length
+                With st
                     If .Identity IsNot Nothing Then Identity = .Identity
                     LowPower = .LowPower
                     Record = .Record
@@ -275,6 +277,7 @@ Public Class Class_LR8410
         Dim res As Integer = MyBase.SettingCheck(CommRes, fToPC, fResultSame)
         If res = 1 Then
             ' This local shadows the LowPower field; it holds what was read back from the device.
+            _Module_LR8410.mod_CH_COUNT_LR8410 = CH_COUNT_LR8410
             Dim LowPower As New _Module_LR8410.ClassLR8410LowPower
             res = RecvFrom2300_LowPower(CommRes, LowPower)
 
@@ -307,6 +310,7 @@ Public Class Class_LR8410
         Dim res As Integer = MyBase.GetSettingFromRealModule(CommRes)
         If res = 1 Then
 
+            _Module_LR8410.mod_CH_COUNT_LR8410 = CH_COUNT_LR8410
             Dim LowPower As New _Module_LR8410.ClassLR8410LowPower
             res = Me.RecvFrom2300_LowPower(CommRes, LowPower)
             If res = 1 Then
@@ -545,6 +549,10 @@ Public Class Class_LR8410
 
         Next
 
+        If Me.ModuleType = 3 Then
+            Pc.Edge2304Hi2Lo = (s.pt_type(0) = 1)
+        End If
+
         Me.SetDefaultDispSetting(Pc, Member)
 
     End Sub
@@ -553,6 +561,7 @@ Public Class Class_LR8410
     Private Function To2300LowPower(ByVal Pc As _Module_LR8410.ClassLowPower_LR8410, _
                                     ByVal Member() As ModuleMeasMember.ClassMeasMemberSetting) As _Module_LR8410.ClassLR8410LowPower
 
+        _Module_LR8410.mod_CH_COUNT_LR8410 = CH_COUNT_LR8410
         Dim ret As New _Module_LR8410.ClassLR8410LowPower
         With ret
             Dim iLoop As Integer
@@ -649,6 +658,7 @@ Public Class Class_LR8410
     ''' as out-of-range pt_type, then compare equal in SettingCheck.
     ''' </summary>
     Private Function Mask2300LowPower(ByVal Org As _Module_LR8410.ClassLR8410LowPower) As _Module_LR8410.ClassLR8410LowPower
+        _Module_LR8410.mod_CH_COUNT_LR8410 = CH_COUNT_LR8410
         Dim i2300LowPower As New _Module_LR8410.ClassLowPower_LR8410
         Dim i2300Member() As ModuleMeasMember.ClassMeasMemberSetting = CreateMeasMemberSetting()
 

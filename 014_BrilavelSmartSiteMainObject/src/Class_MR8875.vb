@@ -174,21 +174,22 @@ Public Class Class_MR8875
 
     ' ファイル読み込み
     Public Overrides Function LoadFile() As Boolean
+        Dim PrevRecord As H2300.ClassRecord = Me.Record
         Dim svdt As Object = Nothing
 
         svdt = MyManager.DeserializeSetting(Me, GetType(StructSaveMR8875))
 
         If svdt IsNot Nothing Then
             Try
-                Dim svdt230x As StructSaveMR8875 = CType(svdt, StructSaveMR8875)
+                Dim svdt8875 As StructSaveMR8875 = CType(svdt, StructSaveMR8875)
 
                 '--- CH_COUNT 変更の可能性 ---
-                CH_COUNT_MR8875 = svdt230x.MemberSetting.Length
+                CH_COUNT_MR8875 = svdt8875.MemberSetting.Length
 
-                If Not svdt230x.Identity Is Nothing Then Identity = svdt230x.Identity
-                LowPower = svdt230x.LowPower
-                Record = svdt230x.Record
-                MeasMemberSetting = svdt230x.MemberSetting
+                If Not svdt8875.Identity Is Nothing Then Identity = svdt8875.Identity
+                LowPower = svdt8875.LowPower
+                Record = svdt8875.Record
+                MeasMemberSetting = svdt8875.MemberSetting
 
                 ' Every missing part counts as a failed load, so the caller falls back to
                 ' defaults.
@@ -208,6 +209,7 @@ Public Class Class_MR8875
 
 ' Reached when deserialization returns Nothing and also after any exception during the checks.
 LoadError:
+        Me.Record = PrevRecord
         MessageBox.Show(String.Format(My.Resources.Res_Class230x.Res_SettingFileError, Parent.ID.ToString("00"), ID.ToString("-00")))
         Return False
     End Function
@@ -292,17 +294,18 @@ LoadError:
         If ret <> 1 Then
             Return ret
         Else
-            Dim pcl8870 As New ClassMR8875LowPower
-            ret = RecvFrom2300_LowPower(CommRes, pcl8870)
+            mod_CH_COUNT_MR8875 = CH_COUNT_MR8875
+            Dim pcl8875 As New ClassMR8875LowPower
+            ret = RecvFrom2300_LowPower(CommRes, pcl8875)
             If ret <> 1 Then
                 Return ret
             Else
-                Dim inst8870 As ClassMR8875LowPower = To2300LowPower(LowPower, MeasMemberSetting)
+                Dim inst8875 As ClassMR8875LowPower = To2300LowPower(LowPower, MeasMemberSetting)
                 ' The device data goes through the PC conversion and back, so fields
                 ' To2300LowPower never sets are normalised. Without this, those fields would
                 ' always show up as a difference.
-                Dim pcl8820Mask As ClassMR8875LowPower = Mask2300LowPower(pcl8870)
-                If Not H2300.CompMemory(pcl8820Mask, inst8870) Then      'メモリー内容を比較
+                Dim pcl8875Mask As ClassMR8875LowPower = Mask2300LowPower(pcl8875)
+                If Not H2300.CompMemory(pcl8875Mask, inst8875) Then      'メモリー内容を比較
                     ' fResultSame is only ever cleared here; otherwise it keeps what the base
                     ' check left.
                     fResultSame = False
@@ -313,7 +316,7 @@ LoadError:
                     Else
                         ' The masked copy is used so that PC-side values come from the same
                         ' normalised data that was compared.
-                        Call ToPCLowPower(pcl8820Mask, LowPower, MeasMemberSetting)
+                        Call ToPCLowPower(pcl8875Mask, LowPower, MeasMemberSetting)
                         Call SetMeasMember(MeasMemberSetting)
                     End If
                 End If
@@ -329,6 +332,7 @@ LoadError:
         ret = MyBase.GetSettingFromRealModule(CommRes)
         If ret <> 1 Then Return ret
 
+        mod_CH_COUNT_MR8875 = CH_COUNT_MR8875
         Dim l As New ClassMR8875LowPower
         ret = RecvFrom2300_LowPower(CommRes, l)
         If ret = 1 Then
@@ -564,6 +568,9 @@ LoadError:
                 Pc.threshold(i) = .threshold(i)
 
             Next i
+            If ModuleType = 3 Then
+                Pc.Edge2304Hi2Lo = (.pt_type(0) <> 0)
+            End If
 
         End With
 
@@ -572,6 +579,7 @@ LoadError:
     End Sub
 
     Private Function To2300LowPower(ByVal Pc As ClassLowPower_MR8875, ByVal Member() As ModuleMeasMember.ClassMeasMemberSetting) As ClassMR8875LowPower
+        mod_CH_COUNT_MR8875 = CH_COUNT_MR8875
         Dim l As New ClassMR8875LowPower
 
         With l
@@ -664,6 +672,7 @@ LoadError:
     ''' <remarks></remarks>
     Private Function Mask2300LowPower(ByVal Org As ClassMR8875LowPower) As ClassMR8875LowPower
         ' Throwaway objects, so the round trip leaves this module's own settings untouched.
+        mod_CH_COUNT_MR8875 = CH_COUNT_MR8875
         Dim Pc As New ClassLowPower_MR8875() '反転用仮想モジュール
         Dim Member() As ModuleMeasMember.ClassMeasMemberSetting = CreateMeasMemberSetting()
 

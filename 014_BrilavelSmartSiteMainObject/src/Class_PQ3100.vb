@@ -125,6 +125,7 @@ Public Class Class_PQ3100
 
     Public Overrides Function LoadFile() As Boolean
         Dim p As Object
+        Dim PrevRecord As H2300.ClassRecord = Me.Record
         p = MyManager.DeserializeSetting(Me, GetType(_Module_PQ3100.StructSavePQ3100))
         If IsNothing(p) = False Then
             Try
@@ -156,6 +157,7 @@ Public Class Class_PQ3100
 ' Also reached by falling through when deserialization returns Nothing. For example, parent ID 3
 ' and ID 5 display as "03" and "-05".
 LoadError:
+        Me.Record = PrevRecord
         System.Windows.Forms.MessageBox.Show(String.Format(My.Resources.Res_Class230x.Res_SettingFileError, Me.Parent.ID.ToString("00"), Me.ID.ToString("-00")))
 
         Return False
@@ -226,6 +228,7 @@ LoadError:
         r = MyBase.SettingCheck(CommRes, fToPC, fResultSame)
         If r <> 1 Then Return r
 
+        _Module_PQ3100.mod_CH_COUNT_PQ3100 = CH_COUNT_PQ3100
         Dim new_ As New _Module_PQ3100.ClassPQ3100LowPower
         '機器から設定を得る
         r = Me.RecvFrom2300_LowPower(CommRes, new_)
@@ -257,6 +260,7 @@ LoadError:
         r = MyBase.GetSettingFromRealModule(CommRes)
         If r <> 1 Then Return r
 
+        _Module_PQ3100.mod_CH_COUNT_PQ3100 = CH_COUNT_PQ3100
         Dim new_ As New _Module_PQ3100.ClassPQ3100LowPower
 
         '機器から設定を得る
@@ -507,6 +511,7 @@ LoadError:
     End Sub
 
     Private Function To2300LowPower(ByVal Pc As _Module_PQ3100.ClassLowPower_PQ3100, ByVal Member() As ModuleMeasMember.ClassMeasMemberSetting) As _Module_PQ3100.ClassPQ3100LowPower
+        _Module_PQ3100.mod_CH_COUNT_PQ3100 = CH_COUNT_PQ3100
         Dim r As New _Module_PQ3100.ClassPQ3100LowPower
 
         With r
@@ -609,6 +614,7 @@ LoadError:
     ''' Built from fresh defaults, so nothing in the result comes from this module's own settings.
     ''' </summary>
     Private Function Mask2300LowPower(ByVal Org As _Module_PQ3100.ClassPQ3100LowPower) As _Module_PQ3100.ClassPQ3100LowPower
+        _Module_PQ3100.mod_CH_COUNT_PQ3100 = CH_COUNT_PQ3100
         Dim ClassLowPower As New _Module_PQ3100.ClassLowPower_PQ3100
         Dim ChSettings() As ModuleMeasMember.ClassMeasMemberSetting = CreateMeasMemberSetting()
 

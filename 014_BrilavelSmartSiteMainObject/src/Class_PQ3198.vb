@@ -165,6 +165,7 @@ Public Class Class_PQ3198
     ' Load Setting File.
     '****************************************************
     Public Overrides Function LoadFile() As Boolean
+        Dim PrevRecord As H2300.ClassRecord = Me.Record
         Dim p As Object = (MyManager.DeserializeSetting(Me, GetType(_Module_PQ3198.StructSavePQ3198)))
         If p IsNot Nothing Then
             Try
@@ -197,6 +198,7 @@ Public Class Class_PQ3198
             Return True
         End If
 LoadError:
+        Me.Record = PrevRecord
         ' Parent ID 3 and own ID 5 are shown as "03" and "-05".
         MessageBox.Show(String.Format(My.Resources.Res_Class230x.Res_SettingFileError, Parent.ID.ToString("00"), ID.ToString("-00")))
         Return False
@@ -269,6 +271,7 @@ LoadError:
             Return stat
         Else
             ' PQ3198(LowPower)
+            _Module_PQ3198.mod_CH_COUNT_PQ3198 = CH_COUNT_PQ3198
             Dim cl As New _Module_PQ3198.ClassPQ3198LowPower
             stat = RecvFrom2300_LowPower(CommRes, cl)
             If (stat <> 1) Then
@@ -306,6 +309,7 @@ LoadError:
             Return stat
         Else
             ' PQ3198(LowPower)
+            _Module_PQ3198.mod_CH_COUNT_PQ3198 = CH_COUNT_PQ3198
             Dim cl As New _Module_PQ3198.ClassPQ3198LowPower
             stat = RecvFrom2300_LowPower(CommRes, cl)
             If (stat <> 1) Then
@@ -544,6 +548,10 @@ LoadError:
                 Pc.threshold(iCh) = CInt(.threshold(iCh))
 
             Next
+            If ModuleType = 3 Then
+                ' pt_type(0) に Edge情報が入っている．
+                Pc.Edge2304Hi2Lo = (.pt_type(0) <> 0)
+            End If
         End With
         SetDefaultDispSetting(Pc, Member)
     End Sub
@@ -552,6 +560,7 @@ LoadError:
     ' To H2300 Low Power.
     '****************************************************
     Private Function To2300LowPower(ByVal Pc As _Module_PQ3198.ClassLowPower_PQ3198, ByVal Member() As ModuleMeasMember.ClassMeasMemberSetting) As _Module_PQ3198.ClassPQ3198LowPower
+        _Module_PQ3198.mod_CH_COUNT_PQ3198 = CH_COUNT_PQ3198
         Dim l As New _Module_PQ3198.ClassPQ3198LowPower
         With l
             .Comment = Pc.Comment
@@ -654,6 +663,7 @@ LoadError:
     '****************************************************
     Private Function Mask2300LowPower(ByVal Org As _Module_PQ3198.ClassPQ3198LowPower) As _Module_PQ3198.ClassPQ3198LowPower
         ' Temporary Class.
+        _Module_PQ3198.mod_CH_COUNT_PQ3198 = CH_COUNT_PQ3198
         Dim tmpPcLp As New _Module_PQ3198.ClassLowPower_PQ3198
         Dim tmpMeasSet() As ModuleMeasMember.ClassMeasMemberSetting = CreateMeasMemberSetting()
         ToPCLowPower(Org, tmpPcLp, tmpMeasSet)

@@ -145,11 +145,11 @@ Public Class Class_PW3365
         With CType(L, _Module_PW3365.StructSavePW3365)
           If .Identity IsNot Nothing Then Identity = .Identity
           LowPower = .LowPower
-          Record = .Record
           MeasMemberSetting = .MemberSetting
-          If Record Is Nothing OrElse LowPower Is Nothing OrElse _
+          If .Record Is Nothing OrElse LowPower Is Nothing OrElse _
              MeasMemberSetting Is Nothing OrElse _
              MeasMemberSetting.GetUpperBound(0) <> CH_COUNT_PW3365 - 1 Then Exit Try
+          Record = .Record
           SetMeasMemberSettingDependentUponVersion(MeasMemberSetting)
         End With
         fLoaded = True
@@ -229,6 +229,7 @@ Public Class Class_PW3365
     Dim i As Integer = MyBase.SettingCheck(CommRes, fToPC, fResultSame)
     If i <> 1 Then Return i
 
+    mod_CH_COUNT_PW3365 = CH_COUNT_PW3365
     Dim l2300 As New ClassPW3365LowPower()
     i = RecvFrom2300_LowPower(CommRes, l2300)
     If i <> 1 Then Return i
@@ -257,6 +258,7 @@ Public Class Class_PW3365
     Dim i As Integer = MyBase.GetSettingFromRealModule(CommRes)
     If i <> 1 Then Return i
 
+    mod_CH_COUNT_PW3365 = CH_COUNT_PW3365
     Dim lPw3365 As New ClassPW3365LowPower
     i = RecvFrom2300_LowPower(CommRes, lPw3365)
     If i = 1 Then
@@ -463,6 +465,8 @@ Public Class Class_PW3365
         Pc.threshold(ch) = .threshold(ch)
       Next
 
+      If ModuleType = 3 Then Pc.Edge2304Hi2Lo = (.pt_type(0) <> 0)
+
       SetDefaultDispSetting(Pc, Member)
 
 
@@ -471,6 +475,7 @@ Public Class Class_PW3365
 
   '装置用設定情報に変換
   Private Function To2300LowPower(ByVal Pc As ClassLowPower_PW3365, ByVal Member() As ModuleMeasMember.ClassMeasMemberSetting) As ClassPW3365LowPower
+    mod_CH_COUNT_PW3365 = CH_COUNT_PW3365
     Dim x As New ClassPW3365LowPower
     With x
 
@@ -552,6 +557,7 @@ Public Class Class_PW3365
   End Function
 
   Private Function Mask2300LowPower(ByVal Org As ClassPW3365LowPower) As ClassPW3365LowPower
+    mod_CH_COUNT_PW3365 = CH_COUNT_PW3365
     Dim tmp As ClassLowPower_PW3365 = New ClassLowPower_PW3365
     ' Fresh default members are used so that normalizing device data never changes the live
     ' settings.

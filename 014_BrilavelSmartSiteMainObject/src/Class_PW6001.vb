@@ -146,6 +146,7 @@ Public Class Class_PW6001
     End Function
 
     Public Overrides Function LoadFile() As Boolean
+        Dim PrevRecord As H2300.ClassRecord = Me.Record
         Dim obj As Object = MyManager.DeserializeSetting(Me, GetType(StructSavePW6001))
         If Not obj Is Nothing Then
             Try
@@ -172,6 +173,7 @@ Public Class Class_PW6001
 ' Any load failure shows the message and returns False; fields assigned before the failure keep
 ' their new values.
 LoadError:
+        Me.Record = PrevRecord
         MessageBox.Show(String.Format(My.Resources.Res_Class230x.Res_SettingFileError, Parent.ID.ToString("00"), ID.ToString("-00")))
         Return False
     End Function
@@ -239,6 +241,7 @@ LoadError:
         If rt <> 1 Then Return rt
 
         '本体設定吸い出し
+        _Module_PW6001.mod_CH_COUNT_PW6001 = CH_COUNT_PW6001
         Dim Low As New _Module_PW6001.ClassPW6001LowPower
         rt = RecvFrom2300_LowPower(CommRes, Low)
         If rt <> 1 Then Return rt
@@ -268,6 +271,7 @@ LoadError:
         Dim rt As Integer = MyBase.GetSettingFromRealModule(CommRes)
         If rt <> 1 Then Return rt
 
+        _Module_PW6001.mod_CH_COUNT_PW6001 = CH_COUNT_PW6001
         Dim Low As New _Module_PW6001.ClassPW6001LowPower
         rt = RecvFrom2300_LowPower(CommRes, Low)
         If rt = 1 Then
@@ -484,6 +488,9 @@ LoadError:
             Pc.m_range(i) = l.m_range(i)
             Pc.threshold(i) = l.threshold(i)
         Next
+        If ModuleType = 3 Then
+            Pc.Edge2304Hi2Lo = ((l.pt_type(0) And &H1) <> 0)
+        End If
         ' Runs after m_range is updated, since the display defaults are taken per channel.
         SetDefaultDispSetting(Pc, Member)
 
@@ -493,6 +500,7 @@ LoadError:
     'インターフェースの形への変換
     Private Function To2300LowPower(ByVal Pc As _Module_PW6001.ClassLowPower_PW6001, ByVal Member() As ModuleMeasMember.ClassMeasMemberSetting) As _Module_PW6001.ClassPW6001LowPower
         'インターフェイス形の変数を宣言
+        _Module_PW6001.mod_CH_COUNT_PW6001 = CH_COUNT_PW6001
         Dim l As New _Module_PW6001.ClassPW6001LowPower
 
         With l
@@ -590,6 +598,7 @@ LoadError:
     '本体形設定をPC形へコンバートしてからPC設定をマスクし、本体形設定に戻す。比較対象をマスクする
     Private Function Mask2300LowPower(ByVal Org As _Module_PW6001.ClassPW6001LowPower) As _Module_PW6001.ClassPW6001LowPower
         ' Fresh defaults make the result depend only on Org.
+        _Module_PW6001.mod_CH_COUNT_PW6001 = CH_COUNT_PW6001
         Dim Pc As New _Module_PW6001.ClassLowPower_PW6001
         Dim Member As ModuleMeasMember.ClassMeasMemberSetting() = CreateMeasMemberSetting()
         ToPCLowPower(Org, Pc, Member)

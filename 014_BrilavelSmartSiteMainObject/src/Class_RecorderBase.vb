@@ -221,18 +221,18 @@ Public MustInherit Class Class_RecorderBase
     End Function
 
     Public Function SendBinaryCommand(ByVal CallBackDelegate As Delegate_ArgumentIsInteger, ByVal Command() As Byte) As Boolean
-        Dim Mothar As Class235x = Parent
+        Dim ParentModule235x As Class235x = Parent
 
         ' Only one binary command can be outstanding per instance. A non-null handle means one
         ' is still in flight, and the call returns False without sending.
         If CommRes_smcc IsNot Nothing Then Return False
         If CallBackDelegate Is Nothing Then Return False
-        If Not SystemManager.StartAsyncComm(Mothar) Then Return False
-
-        CommRes_smcc = Mothar.OpenComm(AddressOf SendCompleted)
-        Mothar.SendAny(CommRes_smcc, ModuleID, Command)
+        If Not SystemManager.StartAsyncComm(ParentModule235x) Then Return False
 
         CallBackDelegate_Completed = CallBackDelegate
+        CommRes_smcc = ParentModule235x.OpenComm(AddressOf SendCompleted)
+        ParentModule235x.SendAny(CommRes_smcc, ModuleID, Command)
+
         Return True
     End Function
 
@@ -350,9 +350,9 @@ Public MustInherit Class Class_RecorderBase
             Dim CmdIndex As Integer = 0
             Do Until obj.EndOfStream
                 Dim data As String = obj.ReadLine
-                ' A leading single quote marks a comment line. An empty line throws here, and
-                ' the whole list ends up empty.
-                If (data.Chars(0) = Chr(&H27S)) Then   '" ' "(シングルクォート)によるコメントアウト
+                ' A leading single quote marks a comment line. An empty line is skipped the same
+                ' way.
+                If (data.Length = 0) OrElse (data.Chars(0) = Chr(&H27S)) Then   '" ' "(シングルクォート)によるコメントアウト
                     Continue Do
                 End If
                 StrA = Split(data, vbTab)
@@ -434,6 +434,7 @@ Public MustInherit Class Class_RecorderBase
     End Function
 
     Public Shared Function Get2300CommandCommandIndex(ByVal DisplayIndex As Integer) As Integer
+        If CommandList Is Nothing Then Return -1
         For Each cmd As Class2300Command In CommandList
             If cmd.DisplayIndex = DisplayIndex Then
                 Return cmd.CommandIndex
@@ -725,6 +726,7 @@ Public MustInherit Class Class_RecorderBase
             Dim data(MAX_INFO_BYTE - 1) As Byte
             Dim byte_num As Integer
             Dim EnabledValueIndex As Integer = 0
+            If MonitorMemberList.Count = 0 Then Return data
 
             ' At most 512 members are marked, which fills the 64-byte buffer exactly.
             For i As Integer = 0 To CInt(IIf((RecMemberList.Count > 512), 511, RecMemberList.Count - 1))
@@ -803,6 +805,7 @@ Public MustInherit Class Class_RecorderBase
     'Recorderクラスアラーム自動設定関連
     '-------------------------------------------------------------------------------
     Private m_AlarmCollectSetting As ClassAlarmCollectSetting
+    Private ReadOnly m_AlarmCollectSettingLock As New Object
 
     Private Sub InitAlarmCollect(ByVal fNewCreate As Boolean)
         m_AlarmCollectSetting = New ClassAlarmCollectSetting
@@ -832,14 +835,13 @@ Public MustInherit Class Class_RecorderBase
 
     Public Property AlarmCollectSetting() As ClassAlarmCollectSetting
         Get
-            ' The lock is on the current settings object, and the setter both replaces and
-            ' writes the file.
-            SyncLock (m_AlarmCollectSetting)
+            ' The setter both replaces the settings object and writes the file.
+            SyncLock (m_AlarmCollectSettingLock)
                 Return m_AlarmCollectSetting.Clone
             End SyncLock
         End Get
         Set(ByVal Value As ClassAlarmCollectSetting)
-            SyncLock (m_AlarmCollectSetting)
+            SyncLock (m_AlarmCollectSettingLock)
                 m_AlarmCollectSetting = Value
 
                 ObjectSerialize(GetAlarmSettingFileName(), m_AlarmCollectSetting, True)

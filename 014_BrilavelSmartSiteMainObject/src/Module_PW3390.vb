@@ -180,6 +180,7 @@ Skip1:
 
     End Function
     Public Overrides Function LoadFile() As Boolean
+        Dim PrevRecord As H2300.ClassRecord = Me.Record
         Dim obj As Object = Me.MyManager.DeserializeSetting(Me, GetType(StructSavePW3390))
         If obj IsNot Nothing Then
             Try
@@ -215,6 +216,7 @@ Skip1:
 ' This is also reached when deserialization returns Nothing. The user sees the error and False is
 ' returned.
 ErrorPoint:
+        Me.Record = PrevRecord
         MessageBox.Show(String.Format(My.Resources.Res_Class230x.Res_SettingFileError, Me.Parent.ID.ToString("00"), ID.ToString("-00")))
         Return False
     End Function
@@ -315,6 +317,7 @@ ErrorPoint:
         End If
 
         ' Lowpowerクラスの確認
+        mod_CH_COUNT_PW3390 = CH_COUNT_PW3390
         Dim l2300 As New ClassPW3390LowPower
         Status = RecvFrom2300_LowPower(CommRes, l2300)
         If Status <> 1 Then
@@ -359,6 +362,7 @@ ErrorPoint:
         End If
 
         ' Lowpowerを読み込みます。
+        mod_CH_COUNT_PW3390 = CH_COUNT_PW3390
         Dim lPC As New ClassPW3390LowPower
         Status = RecvFrom2300_LowPower(CommRes, lPC)
         If Status <> 1 Then
@@ -596,6 +600,7 @@ ErrorPoint:
     End Sub
 
     Private Function To2300LowPower(ByVal Pc As ClassLowPower_PW3390, ByVal Member As ModuleMeasMember.ClassMeasMemberSetting()) As ClassPW3390LowPower
+        mod_CH_COUNT_PW3390 = CH_COUNT_PW3390
         Dim t As New ClassPW3390LowPower
         With t
             .Comment = Pc.Comment
@@ -678,6 +683,7 @@ ErrorPoint:
     End Function
 
     Private Function Mask2300LowPower(ByVal Org As ClassPW3390LowPower) As ClassPW3390LowPower
+        mod_CH_COUNT_PW3390 = CH_COUNT_PW3390
         Dim pc As New ClassLowPower_PW3390()
         ' Fresh defaults are used so that the result depends only on Org, not on this module's
         ' current settings.

@@ -185,13 +185,13 @@ Public Class Class2300ComWindow
             ' The command goes out only if SysManager grants async comm on the module. If it
             ' refuses, fDoing stays 0 and the next tick tries again.
             If Not ModuleString.IsNullOrEmpty(cmd) AndAlso SysManager2 IsNot Nothing AndAlso SysManager.StartAsyncComm(ComModule) Then
+                Threading.Thread.VolatileWrite(fDoing, 1)
                 Dim objCommCap As Object = ComModule.OpenComm(AddressOf CommCompleted)
                 Dim objMmID As Integer = 0
                 If TypeOf Obj Is Class2300MeasModule Then objMmID = Obj.ID
                 With ComModule
                     .GetAsciiCommand(objCommCap, SendCommand, Nothing, objMmID, .TimeoutMs, .RetryCount, False)
                 End With
-                Threading.Thread.VolatileWrite(fDoing, 1)
             End If
         End If
     End Sub
@@ -376,7 +376,7 @@ Public Class Class2300ComButton
         If fSending Then Exit Sub
 
         ' While layout editing is enabled, a click asks for confirmation, with No as the default.
-        If Not MoveEnabled OrElse MsgBox(Res_SendCommand & vbCrLf & vbCrLf & Res_MoveEnabled2, CType(MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2, MsgBoxStyle)) = MsgBoxResult.Yes Then
+        If Not MoveEnabled OrElse MsgBox(Res_SendCommand & vbCrLf & vbCrLf & Res_MoveEnabled2, MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2) = MsgBoxResult.Yes Then
             fSending = True
             ObjIndex = 0
             SendNo = 1
@@ -528,6 +528,7 @@ Public Class ClassCommandButton
 
             pCommand.Start()
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         Finally
             ' Close and Dispose run whether Start succeeds or throws. They release this Process
             ' object only; the started program keeps running.

@@ -117,7 +117,7 @@ Friend Class DialogGraph
                 Enablelist.Add(meas)
             End If
         Next
-        ItemList.Text = ItemList.Items(0)
+        If ItemList.Items.Count > 0 Then ItemList.Text = ItemList.Items(0)
         ItemList.Tag = Enablelist
 
     End Sub
@@ -133,15 +133,17 @@ Friend Class DialogGraph
                 For i = 0 To MaxIndex
                     Me.TrendGraph.TG_SetChInfo(i, False, Nothing)
                 Next
-                Dim j As Boolean = False
+                Dim AnyWritten As Boolean = False
                 For Each Item As MeasMemberItem In MemberList
-                    Me.TrendGraph.TG_SetChInfo(Item.GraphCH, True, GetMeasMember(Item))
-                    j = True
+                    Dim meas As ClassMeasMember = GetMeasMember(Item)
+                    If meas Is Nothing Then Continue For
+                    Me.TrendGraph.TG_SetChInfo(Item.GraphCH, True, meas)
+                    AnyWritten = True
                 Next
                 Me.Close()
                 ' The graph is started only if at least one channel was written; otherwise it is
                 ' stopped.
-                If j Then
+                If AnyWritten Then
                     TrendGraph.StartSSGraph(True)
                 Else
                     TrendGraph.StopSSGraph()
@@ -152,6 +154,7 @@ Friend Class DialogGraph
     End Sub
 
     Protected Overrides Sub OK_Click()
+        If ItemList.SelectedIndex < 0 Then Exit Sub
         Dim tag As List(Of ClassMeasMember) = CType(ItemList.Tag, List(Of ClassMeasMember))
         ' The member index is read through the Tag list, because SelectedIndex counts only enabled
         ' members.
@@ -178,20 +181,20 @@ Friend Class DialogGraph
 
     Private Function FileMemberCheck(ByVal Item As List(Of MeasMemberItem)) As List(Of MeasMemberItem)
         Dim Result As New List(Of MeasMemberItem)
-        For Each Itezm As MeasMemberItem In Item
+        For Each Entry As MeasMemberItem In Item
             For Each meas As ClassMeasMember In SystemManager.GetAllMeasMember
                 With meas
                     If .IsLogic Or Not .Enabled Then Continue For
                     With .Parent
                         '同IDのモジュールがある
-                        If (.InternalID <> 0) AndAlso (.InternalID = Itezm.InternalID) _
-                        OrElse (.ComID = Itezm.ComID And .ModuleID = Itezm.ModuleID And .ModuleType = Itezm.ModuleType) Then
+                        If (.InternalID <> 0) AndAlso (.InternalID = Entry.InternalID) _
+                        OrElse (.ComID = Entry.ComID And .ModuleID = Entry.ModuleID And .ModuleType = Entry.ModuleType) Then
                             '測定数が同じじゃないよ
-                            If (Not Itezm.MaxMemberIndex = .MeasMember.GetUpperBound(0)) _
-                             And meas.MeasMemberIndex = Itezm.MemberIndex Then
+                            If (Not Entry.MaxMemberIndex = .MeasMember.GetUpperBound(0)) _
+                             And meas.MeasMemberIndex = Entry.MemberIndex Then
                                 ModuleApp.WarningMessage(.ModuleComment & My.Resources.DialogGraph_Res.Res_MemberCheckError)
                             Else
-                                Result.Add(Itezm)
+                                Result.Add(Entry)
                             End If
                         End If
                     End With
@@ -239,12 +242,12 @@ Friend Class DialogGraph
         ' Returns True when no list entry holds this member yet, using the same key as
         ' GetMeasMember.
         Dim Result As Boolean = True
-        For Each Itezm As MeasMemberItem In MemberList
+        For Each Entry As MeasMemberItem In MemberList
 
             With Item.Parent
-                If (.ComID = Itezm.ComID And .ModuleID = Itezm.ModuleID And .ModuleType = Itezm.ModuleType) And
-                        .MeasMember.GetUpperBound(0) = Itezm.MaxMemberIndex And
-                        Item.MeasMemberIndex = Itezm.MemberIndex Then
+                If (.ComID = Entry.ComID And .ModuleID = Entry.ModuleID And .ModuleType = Entry.ModuleType) And
+                        .MeasMember.GetUpperBound(0) = Entry.MaxMemberIndex And
+                        Item.MeasMemberIndex = Entry.MemberIndex Then
                     Result = False
                     Exit For
                 End If
