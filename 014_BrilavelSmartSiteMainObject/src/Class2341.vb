@@ -52,7 +52,7 @@ Public Class Class2341 : Inherits Class2300MeasModule
                         DLLDeclare.ToClassMeasMemberSetting(MeasMemberSetting(ich), arrCH(ich))
                         If MeasMemberSetting(ich).Enabled Then
                             ' Enabled channels always get their integration alarm turned on.
-                            MeasMemberSetting(ich).IntAlarm.Enabled = True 'Bug652
+                            MeasMemberSetting(ich).IntAlarm.Enabled = True
                         End If
                     Next
                 End If
@@ -192,7 +192,7 @@ ErrPart:
 
             ' Only the input channels get the alarm rule; operating-time members are left as
             ' given.
-            If (i < Module2341.ConstCHNumPerModule) AndAlso MeasMemberSetting(i).Enabled Then MeasMemberSetting(i).IntAlarm.Enabled = True 'Bug652
+            If (i < Module2341.ConstCHNumPerModule) AndAlso MeasMemberSetting(i).Enabled Then MeasMemberSetting(i).IntAlarm.Enabled = True
         Next
 
         Me.SetMeasMember(MeasMemberSetting)
@@ -546,13 +546,13 @@ ErrPart:
                         ' be 1 to 3.
                         .UnitWithoutExp = OperatingTimeUnit(Mode - 1)
                         If Mode = Module2341.EnumOpeTimeMode.OnUnitHour Then
-                            .DgtNum = 1 '小数点以下１桁を表示 BUG559
+                            .DgtNum = 1 '小数点以下１桁を表示
                         Else
-                            .DgtNum = 0 ' Bug 497
+                            .DgtNum = 0
                         End If
                     Case 1, 3
                         .UnitWithoutExp = "%"
-                        .DgtNum = 1 '小数点以下１桁を表示 BUG559
+                        .DgtNum = 1 '小数点以下１桁を表示
                 End Select
                 ' The defaults are set equal to the current display values, so a reset
                 ' restores these units and digits.
@@ -570,10 +570,10 @@ ErrPart:
             .Comment = Io2300.Comment
             .LogicLogger = H2300.ToVbBool(Io2300.LogicLogger)
             .OperatingTimeMode = Io2300.OperatingTimeMode
-            .IsResetOperatingTime = H2300.ToVbBool(In2300(0).OpeTimeReset) 'BUG-30	運転時間リセットがない
+            .IsResetOperatingTime = H2300.ToVbBool(In2300(0).OpeTimeReset)
             ' The reset flag and time are taken from channel 0 only. Minutes are passed to
             ' ToDate as seconds, for example 90 gives 5400.
-            .OperatingTimeResetTime = H2300.ToDate(In2300(0).OpeTimeResetMinute * 60) 'BUG-30	運転時間リセットがない
+            .OperatingTimeResetTime = H2300.ToDate(In2300(0).OpeTimeResetMinute * 60)
 
             ' Member must hold at least as many entries as In2300.
             For i As Integer = 0 To In2300.GetUpperBound(0)
@@ -581,7 +581,7 @@ ErrPart:
                 Member(i).Comment = In2300(i).Comment
                 ' IntAlarm.Enabled always mirrors Enabled, the same rule applied on load and
                 ' in SetSetting.
-                Member(i).IntAlarm.Enabled = Member(i).Enabled 'BUG-29	積算値のモジュール警報ON/OFF誘導がない　0.0 … 2300Slimの仕様により、常に有効 とする。
+                Member(i).IntAlarm.Enabled = Member(i).Enabled '2300Slimの仕様により、常に有効 とする。
                 .CH(i).LogicActiveHi = H2300.ToVbBool(In2300(i).LogicHiActive)
             Next
         End With
@@ -610,7 +610,7 @@ ErrPart:
             In2300.LogicHiActive = H2300.To2300Bool(.CH(CHIndex).LogicActiveHi)
             If CHIndex = 0 Then
 
-                In2300.OpeTimeReset = H2300.To2300Bool(Pc.IsResetOperatingTime) 'BUG-30	運転時間リセットがない
+                In2300.OpeTimeReset = H2300.To2300Bool(Pc.IsResetOperatingTime)
                 With Pc.OperatingTimeResetTime
                     ' This is the reverse of the load conversion: 1:30 gives 90 minutes. Only
                     ' channel 0 carries the reset values.

@@ -223,20 +223,16 @@ Public Class ClassLayoutManager
                 AddShortCutKey(r(i).MyName, r(i).FunctionKey)
             Else
 
-                '&bug0013418「
                 Dim pn As TreeNode = SearchTreeNode(LayoutTreeNode, r(i).ParentType, r(i).ParentName)
 
                 AddTreeNode(pn, r(i).MyType, r(i).MyName)
                 'ファンクションキー作成
                 AddShortCutKey(r(i).MyName, r(i).FunctionKey)
-                '&bug0013418」
             End If
         Next
 
-        '&bug0013418「
         ''Treeviewをレイアウトフォルダ内のxmlファイルと整合
         SearchRegistrableTreeNode(r)
-        '&bug0013418」
 
 
     End Sub
@@ -252,7 +248,6 @@ Public Class ClassLayoutManager
         Return False
     End Function
 
-    '&bug0013418「
     'Treeviewをレイアウトフォルダ内のxmlファイルと整合
     Private Sub SearchRegistrableTreeNode(ByRef Data As List(Of LayoutNode))
 
@@ -288,7 +283,6 @@ Public Class ClassLayoutManager
         Next
 
     End Sub
-    '&bug0013418」
 
     Private Function IsInvalidNode(n As TreeNode) As Boolean
         Return n Is Nothing
