@@ -46,6 +46,7 @@ Public Class FormBaseMonitor
     'ｂ***********************************************************************
     Private AllowMove As Boolean = True                                    ' モニター移動許可
     Private LayoutManager As ClassLayoutManager
+    Private ModuleCommentFont As Font                                      ' the font LabModule shows, made by SetModuleCommentFont
     '//割り込み対応 140604
     Private MouseDownPoint As Drawing.Point
     Private InDrag As Boolean
@@ -188,6 +189,14 @@ Public Class FormBaseMonitor
 
         ModuleTip = Nothing
 
+    End Sub
+
+    ''' <summary>Shows the module comment in NewFont and disposes the font it replaces.</summary>
+    Protected Sub SetModuleCommentFont(ByVal NewFont As Font)
+        Dim oldFont As Font = ModuleCommentFont
+        ModuleCommentFont = NewFont
+        LabModule.Font = NewFont
+        If oldFont IsNot Nothing Then oldFont.Dispose()
     End Sub
 
 #End Region

@@ -22,7 +22,6 @@ Partial Public Class FormMonitor
     ''' </summary>
     Protected MoniPoint(,) As Integer
     Protected DispMember() As MainObject.ClassMeasMember
-    Private ModuleCommentFont As Font
 
     Public Sub New()
         MyBase.New()
@@ -387,20 +386,17 @@ Partial Public Class FormMonitor
     End Sub
 
     Private Sub ModuleCommentFontChange()
-        Dim oldFont As Font = Me.ModuleCommentFont
         Select Case NowMoniSize
             Case Constants.Monitor.DefaultSize
-                Me.ModuleCommentFont = New Font(Me.Font.Name, 15.75!, FontStyle.Bold)
+                SetModuleCommentFont(New Font(Me.Font.Name, 15.75!, FontStyle.Bold))
             Case Constants.Monitor.MiddleSize
-                Me.ModuleCommentFont = New Font(Me.Font.Name, 12.3!, FontStyle.Bold)
+                SetModuleCommentFont(New Font(Me.Font.Name, 12.3!, FontStyle.Bold))
             Case Constants.Monitor.SmallSize
-                Me.ModuleCommentFont = New Font(Me.Font.Name, 8.0!, FontStyle.Bold)
+                SetModuleCommentFont(New Font(Me.Font.Name, 8.0!, FontStyle.Bold))
             ' Other sizes keep the current font.
             Case Else
                 Return
         End Select
-        LabModule.Font = Me.ModuleCommentFont
-        If oldFont IsNot Nothing Then oldFont.Dispose()
     End Sub
     Private Sub Comment_Button_Visible()
         ' The label and button are hidden only in MiniSize.

@@ -19,7 +19,6 @@ Partial Public Class FormMonitor2321
     Private TriggerOutButton(CH_MAX_INDEX) As Button       ' トリガーアウト発生中であることを示すボタン
     Private Item_one As Boolean = False ' モニタ項目が１つしか選択されていない
     Private Trigger As Boolean          ' トリガーアウトが発生しているか
-    Private ModuleCommentFont As System.Drawing.Font
     '項目イベント用ﾎﾞﾀﾝ セットアップ  OKの場合、その値保存 描画  キャンセルの場合、描画復帰
 
     Public Sub New(ByVal LayoutManager As ClassLayoutManager, ByVal Meas As Class2321,
@@ -562,19 +561,14 @@ Partial Public Class FormMonitor2321
     '  ModuleApp.LargeFontFlag  96dpi: 12/9.75/6 LargeFont: 12/10/8
     Private Sub ModuleCommentFontChange()
         ' Sizes 3 and 4 keep the current font; at size 3 the label is hidden.
-        Dim oldFont As System.Drawing.Font = Me.ModuleCommentFont
         Select Case Me.NowMoniSize
             Case 0
-                Me.ModuleCommentFont = New System.Drawing.Font("MS UI Gothic", 15.75!, System.Drawing.FontStyle.Bold)
+                SetModuleCommentFont(New System.Drawing.Font("MS UI Gothic", 15.75!, System.Drawing.FontStyle.Bold))
             Case 1
-                Me.ModuleCommentFont = New System.Drawing.Font("MS UI Gothic", 12.3!, System.Drawing.FontStyle.Bold)
+                SetModuleCommentFont(New System.Drawing.Font("MS UI Gothic", 12.3!, System.Drawing.FontStyle.Bold))
             Case 2
-                Me.ModuleCommentFont = New System.Drawing.Font("MS UI Gothic", 8.0!, System.Drawing.FontStyle.Bold)
-            Case Else
-                Return
+                SetModuleCommentFont(New System.Drawing.Font("MS UI Gothic", 8.0!, System.Drawing.FontStyle.Bold))
         End Select
-        Me.LabModule.Font = Me.ModuleCommentFont
-        If oldFont IsNot Nothing Then oldFont.Dispose()
     End Sub
 
     Private Sub Comment_Button_Visible()

@@ -23,7 +23,6 @@ Partial Public Class FormMonitor2332_2
     Private Enabled_CH() As Boolean
 
     Private Item_one As Boolean = False
-    Private ModuleCommentFont As Font
 
     Private CHString() As String = { _
             My.Resources.FormMonitor2332_2_Res.Res_Circuit1, _
@@ -484,22 +483,16 @@ Partial Public Class FormMonitor2332_2
     Private Sub ModuleCommentFontChange()
 
         ' MINIMUM and SMALLEST keep the current font.
-        Dim oldFont As Font = Me.ModuleCommentFont
         Select Case Me.NowMoniSize
             Case MonitorSize.LARGE
-                ModuleCommentFont = New Font("MS UI Gothic", 15.75, FontStyle.Bold)
+                SetModuleCommentFont(New Font("MS UI Gothic", 15.75, FontStyle.Bold))
 
             Case MonitorSize.MIDDLE
-                ModuleCommentFont = New Font("MS UI Gothic", 12.3, FontStyle.Bold)
+                SetModuleCommentFont(New Font("MS UI Gothic", 12.3, FontStyle.Bold))
 
             Case MonitorSize.SMALL
-                ModuleCommentFont = New Font("MS UI Gothic", 8.0, FontStyle.Bold)
-
-            Case Else
-                Return
+                SetModuleCommentFont(New Font("MS UI Gothic", 8.0, FontStyle.Bold))
         End Select
-        LabModule.Font = ModuleCommentFont
-        If oldFont IsNot Nothing Then oldFont.Dispose()
 
     End Sub
 
