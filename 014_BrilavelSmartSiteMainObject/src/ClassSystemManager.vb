@@ -1403,17 +1403,10 @@ Public Class ClassSystemManager
                     MsgBox(My.Resources.Res_SysMain.Res_Message1)
                     Exit Sub
                 End If
-            Catch ex As Exception
-                sr.Close()
-                sr.Dispose()
-                MsgBox(ex.Message)
-                Exit Sub
-            End Try
 
 
             ' Fields 0 and 1 must be integers. The conversion is implicit, and a failure aborts the
             ' rest of the file.
-            Try
             Dim ComID As Integer = line(0)
             Dim ModID As Integer = line(1)
 
