@@ -158,12 +158,7 @@ Public Class ClassIntAlarmWatcher
 
         ' With no thread started no completion will arrive, so the round ends here.
         If fStarted = False Then
-            CollectThreadObj = Nothing
-            fDoCollect = False
-            SystemManager.CompletedAlarmCollect()
-            If fRequestStop Then
-                WatchStopped()
-            End If
+            EndCollectRound()
             Return False
         End If
 
@@ -190,6 +185,11 @@ Public Class ClassIntAlarmWatcher
         For i As Integer = 0 To CollectThreadObj.GetUpperBound(0)
             If CollectThreadObj(i) IsNot Nothing Then Exit Sub
         Next
+        EndCollectRound()
+    End Sub
+
+    ''' <summary>Ends a collect round: clears the slots and tells SystemManager.</summary>
+    Private Sub EndCollectRound()
         CollectThreadObj = Nothing
         fDoCollect = False
 
