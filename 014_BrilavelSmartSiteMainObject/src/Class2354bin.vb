@@ -145,7 +145,6 @@ Public Class Class2354bin
 
                     ReDim ModuleSetting(minfo.Length - 1)
                     For i As Integer = 0 To minfo.Length - 1
-                        If minfo(i) Is Nothing Then GoTo EndSub
                         Dim cConfig As New classMSetting
                         cConfig.CommID = minfo(i).ComID
                         cConfig.ModuleID = minfo(i).ModuleID

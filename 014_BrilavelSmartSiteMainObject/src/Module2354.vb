@@ -685,10 +685,8 @@ Public Module Module2354
             Record2 = &H0
             StartCode = &H0
             StopCode = &H0
-            CfFree = BitConverter.GetBytes(CULng(1024 * 1024 * 200))   '200MB
-            CfTotal = BitConverter.GetBytes(CULng(1024 * 1024 * 256))   '256MB
-            Array.Reverse(CfFree)
-            Array.Reverse(CfTotal)
+            CfFree = BitConverter.GetBytes(H2300.Conv8ByteEndian(CULng(1024 * 1024 * 200)))   '200MB
+            CfTotal = BitConverter.GetBytes(H2300.Conv8ByteEndian(CULng(1024 * 1024 * 256)))   '256MB
             ' This gives Cf = &H07 (card in, door closed, normal mount), so IsCFMount returns True
             ' with these values.
             Cf = CF_STATUS_CARD_IN Or CF_STATUS_DOOR_CLOSE Or CF_STATUS_NORMAL_MOUNT
