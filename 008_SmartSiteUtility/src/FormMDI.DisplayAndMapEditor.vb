@@ -636,19 +636,11 @@ Partial Public Class FormMDI
         Dim currLayoutName As String = LayoutManager.CurrentLayout.CurrentLayoutName
         Dim currLayout As ClassLayoutSave = LayoutManager.ReadLayoutXmlFile(LayoutManager.CurrentLayout.CurrentLayoutName)
         Dim LayoutReadErrorMsg As String = "{0} はファイル読み込みエラーが発生したため復元できません。"
-        If currLayout Is Nothing Then
-            MsgBox(String.Format(LayoutReadErrorMsg, currLayoutName), MsgBoxStyle.Exclamation)
-            SystemManager.LayoutOwnerControl = New ScrollableControl()
-            SystemManager.LayoutPictureBox = New PictureBox()
-            RemoveHandler LayoutManager.LoadLayoutEvent, AddressOf LayoutManager_LoadLayoutEvent
-            LayoutManager.Close()
-            LayoutManager = Nothing
-            Return
-        End If
-
         Dim allCom() As ClassComModule = SystemManager.GetAllComModule()
         Dim allModule() As ClassMeasModule = Nothing
-        If allCom IsNot Nothing Then
+        If currLayout Is Nothing Then
+            MsgBox(String.Format(LayoutReadErrorMsg, currLayoutName), MsgBoxStyle.Exclamation)
+        ElseIf allCom IsNot Nothing Then
             For com_i As Integer = 0 To allCom.Length - 1
                 allModule = allCom(com_i).GetAllMeasModule()
                 If allModule IsNot Nothing Then
