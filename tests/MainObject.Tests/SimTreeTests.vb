@@ -41,13 +41,13 @@ Public Class SimTreeTests
         Return sm
     End Function
 
-    ''' <summary>One reading per channel as 008 hands the instruments' readings to each com module.</summary>
-    Private Shared Sub MonitorPass(ByVal sm As ClassSystemManager)
+    ''' <summary>One reading per channel, each with the SI prefix si, as 008 hands the instruments' readings to each com module.</summary>
+    Private Shared Sub MonitorPass(ByVal sm As ClassSystemManager, Optional ByVal si As String = "")
         Dim l As New List(Of Dictionary(Of String, Object))
         For ch As Integer = 1 To 3
             l.Add(New Dictionary(Of String, Object) From {
                 {"sensor", New Dictionary(Of String, String) From {{"model", "LR8450"}, {"serial", "123"}, {"ch", "CH" & ch}}},
-                {"value", "0"}, {"exp", ""}, {"si", ""}, {"unit", "V"}, {"ComID", 1}, {"ModID", 1}, {"ChIndex", ch - 1}})
+                {"value", "0"}, {"exp", ""}, {"si", si}, {"unit", "V"}, {"ComID", 1}, {"ModID", 1}, {"ChIndex", ch - 1}})
         Next
         For Each c As ClassComModule In sm.GetAllComModule
             c.MonitorSetValue(l, 1)
@@ -210,6 +210,32 @@ Public Class SimTreeTests
         Dim m1 As Single = sm.GetAllMeasMember()(0).MeasValue, m2 As Single = sm.GetAllMeasMember()(1).MeasValue
         Dim result As ClassMeasMember = sm.GetAllMeasModule().OfType(Of ClassVirtualCalcModule)().Single().MeasMember(0)
         Assert.Equal((m1 + m2) * 2 - Math.Abs(m1), result.MeasValue, 3)
+        sm.ShutDown()
+        Directory.Delete(sm.GetConfigurationPath(False), True)
+    End Sub
+
+    <Fact>
+    Public Sub UnitWithPrefixStaysTheSameOverRepeatedReadings()
+        Dim sm As ClassSystemManager = MakeTree()
+        Dim m As ClassMeasMember = sm.GetAllMeasMember()(0)
+        sm.StartMonitor()
+        MonitorPass(sm, "k")
+        Assert.Equal("kV", m.UnitWithoutExp)
+        MonitorPass(sm, "k")
+        Assert.Equal("kV", m.UnitWithoutExp)
+        MonitorPass(sm, "M")
+        Assert.Equal("MV", m.UnitWithoutExp)
+        sm.StopMonitor()
+        sm.ShutDown()
+        Directory.Delete(sm.GetConfigurationPath(False), True)
+    End Sub
+
+    <Fact>
+    Public Sub ChannelNumberInNameHasTwoDigits()
+        Dim sm As ClassSystemManager = MakeTree()
+        Dim m As ClassMeasMember() = sm.GetAllMeasMember()
+        Assert.EndsWith("#01", m(0).IDString)
+        Assert.Contains(" #03 (", m(2).FullName)
         sm.ShutDown()
         Directory.Delete(sm.GetConfigurationPath(False), True)
     End Sub

@@ -11,16 +11,8 @@ Partial Public Class MainWindowTests
     <Fact>
     Public Sub MailMemberRowHoldsEachAddressOnce()
         Dim Before As String = Main.NewList("M")
+        Main.Make2331Tree()
         Dim sm As ClassSystemManager = Main.System
-        sm.InMapEditor = True
-        sm.Close()
-        Dim mm As ClassModuleManager = sm.GetModuleManager
-        Dim com As ClassComModule = mm.AddModuleCom(SysDefine.MODULE_2353, mm.GetRouteTreeNode)
-        mm.AddModuleMeas(SysDefine.MODULE_2331, SysDefine.SearchTreeNode(mm.GetRouteTreeNode, com))
-        mm.SaveMapSetting()
-        sm.SaveSetting()
-        sm.InMapEditor = False
-        sm.Open()
         Try
             Using f As New FormMail(DirectCast(sm.GetAllComModule()(0), Class235x))
                 f.Show()

@@ -10,16 +10,8 @@ Partial Public Class MainWindowTests
     <Fact>
     Public Sub MonitorListKeepsThe2331ViewWhenAModuleSettingChanges()
         Dim Before As String = Main.NewList("L")
+        Main.Make2331Tree()
         Dim sm As ClassSystemManager = Main.System
-        sm.InMapEditor = True
-        sm.Close()
-        Dim mm As ClassModuleManager = sm.GetModuleManager
-        Dim com As ClassComModule = mm.AddModuleCom(SysDefine.MODULE_2353, mm.GetRouteTreeNode)
-        mm.AddModuleMeas(SysDefine.MODULE_2331, SysDefine.SearchTreeNode(mm.GetRouteTreeNode, com))
-        mm.SaveMapSetting()
-        sm.SaveSetting()
-        sm.InMapEditor = False
-        sm.Open()
         Try
             Dim m As Class2331 = DirectCast(sm.GetAllMeasModule()(0), Class2331)
             Using f As New FormMonitorList(sm)

@@ -14,16 +14,8 @@ Partial Public Class MainWindowTests
         ' The window maker SysMain.Main hands to ClassBridge.
         ClassBridge.MonitorWindowCreator = CType([Delegate].CreateDelegate(GetType(ClassBridge.DelegateMonitorWindowCreator), GetType(FormMDI).Assembly.GetType("SmartSiteUtility.SysMain").GetMethod("MonitorWindowCreator", BindingFlags.NonPublic Or BindingFlags.Static)), ClassBridge.DelegateMonitorWindowCreator)
         Main.NewList("W")
+        Main.Make2331Tree()
         Dim sm As ClassSystemManager = Main.System
-        sm.InMapEditor = True
-        sm.Close()
-        Dim mm As ClassModuleManager = sm.GetModuleManager
-        Dim com As ClassComModule = mm.AddModuleCom(SysDefine.MODULE_2353, mm.GetRouteTreeNode)
-        mm.AddModuleMeas(SysDefine.MODULE_2331, SysDefine.SearchTreeNode(mm.GetRouteTreeNode, com))
-        mm.SaveMapSetting()
-        sm.SaveSetting()
-        sm.InMapEditor = False
-        sm.Open()
 
         Dim m As ClassMeasModule = sm.GetAllMeasModule()(0)
         For Each x As ClassMeasMember In m.MeasMember

@@ -76,6 +76,20 @@ Public Class MainWindow
         sm.Open()
     End Sub
 
+    ''' <summary>Adds a 2353 with a 2331 under it to the current list, saved as the map editor saves it, and opens it.</summary>
+    Public Sub Make2331Tree()
+        Dim sm As ClassSystemManager = System
+        sm.InMapEditor = True
+        sm.Close()
+        Dim mm As ClassModuleManager = sm.GetModuleManager
+        Dim com As ClassComModule = mm.AddModuleCom(SysDefine.MODULE_2353, mm.GetRouteTreeNode)
+        mm.AddModuleMeas(SysDefine.MODULE_2331, SysDefine.SearchTreeNode(mm.GetRouteTreeNode, com))
+        mm.SaveMapSetting()
+        sm.SaveSetting()
+        sm.InMapEditor = False
+        sm.Open()
+    End Sub
+
     ''' <summary>File > New list with a new name made from Prefix; returns the name of the list it leaves.</summary>
     Public Function NewList(ByVal Prefix As String) As String
         Dim Before As String = System.GetConfigurationName()
