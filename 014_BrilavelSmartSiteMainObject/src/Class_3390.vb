@@ -864,13 +864,12 @@ Public Module _Module_3390
     Public Class ClassLowPower_3390
         Inherits Module230x.ClassLowPower
 
-        Public pt_type(mod_CH_COUNT_3390 - 1) As Integer
-        Public tc_type(mod_CH_COUNT_3390 - 1) As Integer
-        Public m_filter(mod_CH_COUNT_3390 - 1) As Integer
-        Public m_range(mod_CH_COUNT_3390 - 1) As Integer
-        Public threshold(mod_CH_COUNT_3390 - 1) As Integer    'スレッショルド
-
         Public Sub New()
+            ReDim pt_type(mod_CH_COUNT_3390 - 1)
+            ReDim tc_type(mod_CH_COUNT_3390 - 1)
+            ReDim m_filter(mod_CH_COUNT_3390 - 1)
+            ReDim m_range(mod_CH_COUNT_3390 - 1)
+            ReDim threshold(mod_CH_COUNT_3390 - 1)    'スレッショルド
             ReDim MaxInteg(mod_CH_COUNT_3390 - 1)
             For i As Integer = 0 To MaxInteg.GetUpperBound(0) Step 1
                 ' The integration maximum starts at 99999 for every channel.

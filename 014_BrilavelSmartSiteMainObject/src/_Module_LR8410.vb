@@ -108,17 +108,14 @@ Public Module _Module_LR8410
     Public Class ClassLowPower_LR8410
         Inherits Module230x.ClassLowPower
 
-        ''' <summary>
-        ''' Same per-channel settings as the record, held as Integer rather than Byte.
-        ''' </summary>
-        Public pt_type(mod_CH_COUNT_LR8410 - 1) As Integer
-        Public tc_type(mod_CH_COUNT_LR8410 - 1) As Integer
-        Public m_filter(mod_CH_COUNT_LR8410 - 1) As Integer
-        Public m_range(mod_CH_COUNT_LR8410 - 1) As Integer
-        Public threshold(mod_CH_COUNT_LR8410 - 1) As Integer
-        Public MaxInteg(mod_CH_COUNT_LR8410 - 1) As Single
-
         Public Sub New()
+            ' Same per-channel settings as the record, held as Integer rather than Byte.
+            ReDim pt_type(mod_CH_COUNT_LR8410 - 1)
+            ReDim tc_type(mod_CH_COUNT_LR8410 - 1)
+            ReDim m_filter(mod_CH_COUNT_LR8410 - 1)
+            ReDim m_range(mod_CH_COUNT_LR8410 - 1)
+            ReDim threshold(mod_CH_COUNT_LR8410 - 1)
+            ReDim MaxInteg(mod_CH_COUNT_LR8410 - 1)
             ' Each channel's MaxInteg starts at 99999.
             For ch As Integer = 0 To Me.MaxInteg.GetUpperBound(0)
                 Me.MaxInteg(ch) = 99999.0F

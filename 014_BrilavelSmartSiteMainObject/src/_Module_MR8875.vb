@@ -107,18 +107,15 @@ Public Module _Module_MR8875
     Public Class ClassLowPower_MR8875
         Inherits Module230x.ClassLowPower
 
-        ''' <summary>
-        ''' The saved copy's arrays are sized from the module count when it is created, just like
-        ''' the device record.
-        ''' </summary>
-        Public pt_type(mod_CH_COUNT_MR8875 - 1) As Integer
-        Public tc_type(mod_CH_COUNT_MR8875 - 1) As Integer
-        Public m_filter(mod_CH_COUNT_MR8875 - 1) As Integer
-        Public m_range(mod_CH_COUNT_MR8875 - 1) As Integer
-        Public threshold(mod_CH_COUNT_MR8875 - 1) As Integer
-        Public MaxInteg(mod_CH_COUNT_MR8875 - 1) As Single
-
         Sub New()
+            ' The saved copy's arrays are sized from the module count when it is created, just
+            ' like the device record.
+            ReDim pt_type(mod_CH_COUNT_MR8875 - 1)
+            ReDim tc_type(mod_CH_COUNT_MR8875 - 1)
+            ReDim m_filter(mod_CH_COUNT_MR8875 - 1)
+            ReDim m_range(mod_CH_COUNT_MR8875 - 1)
+            ReDim threshold(mod_CH_COUNT_MR8875 - 1)
+            ReDim MaxInteg(mod_CH_COUNT_MR8875 - 1)
             For i As Integer = 0 To MaxInteg.GetUpperBound(0)
                 ' Default integration maximum for every channel until the device or a file
                 ' supplies one.

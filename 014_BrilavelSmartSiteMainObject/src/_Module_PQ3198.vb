@@ -94,16 +94,16 @@ Public Module _Module_PQ3198
     Public Class ClassLowPower_PQ3198
         Inherits Module230x.ClassLowPower
 
-        Public pt_type(mod_CH_COUNT_PQ3198 - 1) As Integer
-        Public tc_type(mod_CH_COUNT_PQ3198 - 1) As Integer
-
-        Public m_filter(mod_CH_COUNT_PQ3198 - 1) As Integer
-        Public m_range(mod_CH_COUNT_PQ3198 - 1) As Integer
-        Public threshold(mod_CH_COUNT_PQ3198 - 1) As Integer
-
         Public Sub New()
-            ' Replaces the inherited array so it has one entry per channel, each starting at
-            ' 99999.
+            ' Replaces the inherited arrays so they have one entry per channel, MaxInteg's each
+            ' starting at 99999.
+            ReDim pt_type(mod_CH_COUNT_PQ3198 - 1)
+            ReDim tc_type(mod_CH_COUNT_PQ3198 - 1)
+
+            ReDim m_filter(mod_CH_COUNT_PQ3198 - 1)
+            ReDim m_range(mod_CH_COUNT_PQ3198 - 1)
+            ReDim threshold(mod_CH_COUNT_PQ3198 - 1)
+
             ReDim MaxInteg(mod_CH_COUNT_PQ3198 - 1)
             For i As Integer = 0 To MaxInteg.GetUpperBound(0)
                 MaxInteg(i) = 99999.0F

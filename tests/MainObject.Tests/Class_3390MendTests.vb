@@ -35,4 +35,30 @@ Public Class Class_3390MendTests
         Directory.Delete(sm.GetConfigurationPath(False), True)
     End Sub
 
+    <Theory>
+    <InlineData(SysDefine.MODULE_LR8410)>
+    <InlineData(SysDefine.MODULE_MR8875)>
+    <InlineData(SysDefine.MODULE_PQ3198)>
+    <InlineData(SysDefine.MODULE_3390)>
+    Public Sub LowPowerThroughTheBaseTypeHoldsEachChannel(ByVal ModuleType As Integer)
+        StartSim()
+        Dim sm As New ClassSystemManager("T" & Guid.NewGuid().ToString("N").Substring(0, 8), True, Nothing)
+        sm.InMapEditor = True
+        sm.Close()
+        Dim mm As ClassModuleManager = sm.GetModuleManager
+        Dim com As ClassComModule = mm.AddModuleCom(SysDefine.MODULE_HUB, mm.GetRouteTreeNode)
+        sm.SetChCountModel(com.ComID, 1, 3)
+        sm.SetModuleChannel(New Dictionary(Of String, String), "L", "1", New List(Of String) From {"CH1", "CH2", "CH3"},
+                            New List(Of String) From {"a", "b", "c"}, New List(Of String) From {"V", "V", "V"})
+        Dim m As ClassMeasModule = mm.AddModuleMeas(ModuleType, SysDefine.SearchTreeNode(mm.GetRouteTreeNode, com))
+
+        ' As MonitoringLibrary's ClassHelper hands the settings to a plug-in.
+        Dim r As H2300.ClassRecord = Nothing, l As Module230x.ClassLowPower = Nothing, ms() As ModuleMeasMember.ClassMeasMemberSetting = Nothing
+        m.GetSettings(r, l, ms)
+        Assert.Equal(3, l.m_range.Length)
+        Assert.Equal(99999.0F, l.MaxInteg(2))
+        sm.ShutDown()
+        Directory.Delete(sm.GetConfigurationPath(False), True)
+    End Sub
+
 End Class
