@@ -95,6 +95,7 @@ Partial Public Class Class2306
     End Function
 
     Public Overrides Function LoadFile() As Boolean
+        Dim PrevRecord As H2300.ClassRecord = Me.Record
         Dim w_load As Object
         w_load = Me.MyManager.DeserializeSetting(Me, GetType(Module2306.StructSave2306))
         If w_load IsNot Nothing Then
@@ -119,6 +120,7 @@ Partial Public Class Class2306
         End If
 ' After the message this returns False, and the constructor then builds default settings.
 LabelError:
+        Me.Record = PrevRecord
         ' The parent ID is shown with two digits and the module ID with a leading dash. For
         ' example, 3 becomes "-03".
         MessageBox.Show(String.Format(My.Resources.Res_Class2306.Res_SettingFileError, Me.Parent.ID.ToString("00"), Me.ID.ToString("-00")))

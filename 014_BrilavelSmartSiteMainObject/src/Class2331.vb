@@ -249,6 +249,7 @@ Public Class Class2331
 
     'FromXML
     Public Overrides Function LoadFile() As Boolean
+        Dim PrevRecord As H2300.ClassRecord = Me.Record
 
         Dim FileSet As Object
         FileSet = MyManager.DeserializeSetting(Me, GetType(Module2331.StructSave2331))
@@ -282,6 +283,7 @@ Public Class Class2331
         End If
 
 Error_Exit:
+        Me.Record = PrevRecord
         ' IDs are shown two-digit; for example, parent 3 and module 5 give "03" and "-05".
         System.Windows.Forms.MessageBox.Show(String.Format(My.Resources.Res_Class2331.Res_SettingFileError, Parent.ID.ToString("00"), ID.ToString("-00")))
         Return False

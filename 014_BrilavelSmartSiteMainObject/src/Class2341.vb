@@ -132,6 +132,7 @@ Public Class Class2341 : Inherits Class2300MeasModule
     End Function
 
     Public Overrides Function LoadFile() As Boolean
+        Dim PrevRecord As H2300.ClassRecord = Me.Record
         Dim o As Object
         o = MyManager.DeserializeSetting(Me, GetType(Module2341.StructSave2341))
         If o IsNot Nothing Then
@@ -157,6 +158,7 @@ Public Class Class2341 : Inherits Class2300MeasModule
             Return True
         End If
 ErrPart:
+        Me.Record = PrevRecord
         ' The IDs are formatted with two digits. For example, parent 3 and ID 5 give "03" and
         ' "-05".
         MessageBox.Show(String.Format(Res_Class2341.Res_SettingFileError, Parent.ID.ToString("00") _

@@ -264,6 +264,7 @@ Public Class Class2343
 	End Function
 
 	Public Overrides Function LoadFile() As Boolean
+		Dim PrevRecord As H2300.ClassRecord = Me.Record
 		Dim Struct As Object = MyManager.DeserializeSetting(Me, GetType(Module2343.StructSave2343))
 		If Struct IsNot Nothing Then
 			Try
@@ -286,6 +287,7 @@ Public Class Class2343
 		End If
 
 ERR_RETURN:
+		Me.Record = PrevRecord
 		System.Windows.Forms.MessageBox.Show( _
 				String.Format(My.Resources.Res_Class2343.Res_SettingFileError, Parent.ID.ToString("00"), ID.ToString("-00")))
 		Return False
