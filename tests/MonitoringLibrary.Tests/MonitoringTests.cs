@@ -134,6 +134,19 @@ namespace MonitoringLibrary.Tests
         }
 
         [Fact]
+        public void ManualLanForImport_LoadsTheSavedInstrumentBack()
+        {
+            RepositoryInterface repository = CreateMainController().Model.RepositoryInterface;
+            repository.AddToTop(new LanInterface { Instrument = "LR8450", Serial = "250101009", Ip = "127.0.0.1", IsManualTcp = true });
+            repository.SaveManualLanInstrumentsForImport();
+            repository.LanRepository.Clear();
+
+            repository.LoadManualLanInstrumentsForImport();
+
+            Assert.Equal("250101009", Assert.Single(repository.LanRepository, l => !l.IsEmpty).Serial);
+        }
+
+        [Fact]
         public void Monitor_DeliversTheValueOfTheSelectedChannel()
         {
             MainViewController main = CreateMainController();

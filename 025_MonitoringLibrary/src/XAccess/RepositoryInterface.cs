@@ -2082,6 +2082,10 @@ namespace MonitoringLibrary.XAccess
                 return false;
 
             }
+            else if (deviceSelectionType == EDeviceSelectionType.Import)
+            {
+                return !string.IsNullOrWhiteSpace(model);
+            }
 
             return false;
         }
