@@ -177,6 +177,14 @@ namespace MonitoringLibrary.Tests
         }
 
         [Fact]
+        public void Monitor_GivesEachGraphANextDefaultColor()
+        {
+            var model = new RealTimeLoggingModel();
+
+            Assert.NotEqual(model.GetGraphColor, model.GetGraphColor);
+        }
+
+        [Fact]
         public void SaveLog_WritesTheOperationsCountedSinceTheLastSave()
         {
             MainViewController controller = CreateMainController();

@@ -179,7 +179,7 @@ namespace MonitoringLibrary.XAccess
         RealTimeLoggingInformation m_rtLoggingInformation = new RealTimeLoggingInformation();
 
         int m_CurrentColorIndex = 0;
-        List<string> m_DefaultGraphColorList = new List<string>();
+        List<string> m_DefaultGraphColorList = new List<string> { "4e9a06", "c88d00", "cc0000", "204a87", "ff0000", "ffa500", "ffff00", "008000", "0000ff", "4b0082", "ee82ee" };
 
         #endregion 변수
 
