@@ -615,11 +615,10 @@ namespace MonitoringLibrary.XAccess
                 {
                     ProductBase testProduct = ProductFactory.Create(tmp.Vendor, tmp.Instrument, tmp.Serial, tmp.Version, new ConnectionLan(tmp.Ip, tmp.Port, tmp.Uuid, tmp.Mac, tmp.Instrument, false), new Dictionary<string, object>());
 
-                    testProduct.StartupCommnication(1000, 3000, LoggingConst.MeasurementValueType.DISPLAY);
-
-                    // IDNの解析に失敗する可能性があるため、ここで例外を回避させている
+                    // 通信開始やIDNの解析に失敗する可能性があるため、ここで例外を回避させている
                     try
                     {
+                        testProduct.StartupCommnication(1000, 3000, LoggingConst.MeasurementValueType.DISPLAY);
                         string sameAsIDN = testProduct.GetIdn();
                         var idn = new IDN(IDN.Type.LAN_LOCAL, sameAsIDN, "\r\n");
                         if (!string.IsNullOrEmpty(idn.Model))
