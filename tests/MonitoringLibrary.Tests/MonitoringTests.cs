@@ -1,5 +1,7 @@
 using System;
 using System.Collections.Generic;
+using System.ComponentModel.Composition;
+using System.Drawing;
 using System.Globalization;
 using System.IO;
 using System.Linq;
@@ -7,12 +9,14 @@ using System.Threading;
 using System.Windows.Forms;
 using BRILAVEL.GENNECT.Communication;
 using BRILAVEL.GENNECT.One.Common.Model;
+using BRILAVEL.GENNECT.One.Common.Utilities;
 using GENNECTXHelper;
 using InstrumentStandIn;
 using MonitoringLibrary;
 using MonitoringLibrary.XAccess;
 using MonitoringLibrary.XController;
 using MonitoringLibrary.XHelper;
+using PluginContract;
 using Xunit;
 
 namespace MonitoringLibrary.Tests
@@ -26,6 +30,25 @@ namespace MonitoringLibrary.Tests
         {
             Controllers.Add(controller);
         }
+    }
+
+    /// <summary>A define plug-in with two specific data folders.</summary>
+    [Export(typeof(IPDefine)), ExportMetadata("Name", "twofolders")]
+    public class TwoFolderDefine : IPDefine
+    {
+        public bool Valid { get; set; }
+        public string Assembly => "";
+        public string ResourceID_Name => "twofolders";
+        public string ResourceID_DataType => "twofolders";
+        public string ResourceID_Instrument => "";
+        public string ResourceID_PluginIcon => "";
+        public string ResourceID_DeviceIcon => "";
+        public string ResourceID_HelpFileDispName => "";
+        public List<string> SupportDeviceName => new List<string>();
+        public Dictionary<string, Icon> MapDeviceNameIcon => new Dictionary<string, Icon>();
+        public Dictionary<string, string> PluginSpecificData => new Dictionary<string, string> { { "first", "a" }, { "second", "b" } };
+        public string GetResourceString(string ID) => ID;
+        public object GetResourceObject(string ID) => null;
     }
 
     [Collection("ui")]
@@ -92,6 +115,21 @@ namespace MonitoringLibrary.Tests
             {
                 Assert.False(string.IsNullOrEmpty(item.Name));
             }
+        }
+
+        [Fact]
+        public void PluginManager_MakesTheFolderOfEverySpecificDataEntryOnFirstRun()
+        {
+            string root = Path.Combine(CommonHeaderUtility.GetProgramFilesCommonDir(ProgramFilesCommonDirType.Plugin_Periphery, false), "twofolders");
+            if (Directory.Exists(root)) Directory.Delete(root, true);
+            string dll = Path.Combine(PluginDir, "TwoFolderDefine.dll");
+            File.Copy(typeof(TwoFolderDefine).Assembly.Location, dll, true);
+
+            try { new PluginManager().InitUpdatePlugins(); }
+            finally { File.Delete(dll); }
+
+            Assert.True(Directory.Exists(Path.Combine(root, "a")));
+            Assert.True(Directory.Exists(Path.Combine(root, "b")));
         }
 
         [Fact]

@@ -146,15 +146,15 @@ namespace MonitoringLibrary.XAccess
                         {
                             Directory.CreateDirectory(strFolderRoot);
                             GennectOneUtility.SetFullControl2Directory(strFolderRoot);
-
-                            if (Directory.Exists(strFolderFromDLL) == false)
-                            {
-                                Directory.CreateDirectory(strFolderFromDLL);
-                                GennectOneUtility.SetFullControl2Directory(strFolderFromDLL);
-                            }
-
-                            CreatePluginSubFolders(strFolderFromDLL);
                         }
+
+                        if (Directory.Exists(strFolderFromDLL) == false)
+                        {
+                            Directory.CreateDirectory(strFolderFromDLL);
+                            GennectOneUtility.SetFullControl2Directory(strFolderFromDLL);
+                        }
+
+                        CreatePluginSubFolders(strFolderFromDLL);
 
                         CreatePluginSubFolders(strFolderRoot);
                     }
