@@ -93,8 +93,8 @@ Public Module ModuleValue
         If m = 0 OrElse n = 0 Then
             Return 0
         Else
-            ' Dividing before multiplying keeps the intermediate small: 12 \ 6 * 18 = 36.
-            Return m \ ModuleValue.GreatestCommonDivisor(m, n) * n
+            ' Dividing before multiplying keeps the intermediate small: (12 \ 6) * 18 = 36.
+            Return (m \ ModuleValue.GreatestCommonDivisor(m, n)) * n
         End If
     End Function
 

@@ -71,6 +71,11 @@ Public Class ValueTests
     End Sub
 
     <Fact>
+    Public Sub LeastCommonMultipleOfTwelveAndEighteen()
+        Assert.Equal(36, LeastCommonMultiple(12, 18))
+    End Sub
+
+    <Fact>
     Public Sub BigEndianRoundTrip()
         Dim ms As New MemoryStream()
         Dim bw As New BinaryWriterBE(ms)
