@@ -94,8 +94,7 @@ Friend Class FormMoniItemSetting2332
     End Sub
 
     ''' <summary>
-    ''' Code 0 only hides the box. Check still writes 1 or 2 for that channel from its Checked
-    ''' state.
+    ''' Code 0 hides the box, and Check leaves that channel at 0.
     ''' </summary>
     Private Sub SetCheckBox()
         Dim j As Integer
@@ -147,7 +146,10 @@ Friend Class FormMoniItemSetting2332
             Me.DialogResult = Windows.Forms.DialogResult.None
         Else
             For j = 0 To CHEnabled.GetUpperBound(0)
-                If CHItem(j).Checked Then CHEnabled(j) = 1 Else CHEnabled(j) = 2
+                ' A hidden channel keeps its 0.
+                If CHEnabled(j) <> 0 Then
+                    If CHItem(j).Checked Then CHEnabled(j) = 1 Else CHEnabled(j) = 2
+                End If
             Next
             For j = 0 To MeasItem.GetUpperBound(0)
                 MeasItemEnabled(j) = MeasItem(j).Checked

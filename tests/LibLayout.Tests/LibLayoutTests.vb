@@ -165,6 +165,18 @@ Public Class LibLayoutTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ItemSetting2332KeepsHiddenCircuitHiddenOnOk()
+        ' Circuit 2 is hidden (0); OK with circuit 1 and the one item chosen leaves it 0.
+        Dim t As Type = GetType(FormMoniItemSetting).Assembly.GetType("Brilavel.SmartSite.LibLayout.FormMoniItemSetting2332")
+        Using f As Form = DirectCast(Activator.CreateInstance(t, Meas, "G", {"1", "2"}, {"A"}, New Integer() {1, 0}, New Boolean() {True}, 2), Form)
+            f.Show()
+            DirectCast(f.Controls.Find("Save", True)(0), Button).PerformClick()
+            Assert.Equal(DialogResult.OK, f.DialogResult)
+            Assert.Equal(New Integer() {1, 0}, DirectCast(t.GetField("CHEnabled").GetValue(f), Integer()))
+        End Using
+    End Sub
+
     Private Shared Sub CollectControls(c As Control, all As List(Of Control))
         For Each child As Control In c.Controls
             all.Add(child)
