@@ -1,5 +1,7 @@
 using System;
 using System.Collections.Generic;
+using System.ComponentModel.Composition;
+using System.Drawing;
 using System.Globalization;
 using System.IO;
 using System.Linq;
@@ -7,12 +9,14 @@ using System.Threading;
 using System.Windows.Forms;
 using BRILAVEL.GENNECT.Communication;
 using BRILAVEL.GENNECT.One.Common.Model;
+using BRILAVEL.GENNECT.One.Common.Utilities;
 using GENNECTXHelper;
 using InstrumentStandIn;
 using MonitoringLibrary;
 using MonitoringLibrary.XAccess;
 using MonitoringLibrary.XController;
 using MonitoringLibrary.XHelper;
+using PluginContract;
 using Xunit;
 
 namespace MonitoringLibrary.Tests
@@ -26,6 +30,25 @@ namespace MonitoringLibrary.Tests
         {
             Controllers.Add(controller);
         }
+    }
+
+    /// <summary>A define plug-in with two specific data folders.</summary>
+    [Export(typeof(IPDefine)), ExportMetadata("Name", "twofolders")]
+    public class TwoFolderDefine : IPDefine
+    {
+        public bool Valid { get; set; }
+        public string Assembly => "";
+        public string ResourceID_Name => "twofolders";
+        public string ResourceID_DataType => "twofolders";
+        public string ResourceID_Instrument => "";
+        public string ResourceID_PluginIcon => "";
+        public string ResourceID_DeviceIcon => "";
+        public string ResourceID_HelpFileDispName => "";
+        public List<string> SupportDeviceName => new List<string>();
+        public Dictionary<string, Icon> MapDeviceNameIcon => new Dictionary<string, Icon>();
+        public Dictionary<string, string> PluginSpecificData => new Dictionary<string, string> { { "first", "a" }, { "second", "b" } };
+        public string GetResourceString(string ID) => ID;
+        public object GetResourceObject(string ID) => null;
     }
 
     [Collection("ui")]
@@ -95,6 +118,21 @@ namespace MonitoringLibrary.Tests
         }
 
         [Fact]
+        public void PluginManager_MakesTheFolderOfEverySpecificDataEntryOnFirstRun()
+        {
+            string root = Path.Combine(CommonHeaderUtility.GetProgramFilesCommonDir(ProgramFilesCommonDirType.Plugin_Periphery, false), "twofolders");
+            if (Directory.Exists(root)) Directory.Delete(root, true);
+            string dll = Path.Combine(PluginDir, "TwoFolderDefine.dll");
+            File.Copy(typeof(TwoFolderDefine).Assembly.Location, dll, true);
+
+            try { new PluginManager().InitUpdatePlugins(); }
+            finally { File.Delete(dll); }
+
+            Assert.True(Directory.Exists(Path.Combine(root, "a")));
+            Assert.True(Directory.Exists(Path.Combine(root, "b")));
+        }
+
+        [Fact]
         public void LanScan_FindsTheInstrumentOnThisMachine()
         {
             MainViewController controller = CreateMainController();
@@ -134,6 +172,19 @@ namespace MonitoringLibrary.Tests
         }
 
         [Fact]
+        public void ManualLanForImport_LoadsTheSavedInstrumentBack()
+        {
+            RepositoryInterface repository = CreateMainController().Model.RepositoryInterface;
+            repository.AddToTop(new LanInterface { Instrument = "LR8450", Serial = "250101009", Ip = "127.0.0.1", IsManualTcp = true });
+            repository.SaveManualLanInstrumentsForImport();
+            repository.LanRepository.Clear();
+
+            repository.LoadManualLanInstrumentsForImport();
+
+            Assert.Equal("250101009", Assert.Single(repository.LanRepository, l => !l.IsEmpty).Serial);
+        }
+
+        [Fact]
         public void Monitor_DeliversTheValueOfTheSelectedChannel()
         {
             MainViewController main = CreateMainController();
@@ -161,6 +212,14 @@ namespace MonitoringLibrary.Tests
             Assert.Equal("CH1", ((Dictionary<string, string>)ch1["sensor"])["ch"]);
             Assert.Equal("V", ch1["unit"]);
             Assert.InRange(double.Parse((string)ch1["value"], CultureInfo.InvariantCulture), 1.35, 1.65);
+        }
+
+        [Fact]
+        public void Monitor_GivesEachGraphANextDefaultColor()
+        {
+            var model = new RealTimeLoggingModel();
+
+            Assert.NotEqual(model.GetGraphColor, model.GetGraphColor);
         }
 
         [Fact]
