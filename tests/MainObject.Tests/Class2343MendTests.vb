@@ -7,10 +7,7 @@ Public Class Class2343MendTests
 
     ''' <summary>A new configuration under /SIM holding a hub with one RS link module, made as 008's map editor makes it.</summary>
     Private Shared Function MakeRsLink(ByRef sm As ClassSystemManager) As Class2343
-        StartSim()
-        sm = New ClassSystemManager("T" & Guid.NewGuid().ToString("N").Substring(0, 8), True, Nothing)
-        sm.InMapEditor = True
-        sm.Close()
+        sm = NewMapEditorConfig()
         Dim mm As ClassModuleManager = sm.GetModuleManager
         Dim com As ClassComModule = mm.AddModuleCom(SysDefine.MODULE_HUB, mm.GetRouteTreeNode)
         Return DirectCast(mm.AddModuleMeas(SysDefine.MODULE_2343, SysDefine.SearchTreeNode(mm.GetRouteTreeNode, com)), Class2343)

@@ -8,10 +8,7 @@ Public Class ClassVirtualComModuleMendTests
 
     <Fact>
     Public Sub ConfigurationLoadsWhenVirtualComSettingFileIsMissing()
-        StartSim()
-        Dim sm As New ClassSystemManager("T" & Guid.NewGuid().ToString("N").Substring(0, 8), True, Nothing)
-        sm.InMapEditor = True
-        sm.Close()
+        Dim sm As ClassSystemManager = NewMapEditorConfig()
         Dim mm As ClassModuleManager = sm.GetModuleManager
         Dim vcom As ClassComModule = mm.AddModuleVirtualCom()
         mm.SaveMapSetting()

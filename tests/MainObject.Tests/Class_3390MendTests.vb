@@ -5,28 +5,25 @@ Imports Xunit
 
 Public Class Class_3390MendTests
 
-    ''' <summary>Adds one 3390 with the given channel count to the hub, as 008's FormMDI adds an instrument.</summary>
-    Private Shared Function Add3390(ByVal sm As ClassSystemManager, ByVal com As ClassComModule, ByVal ModuleID As Integer, ByVal ChCount As Integer) As ClassMeasModule
+    ''' <summary>Adds one unit of the given type and channel count to the hub, as 008's FormMDI adds an instrument.</summary>
+    Private Shared Function AddUnit(ByVal sm As ClassSystemManager, ByVal com As ClassComModule, ByVal ModuleType As Integer, ByVal ModuleID As Integer, ByVal ChCount As Integer) As ClassMeasModule
         Dim mm As ClassModuleManager = sm.GetModuleManager
         Dim ids As New List(Of String), names As New List(Of String), units As New List(Of String)
         For ch As Integer = 1 To ChCount
             ids.Add("CH" & ch) : names.Add("c" & ch) : units.Add("W")
         Next
         sm.SetChCountModel(com.ComID, ModuleID, ChCount)
-        sm.SetModuleChannel(New Dictionary(Of String, String), "3390", ModuleID.ToString(), ids, names, units)
-        Return mm.AddModuleMeas(SysDefine.MODULE_3390, SysDefine.SearchTreeNode(mm.GetRouteTreeNode, com))
+        sm.SetModuleChannel(New Dictionary(Of String, String), ModuleType.ToString(), ModuleID.ToString(), ids, names, units)
+        Return mm.AddModuleMeas(ModuleType, SysDefine.SearchTreeNode(mm.GetRouteTreeNode, com))
     End Function
 
     <Fact>
     Public Sub SettingsOfFirstUnitAfterSmallerSecondUnit()
-        StartSim()
-        Dim sm As New ClassSystemManager("T" & Guid.NewGuid().ToString("N").Substring(0, 8), True, Nothing)
-        sm.InMapEditor = True
-        sm.Close()
+        Dim sm As ClassSystemManager = NewMapEditorConfig()
         Dim mm As ClassModuleManager = sm.GetModuleManager
         Dim com As ClassComModule = mm.AddModuleCom(SysDefine.MODULE_HUB, mm.GetRouteTreeNode)
-        Dim first As ClassMeasModule = Add3390(sm, com, 1, 3)
-        Add3390(sm, com, 2, 1)
+        Dim first As ClassMeasModule = AddUnit(sm, com, SysDefine.MODULE_3390, 1, 3)
+        AddUnit(sm, com, SysDefine.MODULE_3390, 2, 1)
 
         ' The record first, then the unit's own settings, one entry per channel.
         Dim settings As List(Of H2300.I2300ClassData) = DirectCast(first, Class_3390).GetListOfModuleSettings()
@@ -41,16 +38,10 @@ Public Class Class_3390MendTests
     <InlineData(SysDefine.MODULE_PQ3198)>
     <InlineData(SysDefine.MODULE_3390)>
     Public Sub LowPowerThroughTheBaseTypeHoldsEachChannel(ByVal ModuleType As Integer)
-        StartSim()
-        Dim sm As New ClassSystemManager("T" & Guid.NewGuid().ToString("N").Substring(0, 8), True, Nothing)
-        sm.InMapEditor = True
-        sm.Close()
+        Dim sm As ClassSystemManager = NewMapEditorConfig()
         Dim mm As ClassModuleManager = sm.GetModuleManager
         Dim com As ClassComModule = mm.AddModuleCom(SysDefine.MODULE_HUB, mm.GetRouteTreeNode)
-        sm.SetChCountModel(com.ComID, 1, 3)
-        sm.SetModuleChannel(New Dictionary(Of String, String), "L", "1", New List(Of String) From {"CH1", "CH2", "CH3"},
-                            New List(Of String) From {"a", "b", "c"}, New List(Of String) From {"V", "V", "V"})
-        Dim m As ClassMeasModule = mm.AddModuleMeas(ModuleType, SysDefine.SearchTreeNode(mm.GetRouteTreeNode, com))
+        Dim m As ClassMeasModule = AddUnit(sm, com, ModuleType, 1, 3)
 
         ' As MonitoringLibrary's ClassHelper hands the settings to a plug-in.
         Dim r As H2300.ClassRecord = Nothing, l As Module230x.ClassLowPower = Nothing, ms() As ModuleMeasMember.ClassMeasMemberSetting = Nothing

@@ -22,10 +22,7 @@ Public Class SimTreeTests
 
     ''' <summary>A new configuration under /SIM holding one 3-channel logger (ComID 1, module 1), saved as the map editor does.</summary>
     Private Shared Function MakeTree() As ClassSystemManager
-        StartSim()
-        Dim sm As New ClassSystemManager("T" & Guid.NewGuid().ToString("N").Substring(0, 8), True, Nothing)
-        sm.InMapEditor = True
-        sm.Close()
+        Dim sm As ClassSystemManager = NewMapEditorConfig()
         Dim mm As ClassModuleManager = sm.GetModuleManager
         ' As 008's FormMDI adds an instrument: channel count and channel list first, then a hub and its module.
         sm.SetChCountModel(1, 1, 3)

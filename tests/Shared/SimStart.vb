@@ -13,6 +13,15 @@ Public Module SimStart
         ClassBridge.MeasModuleCreator = AddressOf MeasModuleCreator
     End Sub
 
+    ''' <summary>A new configuration under /SIM, opened for editing as 008's map editor opens it.</summary>
+    Public Function NewMapEditorConfig() As ClassSystemManager
+        StartSim()
+        Dim sm As New ClassSystemManager("T" & Guid.NewGuid().ToString("N").Substring(0, 8), True, Nothing)
+        sm.InMapEditor = True
+        sm.Close()
+        Return sm
+    End Function
+
     ' The module creators as SysMain hands them to ClassBridge.
     Private Function ComModuleCreator(ByVal mm As Object, ByVal ModuleType As Integer, ByVal ID As Integer, ByVal fNew As Boolean) As Object
         Dim m As ClassModuleManager = DirectCast(mm, ClassModuleManager)
